@@ -710,7 +710,7 @@ Public Structure Rect
     ''' </summary>
     ''' <param name="Size">The size to be copied.</param>
     ''' <returns>A copy of the specified size.</returns>
-    Public Shared Function CopyData(ByVal Size As System.Drawing.Size) As Rect
+    Public Shared Function CopyData(ByVal Size As Global.System.Drawing.Size) As Rect
         ' The rectangle is anchored at the origin, so its Width and Height equal the given
         ' size.
         With CopyData
@@ -727,7 +727,7 @@ Public Structure Rect
     ''' <param name="Location">The point to be copied.</param>
     ''' <param name="Size">The size to be copied.</param>
     ''' <returns>A copy of the specified location and size.</returns>
-    Public Shared Function CopyData(ByVal Location As System.Drawing.Point, ByVal Size As System.Drawing.Size) As Rect
+    Public Shared Function CopyData(ByVal Location As Global.System.Drawing.Point, ByVal Size As Global.System.Drawing.Size) As Rect
         ' Right and Bottom are derived from the location plus the size. For example, location
         ' (3, 4) with size (10, 20) gives Right 13 and Bottom 24.
         With CopyData
@@ -743,7 +743,7 @@ Public Structure Rect
     ''' </summary>
     ''' <param name="Rectangle">The rectangle to be copied.</param>
     ''' <returns>A copy of the specified location and size.</returns>
-    Public Shared Function CopyData(ByVal Rectangle As System.Drawing.Rectangle) As Rect
+    Public Shared Function CopyData(ByVal Rectangle As Global.System.Drawing.Rectangle) As Rect
         ' Rectangle.Right and Rectangle.Bottom already include the size, so this gives the
         ' same result as the location and size overload.
         With CopyData
