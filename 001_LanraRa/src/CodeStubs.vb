@@ -391,14 +391,9 @@ Public Structure ObjectInfo
         ' A count of zero or less skips the copy and yields an empty list.
         If pFOI.nChildCount > 0 Then
             Dim Array As Int16()
-            Try
-                ReDim Array(pFOI.nChildCount - 1)
-                pFOI.arChild = Runtime.InteropServices.Marshal.AllocCoTaskMem(pFOI.nChildCount * Runtime.InteropServices.Marshal.SizeOf(GetType(Int16)))
-                Runtime.InteropServices.Marshal.Copy(pFOI.arChild, Array, 0, pFOI.nChildCount)
-                List.AddRange(Array)
-            Finally
-                Runtime.InteropServices.Marshal.FreeCoTaskMem(pFOI.arChild)
-            End Try
+            ReDim Array(pFOI.nChildCount - 1)
+            Runtime.InteropServices.Marshal.Copy(pFOI.arChild, Array, 0, pFOI.nChildCount)
+            List.AddRange(Array)
         End If
         Return List
     End Function
@@ -408,14 +403,9 @@ Public Structure ObjectInfo
         ' A count of zero or less skips the copy and yields an empty list.
         If pFOI.nSurfaceCount > 0 Then
             Dim Array As Int16()
-            Try
-                ReDim Array(pFOI.nSurfaceCount - 1)
-                pFOI.arSurface = Runtime.InteropServices.Marshal.AllocCoTaskMem(pFOI.nSurfaceCount * Runtime.InteropServices.Marshal.SizeOf(GetType(Int16)))
-                Runtime.InteropServices.Marshal.Copy(pFOI.arSurface, Array, 0, pFOI.nSurfaceCount)
-                List.AddRange(Array)
-            Finally
-                Runtime.InteropServices.Marshal.FreeCoTaskMem(pFOI.arSurface)
-            End Try
+            ReDim Array(pFOI.nSurfaceCount - 1)
+            Runtime.InteropServices.Marshal.Copy(pFOI.arSurface, Array, 0, pFOI.nSurfaceCount)
+            List.AddRange(Array)
         End If
         Return List
     End Function
@@ -457,7 +447,7 @@ Public Structure ObjectProp
 
     Friend Shared Function CopyData(ByVal ObjectProp As ObjectProp) As Definitions.FACE_OBJECTPROP
         With CopyData
-            .dwSize = Runtime.InteropServices.Marshal.SizeOf(GetType(ObjectProp))
+            .dwSize = Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_OBJECTPROP))
             .eDesignReferenceOffsetX = ObjectProp.ReferenceOffsetX
             .eDesignReferenceOffsetY = ObjectProp.ReferenceOffsetY
         End With
@@ -520,7 +510,7 @@ Public Structure PluginFormatInfo
 
     Private Shared Function CopyData(ByVal PluginFormatInfo As PluginFormatInfo) As Definitions.FACE_PLUGINFORMATINFO
         With CopyData
-            .dwSize = Runtime.InteropServices.Marshal.SizeOf(GetType(PluginFormatInfo))
+            .dwSize = Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_PLUGINFORMATINFO))
             .dwFlags = PluginFormatInfo.Flags
             .dwID = PluginFormatInfo.ID
             .szDefaultExt = PluginFormatInfo.DefaultExt
@@ -590,7 +580,7 @@ Public Structure PluginInfo
         End If
 
         With CopyData
-            .dwSize = Runtime.InteropServices.Marshal.SizeOf(GetType(PluginInfo))
+            .dwSize = Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_PLUGININFO))
             .arFormatInfo = Ptr
             ' FormatSize and FormatCount are copied as given. They are not recomputed from the
             ' FormatInfo list, so keeping them in step is left to the caller.
@@ -609,7 +599,7 @@ Public Structure PluginInfo
         ' A zero pointer or a count of zero or less leaves FormatInfo as Nothing, not an empty
         ' list. Callers must check for Nothing before iterating.
         If Not (pFPI.arFormatInfo = Nothing OrElse pFPI.nFormatCount <= 0) Then
-            ReDim FACE_PLUGINFORMATINFOARRAY(pFPI.nFormatCount)
+            ReDim FACE_PLUGINFORMATINFOARRAY(pFPI.nFormatCount - 1)
             Runtime.InteropServices.Marshal.PtrToStructure(pFPI.arFormatInfo, FACE_PLUGINFORMATINFOARRAY)
             PluginFormatInfos = New List(Of PluginFormatInfo)
             For Each FACE_PLUGINFORMATINFO In FACE_PLUGINFORMATINFOARRAY

@@ -28,28 +28,28 @@ Public Module Definitions
     <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_GetImageProperties(ByRef pFTP As FACE_TEXTUREPROP) As Integer
     End Function
     ''' <summary>
-    ''' AnsiBStr sends a length-prefixed ANSI BSTR, not a plain char pointer. A managed byte array
+    ''' LPStr sends a NUL-terminated ANSI string (AnsiBStr is not implemented on Mono). A managed byte array
     ''' passed through pData has to be pinned, for example with GCHandle, for the duration of the
     ''' call.
     ''' </summary>
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_LoadImage(<MarshalAs(UnmanagedType.AnsiBStr)> ByVal pszFilename As String, ByVal pData As IntPtr, ByVal nDataSize As Integer, ByVal nImageType As Integer) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_LoadImage(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByVal pData As IntPtr, ByVal nDataSize As Integer, ByVal nImageType As Integer) As Integer
     End Function
     <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_PrintImage(ByVal hDC As IntPtr, ByVal x As Integer, ByVal y As Integer, ByVal xSize As Integer, ByVal ySize As Integer, ByVal nDrawMode As Integer, ByVal pRect As Rect) As Integer
     End Function
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadImage(<MarshalAs(UnmanagedType.AnsiBStr)> ByVal pszFilename As String, ByVal nImageType As Integer) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadImage(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByVal nImageType As Integer) As Integer
     End Function
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadImageInfo(<MarshalAs(UnmanagedType.AnsiBStr)> ByVal pszFilename As String, ByRef pFII As FACE_IMAGEINFO) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadImageInfo(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByRef pFII As FACE_IMAGEINFO) As Integer
     End Function
     <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_SelectImageContainer(ByVal nImageId As Integer) As Integer
     End Function
 #Region "Read/Write File Info"
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadImageFileInfo(<MarshalAs(UnmanagedType.AnsiBStr)> ByVal pszFilename As String, ByRef pFTD As FACE_TEXTUREDATA, ByRef pFTP As FACE_TEXTUREPROP) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadImageFileInfo(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByRef pFTD As FACE_TEXTUREDATA, ByRef pFTP As FACE_TEXTUREPROP) As Integer
     End Function
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadImageFileInfo2(<MarshalAs(UnmanagedType.AnsiBStr)> ByVal pszFilename As String, ByRef pFTD As FACE_TEXTUREDATA, ByRef pFTP As FACE_TEXTUREPROP, ByRef pFIEI As FACE_IMAGEEXTRAINFO) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadImageFileInfo2(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByRef pFTD As FACE_TEXTUREDATA, ByRef pFTP As FACE_TEXTUREPROP, ByRef pFIEI As FACE_IMAGEEXTRAINFO) As Integer
     End Function
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_WriteImageFileInfo(<MarshalAs(UnmanagedType.AnsiBStr)> ByVal pszFilename As String, ByRef pFTD As FACE_TEXTUREDATA, ByRef pFTP As FACE_TEXTUREPROP) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_WriteImageFileInfo(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByRef pFTD As FACE_TEXTUREDATA, ByRef pFTP As FACE_TEXTUREPROP) As Integer
     End Function
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_WriteImageFileInfo2(<MarshalAs(UnmanagedType.AnsiBStr)> ByVal pszFilename As String, ByRef pFTD As FACE_TEXTUREDATA, ByRef pFTP As FACE_TEXTUREPROP, ByRef pFIEI As FACE_IMAGEEXTRAINFO) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_WriteImageFileInfo2(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByRef pFTD As FACE_TEXTUREDATA, ByRef pFTP As FACE_TEXTUREPROP, ByRef pFIEI As FACE_IMAGEEXTRAINFO) As Integer
     End Function
 #End Region
 #End Region
@@ -84,22 +84,22 @@ Public Module Definitions
     End Function
     <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_GetSceneInfo(ByRef pFSI As FACE_SCENEINFO) As Integer
     End Function
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_LoadScene(<MarshalAs(UnmanagedType.AnsiBStr)> ByVal pszFilename As String, ByVal pData As IntPtr, ByVal nDataSize As Integer) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_LoadScene(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByVal pData As IntPtr, ByVal nDataSize As Integer) As Integer
     End Function
     <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_LoadSceneInfo(ByVal pData As IntPtr, ByVal nDataSize As Integer, ByRef pFSI As FACE_SCENEINFO) As Integer
     End Function
     <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_PrintScene(ByVal hDC As IntPtr, ByVal x As Integer, ByVal y As Integer, ByVal xSize As Integer, ByVal ySize As Integer, ByVal nDrawMode As Integer) As Integer
     End Function
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadScene(<MarshalAs(UnmanagedType.AnsiBStr)> ByVal pszFilename As String) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadScene(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String) As Integer
     End Function
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadSceneInfo(<MarshalAs(UnmanagedType.AnsiBStr)> ByVal pszFilename As String, ByRef pFSI As FACE_SCENEINFO) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadSceneInfo(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByRef pFSI As FACE_SCENEINFO) As Integer
     End Function
     <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_RenderScene() As Integer
     End Function
     <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_SelectSceneContainer(ByVal nSceneId As Integer) As Integer
     End Function
 #Region "Write"
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_WriteScene(<MarshalAs(UnmanagedType.AnsiBStr)> ByVal pszFilename As String, ByRef pFFFI As FACE_FILEFORMATINFO) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_WriteScene(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByRef pFFFI As FACE_FILEFORMATINFO) As Integer
     End Function
 #End Region
 #End Region
@@ -136,7 +136,7 @@ Public Module Definitions
     End Function
     ''' <summary>
     ''' VBByRefStr passes the string by reference as ANSI and copies any change the library makes
-    ''' back into pszFilename. The AnsiBStr parameters elsewhere are input only.
+    ''' back into pszFilename. The LPStr parameters elsewhere are input only.
     ''' </summary>
     <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_LoadTexture(<MarshalAs(UnmanagedType.VBByRefStr)> ByRef pszFilename As String, ByVal pData As IntPtr, ByVal nDataSize As Integer) As Integer
     End Function
@@ -146,9 +146,9 @@ Public Module Definitions
     End Function
     <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadTexture(<MarshalAs(UnmanagedType.VBByRefStr)> ByRef pszFilename As String) As Integer
     End Function
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadTextureInfo(<MarshalAs(UnmanagedType.AnsiBStr)> ByVal pszFilename As String, ByRef pFTI As FACE_TEXTUREINFO) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadTextureInfo(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByRef pFTI As FACE_TEXTUREINFO) As Integer
     End Function
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadTextureProperties(<MarshalAs(UnmanagedType.AnsiBStr)> ByVal pszFilename As String, ByRef pFTP As FACE_TEXTUREPROP) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadTextureProperties(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByRef pFTP As FACE_TEXTUREPROP) As Integer
     End Function
     <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_SetTextureProperties(ByRef pFTP As FACE_TEXTUREPROP) As Integer
     End Function
@@ -161,7 +161,7 @@ Public Module Definitions
     ''' </summary>
     <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_LoadUserData(ByVal pData As IntPtr, ByVal nDataSize As Integer, ByVal pUserData As IntPtr, ByRef nUserDataSize As Integer) As Integer
     End Function
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadUserData(<MarshalAs(UnmanagedType.AnsiBStr)> ByVal pszFilename As String, ByVal pUserData As IntPtr, ByRef nUserDataSize As Integer) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadUserData(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByVal pUserData As IntPtr, ByRef nUserDataSize As Integer) As Integer
     End Function
 #End Region
 

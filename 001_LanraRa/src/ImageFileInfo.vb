@@ -130,6 +130,18 @@ Public Class ImageFileInfo
             erc = FACE_WriteImageFileInfo2(FileName, mftd, mftp, mfiei)
         End If
 
+        If erc <> ErrorCode.Success Then
+            ' The Image does not contain the pfi information, use PFI file instead
+            erc = FACE_ReadTextureProperties(FileName, mftp)
+
+            ' On success the properties read here fill ImageFileInfo below.
+            If erc = ErrorCode.Success Then
+                Dim mfti As New FACE_TEXTUREINFO()
+                mfti.dwSize = Marshal.SizeOf(GetType(FACE_TEXTUREINFO))
+                erc = FACE_ReadTextureInfo(FileName, mfti)
+            End If
+        End If
+
         ' ImageFileInfo is only assigned on success. Otherwise the ByRef argument keeps
         ' whatever value the caller passed in.
         If erc = ErrorCode.Success Then
@@ -142,19 +154,6 @@ Public Class ImageFileInfo
                     .FileName = FileName,
                     .PFIFileName = strPFIFile
                 }
-
-        Else
-            ' The Image does not contain the pfi information, use PFI file instead
-            erc = FACE_ReadTextureProperties(FileName, mftp)
-
-            ' These fallback reads only produce an error code. Their results are not copied
-            ' into ImageFileInfo, so a caller must not treat Success from this path as meaning
-            ' ImageFileInfo was filled.
-            If erc = ErrorCode.Success Then
-                Dim mfti As New FACE_TEXTUREINFO()
-                mfti.dwSize = Marshal.SizeOf(GetType(FACE_TEXTUREINFO))
-                erc = FACE_ReadTextureInfo(FileName, mfti)
-            End If
         End If
         Return erc
     End Function

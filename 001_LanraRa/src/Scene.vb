@@ -185,7 +185,7 @@ Public Class Scene
                         mudt_ObjectInfo.dwSize = Global.System.Runtime.InteropServices.Marshal.SizeOf(mudt_ObjectInfo)
                         If Definitions.FACE_GetObjectInfo(mudt_ObjectInfo) = 0 Then
                             mint_ObjectInfo = ObjectInfo.CopyData(mudt_ObjectInfo)
-                            _Objects.Add(mint_ObjectID, New [Object] With {.ObjectID = mint_ObjectID, .Info = mint_ObjectInfo})
+                            _Objects(mint_ObjectID) = New [Object] With {.ObjectID = mint_ObjectID, .Info = mint_ObjectInfo}
                         End If
                     End If
                 Next

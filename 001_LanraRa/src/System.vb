@@ -48,7 +48,11 @@ Public Class System
 
 
     Public Function GetPluginInfo(ByRef PlugInfo As PluginInfo) As ErrorCode
-        Throw New KeyNotFoundException
+        Dim mudt_Info As New Definitions.FACE_PLUGININFO
+        mudt_Info.dwSize = Global.System.Runtime.InteropServices.Marshal.SizeOf(mudt_Info)
+        Dim udt_ErrorCode As ErrorCode = CType(Definitions.FACE_GetPluginInfo(mudt_Info), ErrorCode)
+        If udt_ErrorCode = ErrorCode.Success Then PlugInfo = LanraRa.PluginInfo.CopyData(mudt_Info)
+        Return udt_ErrorCode
     End Function
 
     ''' <summary>

@@ -23,12 +23,14 @@ Public Structure TextureData
     Friend Shared Function CopyData(TextureData As TextureData) As FACE_TEXTUREDATA
         Dim ptrImageData As IntPtr
         If TextureData.ImageData IsNot Nothing Then
-            Marshal.StructureToPtr(TextureData.ImageData, ptrImageData, False)
+            ptrImageData = Marshal.AllocHGlobal(TextureData.ImageData.Length)
+            Marshal.Copy(TextureData.ImageData, 0, ptrImageData, TextureData.ImageData.Length)
         End If
 
         Dim ptrMaskData As IntPtr
         If TextureData.MaskData IsNot Nothing Then
-            Marshal.StructureToPtr(TextureData.MaskData, ptrMaskData, False)
+            ptrMaskData = Marshal.AllocHGlobal(TextureData.MaskData.Length)
+            Marshal.Copy(TextureData.MaskData, 0, ptrMaskData, TextureData.MaskData.Length)
         End If
 
         ' A Palette that is Nothing or empty goes out as Nothing rather than an empty array.
