@@ -1,0 +1,209 @@
+' Stand-in for Infragistics.Win.Misc (labels, buttons, panels, group boxes, popups, flow layout).
+Imports System.ComponentModel
+Imports Infragistics.Win
+
+Namespace Win.Misc
+
+    Public Class UltraLabel
+        Inherits Label
+        Private WithEvents _Appearance As New Appearance
+
+        Public Property Appearance As Appearance
+            Get
+                Return _Appearance
+            End Get
+            Set(value As Appearance)
+                _Appearance = value
+                _Appearance.ApplyTo(Me)
+            End Set
+        End Property
+
+        Private Sub _Appearance_Changed(sender As Object, e As EventArgs) Handles _Appearance.Changed
+            _Appearance.ApplyTo(Me)
+        End Sub
+    End Class
+
+    Public Class UltraButton
+        Inherits Button
+        Private WithEvents _Appearance As New Appearance
+
+        Public Property Appearance As Appearance
+            Get
+                Return _Appearance
+            End Get
+            Set(value As Appearance)
+                _Appearance = value
+                _Appearance.ApplyTo(Me)
+            End Set
+        End Property
+        Public Property HotTrackAppearance As New Appearance
+        Public Property UseHotTracking As DefaultableBoolean
+        Public Property ShowFocusRect As Boolean
+        Public Property UseAppStyling As Boolean
+        Public Property UseOsThemes As DefaultableBoolean
+
+        Public Property ButtonStyle As UIElementButtonStyle
+            Get
+                Return If(FlatStyle = FlatStyle.Flat, UIElementButtonStyle.Flat, UIElementButtonStyle.Default)
+            End Get
+            Set(value As UIElementButtonStyle)
+                FlatStyle = If(value = UIElementButtonStyle.Flat, FlatStyle.Flat, FlatStyle.Standard)
+            End Set
+        End Property
+
+        Private Sub _Appearance_Changed(sender As Object, e As EventArgs) Handles _Appearance.Changed
+            _Appearance.ApplyTo(Me)
+        End Sub
+
+        Protected Overrides Sub OnEnabledChanged(e As EventArgs)
+            MyBase.OnEnabledChanged(e)
+            _Appearance.ApplyTo(Me)
+        End Sub
+
+        Protected Overrides Sub OnMouseEnter(e As EventArgs)
+            MyBase.OnMouseEnter(e)
+            If UseHotTracking = DefaultableBoolean.True Then HotTrackAppearance.ApplyTo(Me)
+        End Sub
+
+        Protected Overrides Sub OnMouseLeave(e As EventArgs)
+            MyBase.OnMouseLeave(e)
+            If UseHotTracking = DefaultableBoolean.True Then _Appearance.ApplyTo(Me)
+        End Sub
+    End Class
+
+    ''' <summary>A panel whose controls live in ClientArea, a child panel that fills it.</summary>
+    Public Class UltraPanel
+        Inherits Panel
+        Private WithEvents _ClientArea As New Panel With {.Dock = DockStyle.Fill}
+
+        Public Event DoubleClickClient As EventHandler
+
+        Public Sub New()
+            Controls.Add(_ClientArea)
+        End Sub
+
+        Public ReadOnly Property ClientArea As Panel
+            Get
+                Return _ClientArea
+            End Get
+        End Property
+
+        Private Sub _ClientArea_DoubleClick(sender As Object, e As EventArgs) Handles _ClientArea.DoubleClick
+            RaiseEvent DoubleClickClient(Me, e)
+        End Sub
+    End Class
+
+    Public Class UltraGroupBox
+        Inherits GroupBox
+    End Class
+
+    ''' <summary>Shows its PopupControl in a drop-down at the point given and closes it again.</summary>
+    Public Class UltraPopupControlContainer
+        Inherits Component
+        Private _Host As ToolStripDropDown
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(container As IContainer)
+            container.Add(Me)
+        End Sub
+
+        Public Property PopupControl As Control
+
+        Public ReadOnly Property IsDisplayed As Boolean
+            Get
+                Return _Host IsNot Nothing AndAlso _Host.Visible
+            End Get
+        End Property
+
+        Public Sub Show()
+            Show(Cursor.Position)
+        End Sub
+
+        Public Sub Show(control As Control, location As Point)
+            Show(control.PointToScreen(location))
+        End Sub
+
+        Public Sub Show(location As Point)
+            If PopupControl Is Nothing Then Return
+            Close()
+            _Host = New ToolStripDropDown With {.Padding = Padding.Empty}
+            _Host.Items.Add(New ToolStripControlHost(PopupControl) With {.Margin = Padding.Empty, .Padding = Padding.Empty, .AutoSize = False, .Size = PopupControl.Size})
+            _Host.Show(location)
+        End Sub
+
+        Public Sub Close()
+            If _Host Is Nothing Then Return
+            _Host.Close()
+            _Host.Items.Clear()
+            _Host.Dispose()
+            _Host = Nothing
+        End Sub
+    End Class
+
+    ''' <summary>Lays the controls of its container out in a flow, left to right, wrapping.</summary>
+    Public Class UltraFlowLayoutManager
+        Inherits Component
+        Private WithEvents _ContainerControl As Control
+        Private _Suspended As Integer
+
+        Public Sub New()
+        End Sub
+
+        Public Sub New(container As IContainer)
+            container.Add(Me)
+        End Sub
+
+        Public Property ContainerControl As Control
+            Get
+                Return _ContainerControl
+            End Get
+            Set(value As Control)
+                _ContainerControl = value
+                PerformLayout(True)
+            End Set
+        End Property
+
+        Public Property HorizontalGap As Integer = 4
+        Public Property VerticalGap As Integer = 4
+
+        Public Sub SuspendLayout()
+            _Suspended += 1
+        End Sub
+
+        Public Sub ResumeLayout()
+            ResumeLayout(True)
+        End Sub
+
+        Public Sub ResumeLayout(performLayout As Boolean)
+            If _Suspended > 0 Then _Suspended -= 1
+            If performLayout Then Me.PerformLayout(True)
+        End Sub
+
+        Public Sub PerformLayout(force As Boolean)
+            If _ContainerControl Is Nothing OrElse (_Suspended > 0 AndAlso Not force) Then Return
+            Dim x = HorizontalGap, y = VerticalGap, rowHeight = 0
+            For Each child As Control In _ContainerControl.Controls
+                If Not child.Visible Then Continue For
+                If x > HorizontalGap AndAlso x + child.Width > _ContainerControl.ClientSize.Width Then
+                    x = HorizontalGap
+                    y += rowHeight + VerticalGap
+                    rowHeight = 0
+                End If
+                child.Location = New Point(x, y)
+                x += child.Width + HorizontalGap
+                rowHeight = Math.Max(rowHeight, child.Height)
+            Next
+        End Sub
+
+        Private Sub Container_Changed(sender As Object, e As EventArgs) Handles _ContainerControl.Resize
+            If _Suspended = 0 Then PerformLayout(False)
+        End Sub
+
+        Private Sub Container_ControlsChanged(sender As Object, e As ControlEventArgs) Handles _ContainerControl.ControlAdded, _ContainerControl.ControlRemoved
+            If _Suspended = 0 Then PerformLayout(False)
+        End Sub
+    End Class
+
+End Namespace
