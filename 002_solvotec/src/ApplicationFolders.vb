@@ -1,5 +1,5 @@
 Imports System.IO
-Imports fotomakr.UAC
+Imports solvotec.UAC
 
 ''' <summary>
 ''' Shared path helpers for the program's folders. The ProgramDataFolder and MyDocumentsApplication
@@ -85,6 +85,14 @@ Public NotInheritable Class ApplicationFolders
 	''' Declares the help folder in the current running application path
 	''' </summary>
 	''' <returns>C:\Programme\xxx\Help\</returns>
+	''' <summary>
+	''' Subfolders of MyDocumentsApplication: projects, the image library, and the InDesign
+	''' theme templates (nested below a templates folder).
+	''' </summary>
+	Public Const Projects As String = "Projects"
+	Public Const ImageLibrary As String = "ImageLibrary"
+	Public Const ThemeTemplateIndesigns As String = "Templates\Indesign"
+
 	Public Shared ReadOnly Property Help() As String
 		Get
 			Return My.Computer.FileSystem.CombinePath( _

@@ -85,4 +85,11 @@ Public Class ColorInformation
 
 	End Function
 
+	''' <summary>
+	''' The Euclidean distance of two colours in RGB space: 0 for the same colour.
+	''' </summary>
+	Public Shared Function GetDistance(ByVal Color1 As Drawing.Color, ByVal Color2 As Drawing.Color) As Double
+		Return Math.Sqrt((CInt(Color1.R) - Color2.R) ^ 2 + (CInt(Color1.G) - Color2.G) ^ 2 + (CInt(Color1.B) - Color2.B) ^ 2)
+	End Function
+
 End Class

@@ -279,7 +279,7 @@ Partial Public Class FotomakrProject
 		End If
 		' A failed read is only reported; rendering, recording the mapping and redrawing still go
 		' ahead.
-		If theErrorCode <> ErrorCode.SuccessOK Then
+		If theErrorCode <> ErrorCode.Success Then
 			MessageBox.Show(LanraRa.System.GetErrorDescription(theErrorCode), My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
 		End If
 		Scene.Render()
@@ -377,14 +377,14 @@ Partial Public Class FotomakrProject
 		' succeeds.
 		Dim tmpBitmap = New Bitmap(PictureBox.Width, PictureBox.Height, PixelFormat.Format24bppRgb)
 		Dim theImage = New LanraRa.Image
-		theImage.Read(SceneFilename)
+		theImage.Read(SceneFilename, ImageTypeEnum.SceneThumb)
 
-		Dim lastError = ErrorCode.SuccessOK
+		Dim lastError = ErrorCode.Success
 		Using theGraphics As Graphics = Graphics.FromImage(tmpBitmap)
 			theGraphics.FillRectangle(Brushes.White, 0, 0, PictureBox.Width, PictureBox.Height)
 			lastError = theImage.Draw(theGraphics.GetHdc, 0, 0, PictureBox.Width, PictureBox.Height, DrawMode)
 		End Using
-		If lastError = ErrorCode.SuccessOK Then
+		If lastError = ErrorCode.Success Then
 			PictureBox.Image = tmpBitmap
 		End If
 	End Sub
@@ -405,12 +405,12 @@ Partial Public Class FotomakrProject
 		Dim theImage = New LanraRa.Image
 		Dim lastError = theImage.Read(SelectedFotoFilename, ObjectId)
 		Dim tmpBitmap = New Bitmap(Width, Height, PixelFormat.Format24bppRgb)
-		If lastError = ErrorCode.SuccessOK Then
+		If lastError = ErrorCode.Success Then
 			Using theGraphics As Graphics = Graphics.FromImage(tmpBitmap)
-				lastError = theImage.Draw(theGraphics.GetHdc, 0, 0, Width, Height)
+				lastError = theImage.Draw(theGraphics.GetHdc, 0, 0, Width, Height, DrawModeEnum.Normal)
 			End Using
 		End If
-		If lastError = ErrorCode.SuccessOK Then
+		If lastError = ErrorCode.Success Then
 			PictureBox.Image = tmpBitmap
 		End If
 	End Sub
@@ -429,26 +429,26 @@ Partial Public Class FotomakrProject
 			' image.
 			Dim ImageType As ImageTypeEnum
 			If TextureInformation.Info.Value.ThumbnailImage Then
-				ImageType = ImageTypeEnum.ThumbnailImage
+				ImageType = ImageTypeEnum.InfoThumb
 			ElseIf TextureInformation.Info.Value.DesignImage Then
-				ImageType = ImageTypeEnum.DesignImage
+				ImageType = ImageTypeEnum.DesignThumb
 			Else
-				ImageType = ImageTypeEnum.PFI
+				ImageType = ImageTypeEnum.FileThumb
 			End If
 			Dim tmpBitmap = New Bitmap(PictureBox.Width, PictureBox.Height, PixelFormat.Format32bppArgb)
 			Dim theImage = New LanraRa.Image
 			Dim theGraphics As Graphics
 			Dim lastError = theImage.Read(TextureInformation.FileName, ImageType)
-			If lastError = ErrorCode.SuccessOK Then
+			If lastError = ErrorCode.Success Then
 				theGraphics = Graphics.FromImage(tmpBitmap)
 				Try
 					theGraphics.FillRectangle(Brushes.White, 0, 0, PictureBox.Width, PictureBox.Height)
-					lastError = theImage.Draw(theGraphics.GetHdc, 0, 0, PictureBox.Width, PictureBox.Height)
+					lastError = theImage.Draw(theGraphics.GetHdc, 0, 0, PictureBox.Width, PictureBox.Height, DrawModeEnum.Normal)
 				Finally
 					If Not theGraphics Is Nothing Then theGraphics.Dispose()
 				End Try
 			End If
-			If lastError = ErrorCode.SuccessOK Then
+			If lastError = ErrorCode.Success Then
 				PictureBox.Image = tmpBitmap
 			End If
 		End If
@@ -680,7 +680,7 @@ Partial Public Class FotomakrProject
 		' Test PFT
 		Dim PFT As Boolean
 		Dim lastError = LanraRa.TextureFile.ReadInfo(FileName, Nothing)
-		If lastError = ErrorCode.SuccessOK Then
+		If lastError = ErrorCode.Success Then
 			PFT = True
 			GetTextureInformation = New TextureInformation With {.FileName = FileName, .IsPFT = PFT}
 		Else
@@ -688,7 +688,7 @@ Partial Public Class FotomakrProject
 			PFT = False
 			Dim theImageFileInfo As LanraRa.ImageFileInfo = Nothing
 			lastError = LanraRa.ImageFileInfo.Read(FileName, theImageFileInfo)
-			If lastError = ErrorCode.SuccessOK Then
+			If lastError = ErrorCode.Success Then
 
 				GetTextureInformation = New TextureInformation With {.FileName = FileName, .IsPFT = PFT, .PFIFilename = theImageFileInfo.PFIFileName}
 

@@ -1,5 +1,5 @@
 Imports System.ComponentModel
-Imports fotomakr.LicenseDialogDebug
+Imports solvotec.LicenseDialogDebug
 Imports Chilkat
 Imports Infragistics.Win
 Imports Infragistics.Win.UltraWinListView

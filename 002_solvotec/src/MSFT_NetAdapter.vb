@@ -1,4 +1,4 @@
-Imports fotomakr.Win32_ManagementObjectHelper
+Imports solvotec.Win32_ManagementObjectHelper
 ''' <summary>
 ''' Typed holder for the properties of an MSFT_NetAdapter instance. Status and medium codes are
 ''' stored as raw UInt32 values. Each has a companion AsEnum property that reads and writes the same

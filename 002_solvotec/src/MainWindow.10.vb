@@ -153,7 +153,7 @@ Partial Public Class MainWindow
             Dim maxHeight As Decimal = sizeWidth - 10 - 10
 
             Dim imageHeight As Decimal
-            Using RenderImage As Bitmap = Project.GetRenderedSceneAsBitmap(Me.Smooth)
+            Using RenderImage As Bitmap = Project.GetRenderedSceneAsBitmap(Me.Smooth, New LanraRa.Rect, New LanraRa.Rect)
                 Dim imageWidth As Decimal = maxHeight
                 imageHeight = 140
                 Dim offsetX As Decimal = 0
@@ -322,7 +322,7 @@ Partial Public Class MainWindow
             ' not the dialog was confirmed.
             gnsPrinter.LoadDocument(Me.PdfViewer.Document)
 
-            If prntDlg.ShowDialog = Windows.Forms.DialogResult.OK Then
+            If prntDlg.ShowDialog = System.Windows.Forms.DialogResult.OK Then
                 gnsPrinter.AutoCenter = True
                 gnsPrinter.AutoRotate = True
                 gnsPrinter.PageScaleType = PrintScaleType.Fit
@@ -429,7 +429,7 @@ Partial Public Class MainWindow
         End If
         ' The palette texture is looked up by its UniqueID string, and the result says whether it
         ' is mapped to any object. No match, or no project, gives False.
-        Return (From currentTextureInformation In Project.TextureInformations.Values Where currentTextureInformation.UniqueID.ToString = textureId Let isMapped = Project.MappedTextureInformations.ContainsValue(currentTextureInformation) Select isMapped).FirstOrDefault()
+        Return (From currentTextureInformation In Project.TextureInformations.Values Where currentTextureInformation.UniqueID.ToString = textureId Let isMapped = Project.MappedTextureInformations.Values.Contains(currentTextureInformation) Select isMapped).FirstOrDefault()
     End Function
 
     Private Sub SetPreviewPicture()

@@ -296,7 +296,7 @@ Partial Public Class MainWindow
             ' Redraws only when forced, or when not starting up, no mouse button is held and no
             ' trackbar is being dragged. This keeps a drag from redrawing on every tick. Any
             ' exception in the redraw is swallowed and the preview stays as it was.
-            If ForceRedraw Or (Not IsStartingUp And MouseButtons = Windows.Forms.MouseButtons.None And Not UserIsDraggingTrackbar) Then
+            If ForceRedraw Or (Not IsStartingUp And MouseButtons = System.Windows.Forms.MouseButtons.None And Not UserIsDraggingTrackbar) Then
                 ResetImage()
 
                 Project.MapTexture(picFoto, GetTexturePropertiesFromGrid(), SelectedObjectId, ZoomPercentage, Smooth, Nothing)
@@ -330,7 +330,7 @@ Partial Public Class MainWindow
 
     Private Sub cboTexturePropertiesRepeatMode_MouseWheel(ByVal sender As Object, ByVal e As MouseEventArgs) Handles cboTexturePropertiesRepeatMode.MouseWheel
         If My.Computer.Keyboard.CtrlKeyDown Then
-            picFoto_MouseWheel(sender, e)
+            MainWindow_MouseWheel(sender, e)
             ' Ctrl+wheel is passed to the photo's wheel handler and marked handled so the combo
             ' doesn't also change its selection. The cast relies on Windows Forms passing
             ' HandledMouseEventArgs for wheel events.
@@ -340,7 +340,7 @@ Partial Public Class MainWindow
 
     Private Sub cboTexturePropertiesTransformation_MouseWheel(ByVal sender As Object, ByVal e As MouseEventArgs) Handles cboTexturePropertiesTransformation.MouseWheel
         If My.Computer.Keyboard.CtrlKeyDown Then
-            picFoto_MouseWheel(sender, e)
+            MainWindow_MouseWheel(sender, e)
             DirectCast(e, HandledMouseEventArgs).Handled = True
         End If
     End Sub

@@ -1,5 +1,5 @@
-Imports fotomakr.CI
-Imports fotomakr.FotomakrProject
+Imports solvotec.CI
+Imports solvotec.FotomakrProject
 Imports Matrix.Studio.Tools.Fabric
 Imports Gnostice.PDFOne
 Imports System.Reflection
@@ -20,13 +20,6 @@ Partial Public Class MainWindow
     Inherits System.Windows.Forms.Form
 
 #Region "Types & Enumerations"
-    Public Enum ProgramStateEnum
-        NoProject
-        NoProjectStartUp
-        EditProject
-        ValidProject
-        Preview
-    End Enum
     Public Enum TextureTest
         Fabric
         FabricDetail
@@ -168,12 +161,12 @@ Partial Public Class MainWindow
 
     End Sub
     Private Sub PanelMouseUp(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs)
-        If e.Button = Windows.Forms.MouseButtons.Left Then
+        If e.Button = System.Windows.Forms.MouseButtons.Left Then
             Dim panel As Infragistics.Win.UltraWinEditors.UltraPictureBox, Informations As TextureInformation
             panel = CType(sender, Infragistics.Win.UltraWinEditors.UltraPictureBox)
             Informations = CType(panel.Tag, TextureInformation)
             NewTextureInformationSelected(Informations)
-        ElseIf e.Button = Windows.Forms.MouseButtons.Right Then
+        ElseIf e.Button = System.Windows.Forms.MouseButtons.Right Then
             Me.pnlTexturesMenuRight.Height = btnRemoveTextureFromList.Top
             ' The clicked thumbnail is parked in the menu's Tag. The menu buttons read it back to
             ' know which design they act on.
@@ -229,7 +222,7 @@ Partial Public Class MainWindow
         ' Any move with the left button held starts a drag. DoDragDrop does not return until the
         ' drag ends. The payload is the TextureInformation object, not a FileDrop, so the form's
         ' own drag handlers reject it and a thumbnail dragged onto the window is not added again.
-        If e.Button = Windows.Forms.MouseButtons.Left Then
+        If e.Button = System.Windows.Forms.MouseButtons.Left Then
             NewTextureInformationSelected(Informations)
             panel.DoDragDrop(Informations, DragDropEffects.Copy)
         End If

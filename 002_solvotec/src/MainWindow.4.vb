@@ -214,7 +214,7 @@ Partial Public Class MainWindow
     Private Function ApplicationStartUp() As Boolean
         IsInteractive = True
 
-        UpdateObject = New ProgramUpdates(Me.picUpdateAvailable, ProductUID)
+        _Updates = New ProgramUpdates(Me.picUpdateAvailable, ProductUID)
 
         Me.WindowState = If(My.Settings.WindowStateMaximized, FormWindowState.Maximized, FormWindowState.Normal)
 
@@ -235,7 +235,7 @@ Partial Public Class MainWindow
         If ApplicationMergingProjectData() And ApplicationApplyingLicensing() And ApplicationPostAutoRestoring() And ApplicationAutoLoadingProject() Then
 
             ' Changes Register
-            AddHandler MouseWheel, AddressOf PictureBoxMain_MouseWheel
+            AddHandler MouseWheel, AddressOf MainWindow_MouseWheel
 
             AddHandler Application.Idle, AddressOf Application_Idle
 
@@ -260,7 +260,7 @@ Partial Public Class MainWindow
             ' has a file to read.
             If My.Computer.FileSystem.FileExists(LastUsedProjectFile) = False Then
                 ' Only the saved file carries over; this instance is disposed at End Using.
-                Using NewProject As New FotomakrProject(ThreadSafeControl) With {.FolderTextures = String.Format("Folder_Textures", ProjectDirectory, "Textures")}
+                Using NewProject As New FotomakrProject(_NewInstallerSplashScreen) With {.FolderTextures = String.Format("Folder_Textures", ProjectDirectory, "Textures")}
                     NewProject.SaveAs(LastUsedProjectFile)
                 End Using
 
@@ -270,11 +270,11 @@ Partial Public Class MainWindow
             Application.DoEvents()
 
             ' Assigning through Project disposes any earlier project and sets ValidProject.
-            Project = solvotec.FotomakrProject.Load(LastUsedProjectFile, Me, UltraProgressBar, ThreadSafeControl)
+            Project = solvotec.FotomakrProject.Load(LastUsedProjectFile, Me, UltraProgressBar, _NewInstallerSplashScreen)
 
             ' With no photo loaded, the default object thumbnails from the application folder are
             ' shown instead.
-            If Project.FotoImage Is Nothing Then
+            If Project.Scene Is Nothing Then
 
                 Dim SourceObjectThumbs As String = My.Computer.FileSystem.CombinePath(My.Application.Info.DirectoryPath, "Source_object_Thumbs")
 
@@ -294,7 +294,7 @@ Partial Public Class MainWindow
             UpdateSelectedAccessoire()
 
             ' Projekt geladen und aktiev > Ok um Objekte und Background zu connecten
-            If Not Project.FotoImage Is Nothing Then
+            If Not Project.Scene Is Nothing Then
 
                 ApplicationConnectObjectsAndBackgrounds()
                 ApplicationShowProject(Project)
@@ -326,7 +326,7 @@ Partial Public Class MainWindow
         If LicensedModuleNone = False Then
 
             ExistsProject = (Not Project Is Nothing)
-            Existsobjects = ExistsProject AndAlso Not Project.FotoImage Is Nothing
+            Existsobjects = ExistsProject AndAlso Not Project.Scene Is Nothing
             ' Any non-blank AddTextureItem counts as textures present, and that disables most
             ' editing panels and buttons below.
             ExistsTextures = ExistsProject AndAlso Not String.IsNullOrWhiteSpace(AddTextureItem)
@@ -425,7 +425,7 @@ Partial Public Class MainWindow
 
             LastProgramState = ProgramState
 
-            Project = New solvotec.FotomakrProject(ThreadSafeControl) With {.Title = "New_Project", .Description = "This_is_my_new_Project", .FolderFotos = "", .FolderTextures = ""}
+            Project = New solvotec.FotomakrProject(_NewInstallerSplashScreen) With {.Title = "New_Project", .Description = "This_is_my_new_Project", .FolderFotos = "", .FolderTextures = ""}
 
         End If
 
@@ -479,12 +479,12 @@ Partial Public Class MainWindow
                 Dim newProject As solvotec.FotomakrProject
 
                 Try
-                    newProject = solvotec.FotomakrProject.Load(lastFile, Me, UltraProgressBar, ThreadSafeControl)
+                    newProject = solvotec.FotomakrProject.Load(lastFile, Me, UltraProgressBar, _NewInstallerSplashScreen)
 
                 Catch ex As Exception
                     ' A load failure is not shown; an empty project bound to the chosen file name
                     ' replaces the current one.
-                    newProject = New FotomakrProject(ThreadSafeControl) With {.ProjectFileName = lastFile, .MyClientNumberOnline = My.Settings.MyClientNumberOnline}
+                    newProject = New FotomakrProject(_NewInstallerSplashScreen) With {.ProjectFileName = lastFile, .MyClientNumberOnline = My.Settings.MyClientNumberOnline}
                 End Try
 
                 Project = newProject
@@ -575,7 +575,7 @@ Partial Public Class MainWindow
 #End Region
 
     Private Sub ClearSelectedObjectHighlight()
-        Project.FotoImage.Objects(CInt(SelectedObjectId)).Highlight(False)
+        Project.Scene.Objects(CInt(SelectedObjectId)).Highlight(False)
 
         SendMessage(FotoMakrMessage.RedrawFoto, Project)
 

@@ -193,7 +193,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub MainWindow_Load(ByVal sender As Object, ByVal e As System.EventArgs)
-        If Not ThrottleTimer.Elapsed(304) Then
+        If ThrottleTimer.Elapsed(304) Then
             Try
                 SetMainWindowControlMode(True)
 
@@ -310,7 +310,7 @@ Partial Public Class MainWindow
                         ' The old texture list is cleared and saved before it is rebuilt, so the
                         ' rebuild starts from the new folder only. Missing textures are mapped
                         ' after the rebuild, because the mapping needs the fresh list.
-                        FotomakrProject.InitializeTextureList(Project, UltraProgressBar, WaitingScreen)
+                        FotomakrProject.InitializeTextureList(Project, UltraProgressBar, _NewInstallerSplashScreen)
 
                         MapMissingTexturesWithFolderContents(Project, UltraProgressBar)
                     End If
@@ -397,7 +397,7 @@ Partial Public Class MainWindow
 
                         Select Case SaveOption
                             Case FotomakrProject.SaveOptions.JPEG
-                                Project.Scene.Write(String.Format("{0}.jpg", ImageName), New LanraRa.FileFormatInfo() With {.FileType = LanraRa.FileTypeEnum.JPeg, .Flags = 90})
+                                Project.Scene.Write(String.Format("{0}.jpg", ImageName), New LanraRa.FileFormatInfo() With {.FileType = LanraRa.FileTypeEnum.JPG, .Flags = 90})
 
                             Case FotomakrProject.SaveOptions.PDFType1
                                 SaveAsPDFVersion14(New DocumentInfo, String.Format("{0}.pdf", ImageName))
@@ -406,7 +406,7 @@ Partial Public Class MainWindow
                                 ' FilterIndex is 1-based once the dialog returns, so index 1
                                 ' writes both files, 2 only the JPEG and 3 only the PDF.
                                 If SaveImageDialog.FilterIndex() = 1 Or SaveImageDialog.FilterIndex() = 2 Then
-                                    Project.Scene.Write(String.Format("{0}.jpg", ImageName), New LanraRa.FileFormatInfo() With {.FileType = LanraRa.FileTypeEnum.JPeg, .Flags = 90})
+                                    Project.Scene.Write(String.Format("{0}.jpg", ImageName), New LanraRa.FileFormatInfo() With {.FileType = LanraRa.FileTypeEnum.JPG, .Flags = 90})
                                 End If
 
                                 If SaveImageDialog.FilterIndex() = 1 Or SaveImageDialog.FilterIndex() = 3 Then
@@ -492,7 +492,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub SearchFotoDirectory()
-        If ThrottleTimer.Elapsed(324) Then Exit Sub
+        If Not ThrottleTimer.Elapsed(324) Then Exit Sub
 
         Try
             Dim FolderSelected As String = txtProjectPROFolderFotos.Text

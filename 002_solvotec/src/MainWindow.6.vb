@@ -6,8 +6,8 @@ Partial Public Class MainWindow
         CI.Code(328)
         If CI.Dummy = True Then Return
 
-        ' The previous ColorWheel is released before its project data is cleared.
-        If Project.ColorWheel IsNot Nothing Then Project.ColorWheel.Dispose()
+        ' The previous scene is released before its project data is cleared.
+        If Project.Scene IsNot Nothing Then Project.Scene.Dispose()
         Project.Fotos.Clear()
         ' The selection stays at -1 until a photo exists under key 0.
         Project.SelectedFotoKey = -1
@@ -34,7 +34,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub UnloadRawFoto()
-        If Project.ColorWheel IsNot Nothing Then Project.ColorWheel.Dispose()
+        If Project.Scene IsNot Nothing Then Project.Scene.Dispose()
         ' Fotos is left as it is; only the selection and the mapped colours and textures are
         ' cleared.
         Project.SelectedFotoKey = -1
@@ -139,7 +139,7 @@ Partial Public Class MainWindow
     Private Shared Function TryGetDataObjectDropTypes(ByVal f_dataObject As IDataObject, ByRef f_dataType As Type) As Boolean
         Dim StandardDropDataTypes As Type() = Nothing
         CI.Code(336)
-        If Not CI.Dummy Then StandardDropDataTypes = New Type() {GetType(Foto), GetType(Texture), GetType(ColorScheme), GetType(ColorInformation)}
+        If Not CI.Dummy Then StandardDropDataTypes = New Type() {GetType(Foto), GetType(LanraRa.Texture), GetType(ColorScheme), GetType(ColorInformation)}
 
         ' The first type found in the array wins, so the order of the array sets the priority when
         ' a drop carries several formats.
@@ -225,9 +225,9 @@ Partial Public Class MainWindow
         ' The finish button is shown on top before loading, and it restores the earlier photo.
         btnFinishTextureTest.Visible = True
         btnFinishTextureTest.BringToFront()
-        ' This has to be read before LoadRawFoto, because that call disposes ColorWheel. The test
+        ' This has to be read before LoadRawFoto, because that call disposes the scene. The test
         ' button's click handler reloads this path afterwards.
-        mRawFotoToRestore = Project.ColorWheel.FileName
+        mRawFotoToRestore = Project.Scene.FileName
         LoadRawFoto(My.Computer.FileSystem.CombinePath(My.Application.Info.DirectoryPath, pattern))
         ' Zoom stays off while a test texture is shown and is turned back on by the finish button.
         trbZoomFactor.Enabled = False
@@ -264,7 +264,7 @@ Partial Public Class MainWindow
         Try
             ' The Finally block restores the cursor even if Execute throws.
             Cursor = Cursors.AppStarting
-            UpdateDownloadButton.Execute()
+            _Updates.Execute()
         Finally
             Cursor = Cursors.Default
         End Try
@@ -335,7 +335,7 @@ Partial Public Class MainWindow
     Private Sub RGBChanged(ByVal rgbValue As RGB)
         ' While this flag is set, the slider ValueChanged handlers return at once. Without it, the
         ' Show calls below would feed back into RGBChanged, HSLChanged and CIELabChanged.
-        mUpdatingColorPicker = True
+        _ColorPickerUpdating = True
         Dim newColor As Color = Color.FromArgb(rgbValue.Red, rgbValue.Green, rgbValue.Blue)
         Dim hslValue As HSL = ColorHelper.sRGBtoHSL(rgbValue)
         Dim labValue As CIELab = ColorHelper.sRGBtoLab(newColor, ColorHelper.WhitePointD65)
@@ -344,11 +344,11 @@ Partial Public Class MainWindow
         ShowCIELabValues(labValue)
         ColorPickerColor = newColor
         ' The Show methods use On Error Resume Next, so their errors do not skip this reset.
-        mUpdatingColorPicker = False
+        _ColorPickerUpdating = False
     End Sub
 
     Private Sub HSLChanged(ByVal hslValue As HSL)
-        mUpdatingColorPicker = True
+        _ColorPickerUpdating = True
         Dim rgbValue As RGB = ColorHelper.HSLtosRGB(hslValue)
         Dim newColor As Color = Color.FromArgb(rgbValue.Red, rgbValue.Green, rgbValue.Blue)
         Dim labValue As CIELab = ColorHelper.sRGBtoLab(rgbValue, ColorHelper.WhitePointD65)
@@ -356,11 +356,11 @@ Partial Public Class MainWindow
         ShowHSLValues(hslValue)
         ShowCIELabValues(labValue)
         ColorPickerColor = newColor
-        mUpdatingColorPicker = False
+        _ColorPickerUpdating = False
     End Sub
 
     Private Sub CIELabChanged(ByVal labValue As CIELab)
-        mUpdatingColorPicker = True
+        _ColorPickerUpdating = True
         Dim rgbValue As RGB = ColorHelper.LabtosRGB(labValue, ColorHelper.WhitePointD65)
         Dim newColor As Color = Color.FromArgb(rgbValue.Red, rgbValue.Green, rgbValue.Blue)
         Dim hslValue As HSL = ColorHelper.sRGBtoHSL(rgbValue)
@@ -368,7 +368,7 @@ Partial Public Class MainWindow
         ShowHSLValues(hslValue)
         ShowCIELabValues(labValue)
         ColorPickerColor = newColor
-        mUpdatingColorPicker = False
+        _ColorPickerUpdating = False
     End Sub
 
     Private Property ColorPickerColor As Color
@@ -399,7 +399,7 @@ Partial Public Class MainWindow
 
     Private Sub ShowHSLValues(ByVal hslValue As HSL)
         CI.Code(352)
-        If CI.Dummy = True Then
+        If CI.Dummy = False Then
             On Error Resume Next
             ' Hue is held at ten times its value so the integer track bar keeps one decimal. For
             ' example, 123.46 gives 1235, which shows as 123.5.
@@ -448,7 +448,7 @@ Partial Public Class MainWindow
 
     Private Sub picColorPicker_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picColorPicker.MouseMove
         CI.Code(360)
-        If CI.Dummy = True Then
+        If CI.Dummy = False Then
             Try
                 Dim pickerBitmap As Bitmap = DirectCast(picColorPicker.Image, Bitmap)
                 Dim x As Integer = CInt(Math.Truncate(e.X * (pickerBitmap.Width / picColorPicker.Width)))
@@ -480,7 +480,7 @@ Partial Public Class MainWindow
 
     Private Sub LayoutColorPickerButtons(ByVal withMouseColor As Boolean)
         CI.Code(364)
-        If CI.Dummy = True Then
+        If CI.Dummy = False Then
             ' A collapsed panel would give negative button widths.
             If pnlColorPickerSliders.Width = 0 Then Return
 
@@ -512,25 +512,25 @@ Partial Public Class MainWindow
 
     Private Sub trbColorPickerRed_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles trbColorPickerRed.ValueChanged
         ' This skips the values that RGBChanged sets itself.
-        If mUpdatingColorPicker Then Return
+        If _ColorPickerUpdating Then Return
 
         RGBChanged(New RGB With {.Red = trbColorPickerRed.Value, .Green = trbColorPickerGreen.Value, .Blue = trbColorPickerBlue.Value})
     End Sub
 
     Private Sub trbColorPickerGreen_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles trbColorPickerGreen.ValueChanged
-        If mUpdatingColorPicker Then Return
+        If _ColorPickerUpdating Then Return
 
         RGBChanged(New RGB With {.Red = trbColorPickerRed.Value, .Green = trbColorPickerGreen.Value, .Blue = trbColorPickerBlue.Value})
     End Sub
 
     Private Sub trbColorPickerBlue_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles trbColorPickerBlue.ValueChanged
-        If mUpdatingColorPicker Then Return
+        If _ColorPickerUpdating Then Return
 
         RGBChanged(New RGB With {.Red = trbColorPickerRed.Value, .Green = trbColorPickerGreen.Value, .Blue = trbColorPickerBlue.Value})
     End Sub
 
     Private Sub trbColorPickerHue_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles trbColorPickerHue.ValueChanged
-        If mUpdatingColorPicker Then Return
+        If _ColorPickerUpdating Then Return
 
         ' These divisors undo the scaling in ShowHSLValues: 10 for hue and 1000 for saturation and
         ' luminance.
@@ -538,39 +538,39 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub trbColorPickerSaturation_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles trbColorPickerSaturation.ValueChanged
-        If mUpdatingColorPicker Then Return
+        If _ColorPickerUpdating Then Return
 
         HSLChanged(New HSL With {.Hue = trbColorPickerHue.Value / 10D, .Saturation = trbColorPickerSaturation.Value / 1000D, .Luminance = trbColorPickerLuminance.Value / 1000D})
     End Sub
 
     Private Sub trbColorPickerLuminance_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles trbColorPickerLuminance.ValueChanged
-        If mUpdatingColorPicker Then Return
+        If _ColorPickerUpdating Then Return
 
         HSLChanged(New HSL With {.Hue = trbColorPickerHue.Value / 10D, .Saturation = trbColorPickerSaturation.Value / 1000D, .Luminance = trbColorPickerLuminance.Value / 1000D})
     End Sub
 
     Private Sub trbColorPickerCIEL_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles trbColorPickerCIEL.ValueChanged
-        If mUpdatingColorPicker Then Return
+        If _ColorPickerUpdating Then Return
 
         ' These divisors undo the factor of 10 used in ShowCIELabValues.
         CIELabChanged(New CIELab With {.L = trbColorPickerCIEL.Value / 10D, .a = trbColorPickerCIEa.Value / 10D, .b = trbColorPickerCIEb.Value / 10D})
     End Sub
 
     Private Sub trbColorPickerCIEa_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles trbColorPickerCIEa.ValueChanged
-        If mUpdatingColorPicker Then Return
+        If _ColorPickerUpdating Then Return
 
         CIELabChanged(New CIELab With {.L = trbColorPickerCIEL.Value / 10D, .a = trbColorPickerCIEa.Value / 10D, .b = trbColorPickerCIEb.Value / 10D})
     End Sub
 
     Private Sub trbColorPickerCIEb_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles trbColorPickerCIEb.ValueChanged
-        If mUpdatingColorPicker Then Return
+        If _ColorPickerUpdating Then Return
 
         CIELabChanged(New CIELab With {.L = trbColorPickerCIEL.Value / 10D, .a = trbColorPickerCIEa.Value / 10D, .b = trbColorPickerCIEb.Value / 10D})
     End Sub
 
     Private Sub btnColorPickerSelectedColor_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnColorPickerSelectedColor.Click
         CI.Code(368)
-        If CI.Dummy = True Then
+        If CI.Dummy = False Then
             Dim colorInfo As ColorInformation
             Dim mapRect As LanraRa.Rect = Nothing
             ' The Guid comes from the colour, so mapping the same colour again reuses its ID.

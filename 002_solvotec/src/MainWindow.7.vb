@@ -30,13 +30,13 @@ Partial Public Class MainWindow
 
         If (e.Button = System.Windows.Forms.MouseButtons.Left) Then
 
-            Dim data As New ColorInformation(ToColorInfo(SelectedColor))
-            data.Color = SelectedColor
+            Dim data As New ColorInformation(ToColorInfo(_SelectedColor))
+            data.Color = _SelectedColor
             data.FromPalette = False
             data.ColorSystem = ColorInformation.ColorSystemEnum.RGB
-            data.ColorSystemValue1 = SelectedColor.R
-            data.ColorSystemValue2 = SelectedColor.G
-            data.ColorSystemValue3 = SelectedColor.B
+            data.ColorSystemValue1 = _SelectedColor.R
+            data.ColorSystemValue2 = _SelectedColor.G
+            data.ColorSystemValue3 = _SelectedColor.B
 
             btnColorPickerSelectedColor.DoDragDrop(data, Windows.Forms.DragDropEffects.Copy)
         End If
@@ -58,7 +58,7 @@ Partial Public Class MainWindow
     Private Sub numRed_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numRed.ValueChanged
         ' This flag is set while the picker controls are written by code. Without the check, each
         ' write would convert the colour and write it back again.
-        If _isUpdatingColorPickerValues Then Return
+        If _ColorPickerUpdating Then Return
 
         ' The edited channel comes from the numeric box. The other two are read from the
         ' trackbars, which hold RGB values unscaled.
@@ -78,7 +78,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub numGreen_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numGreen.ValueChanged
-        If _isUpdatingColorPickerValues Then Return
+        If _ColorPickerUpdating Then Return
 
         Dim rgbValue As New RGB With {.Red = trbColorPickerRed.Value, _
                                       .Green = CInt(numGreen.Value), _
@@ -95,7 +95,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub numBlue_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numBlue.ValueChanged
-        If _isUpdatingColorPickerValues Then Return
+        If _ColorPickerUpdating Then Return
 
         Dim rgbValue As New RGB With {.Red = trbColorPickerRed.Value, _
                                       .Green = trbColorPickerGreen.Value, _
@@ -116,7 +116,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub numHue_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numHue.ValueChanged
-        If _isUpdatingColorPickerValues Then Return
+        If _ColorPickerUpdating Then Return
 
         ' The hue trackbar holds tenths of a degree, and the saturation and luminance trackbars
         ' hold thousandths. The numeric boxes hold degrees and percent. Trackbar 500 and box 50
@@ -136,7 +136,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub numSaturation_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numSaturation.ValueChanged
-        If _isUpdatingColorPickerValues Then Return
+        If _ColorPickerUpdating Then Return
 
         Dim hslValue As New HSL With {.Hue = CDec(trbColorPickerHue.Value / 10D),
                                       .Saturation = CDec(numSaturation.Value) / 100D,
@@ -153,7 +153,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub numLuminance_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numLuminance.ValueChanged
-        If _isUpdatingColorPickerValues Then Return
+        If _ColorPickerUpdating Then Return
 
         Dim hslValue As New HSL With {.Hue = CDec(trbColorPickerHue.Value / 10D),
                                       .Saturation = CDec(trbColorPickerSaturation.Value / 1000D),
@@ -174,7 +174,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub numCIEL_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numCIEL.ValueChanged
-        If _isUpdatingColorPickerValues Then Return
+        If _ColorPickerUpdating Then Return
 
         ' The CIELab trackbars hold tenths, so trackbar 505 means L = 50.5. The numeric boxes hold
         ' the value itself.
@@ -193,7 +193,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub numCIEa_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numCIEa.ValueChanged
-        If _isUpdatingColorPickerValues Then Return
+        If _ColorPickerUpdating Then Return
 
         Dim lab As New CIELab With {.L = CDec(trbColorPickerCIEL.Value / 10D),
                                     .a = CDec(numCIEa.Value),
@@ -210,7 +210,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub numCIEb_ValueChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles numCIEb.ValueChanged
-        If _isUpdatingColorPickerValues Then Return
+        If _ColorPickerUpdating Then Return
 
         Dim lab As New CIELab With {.L = CDec(trbColorPickerCIEL.Value / 10D),
                                     .a = CDec(trbColorPickerCIEa.Value / 10D),
@@ -228,14 +228,14 @@ Partial Public Class MainWindow
 
 #Region " Messages "
 
-    Private Sub _ReceiveMessage(ByVal aMessage As SolvoTecMessage, ByVal aData As Object)
+    Private Sub _ReceiveMessage(ByVal aMessage As FotoMakrMessage, ByVal aData As Object)
         Select Case aMessage
-            Case SolvoTecMessage.SelectedFotoChanged
+            Case FotoMakrMessage.SelectedFotoChanged
                 ' Both messages render the current photo with the present zoom factor and
                 ' smoothing.
-                Me.RenderFoto(CType(aData, SolvotecProject), Me.ZoomFactorValue, Me.Smooth)
-            Case SolvoTecMessage.RedrawFoto
-                Me.RenderFoto(CType(aData, SolvotecProject), Me.ZoomFactorValue, Me.Smooth)
+                Me.RenderFoto(CType(aData, FotomakrProject), Me.ZoomFactorValue, Me.Smooth)
+            Case FotoMakrMessage.RedrawFoto
+                Me.RenderFoto(CType(aData, FotomakrProject), Me.ZoomFactorValue, Me.Smooth)
         End Select
     End Sub
 
@@ -248,7 +248,7 @@ Partial Public Class MainWindow
         Me.RenderFoto(Project, ZoomFactorValue, Smooth)
     End Sub
 
-    Private Sub RenderFoto(ByVal aProject As SolvotecProject, ByVal aZoom As Double, ByVal aSmooth As Boolean)
+    Private Sub RenderFoto(ByVal aProject As FotomakrProject, ByVal aZoom As Double, ByVal aSmooth As Boolean)
         ' Calls that arrive during a render are dropped, not queued. The flag is cleared in
         ' Finally so that a failing render does not block later ones. Errors are shown to the user
         ' instead of being passed on.
@@ -277,7 +277,7 @@ Partial Public Class MainWindow
         Dim absPoint As System.Drawing.Point = picFoto.PointToClient(New System.Drawing.Point(e.X, e.Y))
         Dim effect As System.Windows.Forms.DragDropEffects = DragDropEffects.None
 
-        Dim ltFotoObject As LanraRa.Object = Me.Project.MainScene.GetObjectFromPoint(absPoint, picFoto.Size)
+        Dim ltFotoObject As LanraRa.Object = Me.Project.Scene.GetObjectFromPoint(absPoint, picFoto.Size)
         If ltFotoObject IsNot Nothing Then
 
             Dim formatColorInfo As Type = Nothing
@@ -316,7 +316,7 @@ Partial Public Class MainWindow
         Dim absPoint As System.Drawing.Point = picFoto.PointToClient(New System.Drawing.Point(e.X, e.Y))
         Dim effect As System.Windows.Forms.DragDropEffects = DragDropEffects.None
 
-        Dim ltFotoObject As LanraRa.Object = Me.Project.MainScene.GetObjectFromPoint(absPoint, picFoto.Size)
+        Dim ltFotoObject As LanraRa.Object = Me.Project.Scene.GetObjectFromPoint(absPoint, picFoto.Size)
         If ltFotoObject IsNot Nothing Then
             Dim formatColorInfo, formatColorInfo2, formatColorInfo3 As Type
             ' Only the yes/no result is needed here. OrElse stops at the first matching format.
@@ -351,13 +351,13 @@ Partial Public Class MainWindow
                 ' which is used directly as pixel coordinates.
                 Me.PickColorFromPoint(CType(picFoto.Image, Bitmap).GetPixel(e.Location.X, e.Location.Y))
             Else
-                Dim ltFotoObject As LanraRa.Object = Me.Project.MainScene.GetObjectFromPoint(e.Location, picFoto.Size)
+                Dim ltFotoObject As LanraRa.Object = Me.Project.Scene.GetObjectFromPoint(e.Location, picFoto.Size)
                 ' -1 stands for no selected object.
                 Me.SelectedObjectId = If(ltFotoObject Is Nothing, CShort(-1), ltFotoObject.ObjectID)
-                Me.SendMessage(SolvoTecMessage.RedrawFoto, Me.Project)
+                Me.SendMessage(FotoMakrMessage.RedrawFoto, Me.Project)
             End If
         ElseIf e.Button = Windows.Forms.MouseButtons.Right Then
-            Dim ltFotoObject As LanraRa.Object = Me.Project.MainScene.GetObjectFromPoint(e.Location, picFoto.Size)
+            Dim ltFotoObject As LanraRa.Object = Me.Project.Scene.GetObjectFromPoint(e.Location, picFoto.Size)
             If ltFotoObject IsNot Nothing Then
                 ' The object id reaches btnRemoveObject_Click through the button's Tag.
                 Me.btnRemoveObject.Tag = ltFotoObject.ObjectID
@@ -375,9 +375,9 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub picFoto_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picFoto.MouseMove
-        If Me.Project Is Nothing OrElse Me.Project.MainScene Is Nothing Then Exit Sub
+        If Me.Project Is Nothing OrElse Me.Project.Scene Is Nothing Then Exit Sub
 
-        Dim ltFotoObject As LanraRa.Object = Me.Project.MainScene.GetObjectFromPoint(e.Location, picFoto.Size)
+        Dim ltFotoObject As LanraRa.Object = Me.Project.Scene.GetObjectFromPoint(e.Location, picFoto.Size)
         lblStatus.Text = String.Format(My.Resources.MainWindow_MousePosition, If(ltFotoObject Is Nothing, "No Object", _
                                         My.Resources.MainWindow_MousePos_ObjectId + ltFotoObject.ObjectID.ToString), e.Location)
         lblStatus.Visible = True
@@ -397,8 +397,8 @@ Partial Public Class MainWindow
             Me.Project.RemoveObject(lo_Id)
             ' The scene is rendered again before the redraw message so that the removed object no
             ' longer appears.
-            Me.Project.MainScene.Render()
-            Me.SendMessage(SolvoTecMessage.RedrawFoto, Me.Project)
+            Me.Project.Scene.Render()
+            Me.SendMessage(FotoMakrMessage.RedrawFoto, Me.Project)
             Me.RemoveObjectFromExportList(lo_Id)
         End If
         popObjectRemove.Close()
@@ -454,8 +454,8 @@ Partial Public Class MainWindow
             ' trackbar index, so the trackbar runs from 0 to the level count minus 1.
             Dim instructionSequence = From obj In lcoZoomLevels.[Select](Function(zoomLevel, zoomFactorIndex) New With {.ZoomLevel = zoomLevel, .ZoomFactorIndex = zoomFactorIndex, .ZoomFactor = lcoZoomFactors(zoomFactorIndex)})
 
-            ZoomLevels = instructionSequence.ToDictionary(Function(obj) obj.ZoomFactorIndex, Function(obj) obj.ZoomLevel)
-            ZoomFactors = instructionSequence.ToDictionary(Function(obj) obj.ZoomFactorIndex, Function(obj) obj.ZoomFactor)
+            _ZoomLevels = instructionSequence.ToDictionary(Function(obj) obj.ZoomFactorIndex, Function(obj) obj.ZoomLevel)
+            _ZoomFactors = instructionSequence.ToDictionary(Function(obj) obj.ZoomFactorIndex, Function(obj) obj.ZoomFactor)
 
             trbZoomFactor.MinValue = instructionSequence.Min(Function(obj) obj.ZoomFactorIndex)
             trbZoomFactor.MaxValue = instructionSequence.Max(Function(obj) obj.ZoomFactorIndex)
@@ -468,22 +468,22 @@ Partial Public Class MainWindow
     ''' <summary>
     ''' A newly selected photo gets its zoom levels rebuilt and is shown fitted.
     ''' </summary>
-    Private Sub ChangedApplyZoomLevel(ByVal aMessage As SolvoTecMessage, ByVal aData As Object)
+    Private Sub ChangedApplyZoomLevel(ByVal aMessage As FotoMakrMessage, ByVal aData As Object)
         Select Case aMessage
-            Case SolvoTecMessage.SelectedFotoChanged
-                Dim selectedProject As SolvotecProject = CType(aData, SolvotecProject)
+            Case FotoMakrMessage.SelectedFotoChanged
+                Dim selectedProject As FotomakrProject = CType(aData, FotomakrProject)
                 Me.ApplyZoomLevel(selectedProject)
         End Select
     End Sub
 
     Private Property ZoomLevel As ZoomLevelEnum
         Get
-            Return ZoomLevels.Item(trbZoomFactor.Value)
+            Return _ZoomLevels.Item(trbZoomFactor.Value)
         End Get
         Set(ByVal value As ZoomLevelEnum)
             ' InitializeZoomLevels inserts every enum value, so First finds a match once the
             ' levels are built.
-            trbZoomFactor.Value = (From pair In ZoomLevels Where pair.Value = value).First.Key
+            trbZoomFactor.Value = (From pair In _ZoomLevels Where pair.Value = value).First.Key
         End Set
     End Property
 
@@ -529,11 +529,11 @@ Partial Public Class MainWindow
             If trbZoomFactor.IsDisposed Then
                 Return 1.0
             End If
-            Return ZoomFactors(trbZoomFactor.Value)
+            Return _ZoomFactors(trbZoomFactor.Value)
         End Get
     End Property
 
-    Private Sub ApplyZoomLevel(ByVal aProject As SolvotecProject)
+    Private Sub ApplyZoomLevel(ByVal aProject As FotomakrProject)
         If aProject Is Nothing Then Exit Sub
 
         ' The earlier lock state is restored rather than cleared, so a caller that already holds
@@ -547,7 +547,7 @@ Partial Public Class MainWindow
             Me.InitializeZoomLevels()
             Me.ZoomLevel = ZoomLevelEnum.ZoomFitAll
             Me.RedrawZoomLevelText()
-            Me.SendMessage(SolvoTecMessage.RedrawFoto, aProject)
+            Me.SendMessage(FotoMakrMessage.RedrawFoto, aProject)
         Finally
             Me.LockUpdate(locked)
         End Try
@@ -572,7 +572,7 @@ Partial Public Class MainWindow
     Private Sub btnZoomFitAll_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnZoomLevelFit.Click
         Me.ZoomLevel = ZoomLevelEnum.ZoomFitAll
         Me.RedrawZoomLevelText()
-        Me.SendMessage(SolvoTecMessage.RedrawFoto, Me.Project)
+        Me.SendMessage(FotoMakrMessage.RedrawFoto, Me.Project)
     End Sub
 
 #End Region
@@ -581,7 +581,7 @@ Partial Public Class MainWindow
 
     Private Sub chkSmooth_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkSmooth.CheckedChanged
         If Me.isUpdateLocked Then Exit Sub
-        Me.SendMessage(SolvoTecMessage.RedrawFoto, Me.Project)
+        Me.SendMessage(FotoMakrMessage.RedrawFoto, Me.Project)
     End Sub
 
     Private Property Smooth As Boolean
@@ -612,7 +612,7 @@ Partial Public Class MainWindow
         If Me.isUpdateLocked Then Exit Sub
 
         Me.RedrawZoomLevelText()
-        Me.SendMessage(SolvoTecMessage.RedrawFoto, Me.Project)
+        Me.SendMessage(FotoMakrMessage.RedrawFoto, Me.Project)
     End Sub
 
 #End Region
@@ -631,7 +631,7 @@ Partial Public Class MainWindow
         Me.Smooth = True
         Me.RedrawZoomLevelText()
         Me.LockUpdate(False)
-        Me.SendMessage(SolvoTecMessage.RedrawFoto, Me.Project)
+        Me.SendMessage(FotoMakrMessage.RedrawFoto, Me.Project)
     End Sub
 
 #End Region

@@ -101,13 +101,13 @@ Partial Public Class MainWindow
     Private Sub PopulateObjectThumbs(ByVal fotoProject As FotomakrProject)
         If VisualDesignOnly Then Return
 
-        If fotoProject Is Nothing OrElse fotoProject.FotoArchive Is Nothing Then Return
+        If fotoProject Is Nothing OrElse fotoProject.Scene Is Nothing Then Return
         Try
             Dim i As Short = 0
             ' Panels are matched to objects by position: the i-th panel shows object i, and panels
             ' past ObjectCount are hidden.
             For Each panel As UltraPanel In pnlObjectThumbs.ClientArea.Controls
-                Dim panelVisible As Boolean = ((fotoProject.FotoArchive IsNot Nothing) AndAlso (i < fotoProject.FotoArchive.ObjectCount))
+                Dim panelVisible As Boolean = ((fotoProject.Scene IsNot Nothing) AndAlso (i < fotoProject.Scene.ObjectCount))
 
                 ' objects in project?
                 If panelVisible Then
@@ -133,7 +133,7 @@ Partial Public Class MainWindow
                             End If
                         ElseIf ctrl.GetType() Is GetType(UltraLabel) Then
                             Dim label As UltraLabel = DirectCast(ctrl, UltraLabel)
-                            label.Text = fotoProject.FotoArchive.Objects(i).Info.Name
+                            label.Text = fotoProject.Scene.Objects(i).Info.Name
                         End If
 
                         ' This pumps the message queue for each control so thumbs paint while
@@ -200,7 +200,7 @@ Partial Public Class MainWindow
                     ' Only the first picture box in each panel is looked at; the inner loop ends
                     ' after it either way.
                     If Not IsObjectThumbPictureBox(pic) Then Exit For
-                    If id <> -1 AndAlso id < Project.FotoArchive.ObjectCount Then
+                    If id <> -1 AndAlso id < Project.Scene.ObjectCount Then
                         HighlightThumb(pic, id, objectNr = id)
                     End If
 
@@ -223,16 +223,16 @@ Partial Public Class MainWindow
         If VisualDesignOnly Then
             Return
         End If
-        If Project Is Nothing OrElse pic Is Nothing OrElse thumbNr = -1 OrElse Project.FotoArchive Is Nothing Then
+        If Project Is Nothing OrElse pic Is Nothing OrElse thumbNr = -1 OrElse Project.Scene Is Nothing Then
             Return
         End If
 
-        If thumbNr >= Project.FotoArchive.ObjectCount Then
+        If thumbNr >= Project.Scene.ObjectCount Then
             Return
         End If
         ' With only one object nothing is highlighted, neither the object nor its thumb.
-        If Project.FotoArchive.ObjectCount > 1 Then
-            Project.FotoArchive.Objects(thumbNr).Highlight(highlight, HighlightColor, True)
+        If Project.Scene.ObjectCount > 1 Then
+            Project.Scene.Objects(thumbNr).Highlight(highlight, HighlightColor, True)
 
             pic.UseAppStyling = Not highlight
             pic.Appearance.BackColor = If(highlight, HighlightColor, Color.Black)
@@ -283,7 +283,7 @@ Partial Public Class MainWindow
 
         Try
             Dim objectNr As Short = CShort(DirectCast(sender, UltraPictureBox).Tag)
-            Dim obj As LanraRa.Object = Project.FotoArchive.Objects(objectNr)
+            Dim obj As LanraRa.Object = Project.Scene.Objects(objectNr)
             If obj Is Nothing Then
                 Return
             End If
@@ -318,7 +318,7 @@ Partial Public Class MainWindow
     Private Sub ObjectThumbPictureBox_DragOver(ByVal sender As Object, ByVal e As DragEventArgs)
         Dim effect As DragDropEffects = DragDropEffects.None
         Dim objectNr As Short = CShort(DirectCast(sender, UltraPictureBox).Tag)
-        Dim obj As LanraRa.Object = Project.FotoArchive.Objects(objectNr)
+        Dim obj As LanraRa.Object = Project.Scene.Objects(objectNr)
         If obj IsNot Nothing Then
             ' These checks must accept the same formats the drop handler applies; anything else
             ' gets DragDropEffects.None and the drop is refused.
@@ -332,7 +332,7 @@ Partial Public Class MainWindow
     Private Sub ObjectThumbPictureBox_MouseDown(ByVal sender As Object, ByVal e As MouseEventArgs)
         If e.Button = MouseButtons.Right Then
             Dim objectNr As Short = CShort(DirectCast(sender, UltraPictureBox).Tag)
-            Dim obj As LanraRa.Object = Project.FotoArchive.Objects(objectNr)
+            Dim obj As LanraRa.Object = Project.Scene.Objects(objectNr)
             If obj IsNot Nothing Then
                 ' The popup's remove button reads the object to remove from its Tag.
                 btnRemoveObject.Tag = obj.ObjectID

@@ -13,8 +13,6 @@ Partial Public Class MainWindow
     Inherits Form
     Implements IFotoMakr
 
-    Public Property SelectedObjectId As Short
-    Public Property Palettes As Dictionary(Of String, Palette)
 #Region "Init Functions"
     Private Function LoadPalettes() As Boolean
 

@@ -138,7 +138,7 @@ Partial Public Class MainWindow
     Private Const c_strPluginName3 As String = "solvotecQSC.PlugIn"
 
     Private _State As ProgramStateEnum
-    Private _CurrentProject As SolvotecProject
+    Private _CurrentProject As FotomakrProject
     Private _ProjectDirty As Boolean
     Private _NewInstallerSplashScreen As DevExpress.XtraSplashScreen.SplashScreenManager
     Private _ProjectFolderPath As String

@@ -74,7 +74,7 @@ Public Class TextureInformation
             ' The file is read again on every get. The property type is nullable, but _textureInfo
             ' is a value type, so the result always has a value.
             Dim result As ErrorCode = LanraRa.TextureInfo.Read(FileName, _textureInfo)
-            If result <> ErrorCode.ERR_LANRARA_NO_ERROR Then
+            If result <> ErrorCode.Success Then
                 ' an error has occured
             End If
             Return _textureInfo

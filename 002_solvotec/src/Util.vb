@@ -395,10 +395,6 @@ Public Structure HSB
 
     Public Sub New(ByVal Hue As Decimal, ByVal Saturation As Decimal, ByVal Brightness As Decimal)
 
-        ' Resets every field before the clamping setters run, so an argument such as Hue 400 is
-        ' stored as 360.
-        Me = New HSB
-
         Me.Hue = Hue
         Me.Saturation = Saturation
         Me.Brightness = Brightness
@@ -517,8 +513,6 @@ Public Structure HSL
 #Region "Constructors, Object Overrides"
 
     Public Sub New(ByVal Hue As Decimal, ByVal Saturation As Decimal, ByVal Luminance As Decimal)
-
-        Me = New HSL
 
         Me.Hue = Hue
         Me.Saturation = Saturation

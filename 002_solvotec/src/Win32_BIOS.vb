@@ -1,4 +1,4 @@
-Imports fotomakr.Win32_ManagementObjectHelper
+Imports solvotec.Win32_ManagementObjectHelper
 ''' <summary>
 ''' Represents the attributes and state of a computer system's basic input output service (BIOS) that are installed on a computer. 
 ''' </summary>

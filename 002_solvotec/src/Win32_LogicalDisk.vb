@@ -1,4 +1,4 @@
-Imports fotomakr.Win32_ManagementObjectHelper
+Imports solvotec.Win32_ManagementObjectHelper
 ''' <summary>
 ''' Represents a data source resource on a Windows system.
 ''' </summary>

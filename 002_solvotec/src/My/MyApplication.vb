@@ -89,7 +89,7 @@ Partial Friend Class MyApplication
         Me.SplashScreen = My.Forms.SplashScreen
     End Sub
 
-    Private ReadOnly _imageLibraryProjects As New List(Of SolvotecProject)
+    Private ReadOnly _imageLibraryProjects As New List(Of FotomakrProject)
     Public Property RunningDefaultStyle() As Boolean
         Get
             Return Me._runningDefaultStyle
@@ -102,7 +102,7 @@ Partial Friend Class MyApplication
     ''' <summary>
     ''' Every caller gets the same list instance, so changes made by one caller are seen by all.
     ''' </summary>
-    Public ReadOnly Property ImageLibraryProjects() As List(Of SolvotecProject)
+    Public ReadOnly Property ImageLibraryProjects() As List(Of FotomakrProject)
         Get
             Return Me._imageLibraryProjects
         End Get
