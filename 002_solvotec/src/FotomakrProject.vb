@@ -626,7 +626,7 @@ Partial Public Class FotomakrProject
 		Return ProjectFileName
 	End Function
 
-	Private Shared Function InitializeFotoList(ByVal Project As FotomakrProject, ByVal UltraProgressBar As Infragistics.Win.UltraWinProgressBar.UltraProgressBar, ByVal WaitFormManager As DevExpress.XtraSplashScreen.SplashScreenManager) As Boolean
+	Friend Shared Function InitializeFotoList(ByVal Project As FotomakrProject, ByVal UltraProgressBar As Infragistics.Win.UltraWinProgressBar.UltraProgressBar, ByVal WaitFormManager As DevExpress.XtraSplashScreen.SplashScreenManager) As Boolean
 		' One missing photo clears the whole list, which then is rebuilt from the photo folder.
 		For Each ExistingFoto In Project.Fotos.Values
 			If Not My.Computer.FileSystem.FileExists(ExistingFoto.FileName) Then

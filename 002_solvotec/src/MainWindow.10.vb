@@ -256,7 +256,7 @@ Partial Public Class MainWindow
                             Project.DrawTextureThumb(targetPictureBox, texture)
 
                             gnsdoc.DrawImage(CType(targetPictureBox.Image, Bitmap), New System.Drawing.RectangleF() With {.X = x + textMargin, .Y = y - 10, .Width = 30, .Height = 30})
-                            text = Objekt_TextureInformation_ToString(Project, texture)
+                            text = GetTextureText(Project, texture)
                         End Using
 
                     Else
@@ -266,7 +266,7 @@ Partial Public Class MainWindow
                         Dim penColor As Color = colorInfo.Color
                         gnsdoc.Brush = New SolidBrush(penColor)
                         gnsdoc.DrawRectangle(New Pen(penColor), x + textMargin, y - 10, 30, 30, True, True)
-                        text = Objekt_ColorInformation_ToString(colorInfo)
+                        text = GetColorText(colorInfo)
 
                     End If
 
@@ -339,7 +339,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub btnSavePreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSavePreview.Click
-        ExportPdfDoc(FotomakrProject.SaveOptions.JPEGAndPDFType1)
+        SaveFoto(FotomakrProject.SaveOptions.JPEGAndPDFType1)
     End Sub
 #End Region
 #End Region
@@ -394,7 +394,7 @@ Partial Public Class MainWindow
                 Dim dy As Integer = CInt(imageInfo.Height / imageInfo.DpiY * 25.4)
                 Me.numTexturePropertiesHeight.Value = dy
                 Me.trbTexturePropertiesHeight.Value = dy
-                StoreTexture()
+                SaveTexturePropertiesToFile(TexturePropertiesFileName)
             Else
                 ' Unlocking stores the texture only when its file still exists.
                 If IsTextureInformationSufficient Then
@@ -433,7 +433,7 @@ Partial Public Class MainWindow
     End Function
 
     Private Sub SetPreviewPicture()
-        Dim FileName As String = GetTextureInformationFileName()
+        Dim FileName As String = TexturePropertiesFileName
         If String.IsNullOrEmpty(FileName) OrElse Not My.Computer.FileSystem.FileExists(FileName) Then
             ' Vorheriges Bild entfernen
             Me.picTexturePropertiesTexture.Image = Nothing
@@ -455,7 +455,7 @@ Partial Public Class MainWindow
     Private Sub LoadTexture(ByVal info As TextureInformation)
         ' The loading flag is saved and restored in Finally rather than cleared, so a caller that
         ' already set it keeps it.
-        Dim dimensionLockStatus As Boolean = Me.IsLoadingTextureInformation
+        Dim dimensionLockStatus As Boolean = Me.IsStartingUp
         Try
 
             Dim textureProperty As New LanraRa.TextureProp With {.PlacingPointX = 0, .PlacingPointY = 0}
@@ -479,7 +479,7 @@ Partial Public Class MainWindow
 
             SetControlsBasedOnTextureProperty(textureProperty, dimensionLocked)
 
-            Me.SetTextureFileName(If(info Is Nothing, String.Empty, info.FileName))
+            Me.TexturePropertiesFileName = If(info Is Nothing, String.Empty, info.FileName)
 
             Me.RefreshTextureControls()
 
@@ -487,18 +487,18 @@ Partial Public Class MainWindow
         Catch ex As Exception
             MessageBox.Show(ex.ToString, My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            SetIsLoadingTextureInformation(dimensionLockStatus)
+            IsStartingUp = dimensionLockStatus
         End Try
     End Sub
 
     Private Sub SetControlsBasedOnTextureProperty(ByVal texture As LanraRa.TextureProp, ByVal dimensionLocked As Boolean)
 
-        Dim isLoading As Boolean = Me.IsLoadingTextureInformation
+        Dim isLoading As Boolean = Me.IsStartingUp
 
         Try
             ' The flag is restored to its previous value in Finally, so nested calls don't clear
             ' the caller's flag.
-            SetIsLoadingTextureInformation(True)
+            IsStartingUp = True
 
             Dim intWidth As Integer = CInt(texture.Width)
             Dim intHeight As Integer = CInt(texture.Height)
@@ -516,36 +516,36 @@ Partial Public Class MainWindow
             Me.trbTexturePropertiesHeight.Value = Me.trbTexturePropertiesHeight.MinValue
             Me.trbTexturePropertiesHeight.MaxValue = If(intHeight > 3333, Math.Min(intHeight * 2, 9999), 3333)
 
-            SetTransformation(texture.Transformation)
+            TexturePropertiesTransformation = texture.Transformation
 
-            SetRepeatMode(GetRepeatMode(texture))
+            TexturePropertiesRepeatMode = GetRepeatMode(texture)
 
             ' One percent control serves both drops: DropX when positive, otherwise DropY,
             ' matching GetRepeatMode. Fractions are shown as hundredths.
-            Me.SetRepeatPercent(If(texture.DropX > 0, CInt(texture.DropX * 100), CInt(texture.DropY * 100)))
-            SetKnitterGlossiness(CInt(texture.Gloss * 100))
-            SetKnitterContrast(CInt(texture.Contrast * 100))
-            SetPlacingPointX(CInt(texture.PlacingPointX * 100))
-            SetPlacingPointY(CInt(texture.PlacingPointY * 100))
+            Me.TexturePropertiesRepeatOffset = If(texture.DropX > 0, CInt(texture.DropX * 100), CInt(texture.DropY * 100))
+            TexturePropertiesGloss = CInt(texture.Gloss * 100)
+            TexturePropertiesContrast = CInt(texture.Contrast * 100)
+            TexturePropertiesPlacingPointX = CInt(texture.PlacingPointX * 100)
+            TexturePropertiesPlacingPointY = CInt(texture.PlacingPointY * 100)
 
             ' The lock is off while both sizes are set, then set to dimensionLocked, which also
             ' writes it to the selected texture.
             Me.TextureDimensionLocked = False
-            SetTextureWidth(intWidth)
-            SetTextureHeight(intHeight)
+            TexturePropertiesWidth = intWidth
+            TexturePropertiesHeight = intHeight
             Me.TextureDimensionLocked = dimensionLocked
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString, My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         Finally
-            SetIsLoadingTextureInformation(isLoading)
+            IsStartingUp = isLoading
         End Try
     End Sub
 
     Private Function GetTextureProps() As LanraRa.TextureProp
         ' In VB, / is floating division, so a control value of 45 becomes 0.45, reversing the ×
         ' 100 applied when the controls were filled.
-        Return New LanraRa.TextureProp With {.Contrast = Me.GetKnitterContrast / 100, .DropX = Me.GetRepeatYPercent() / 100, .DropY = Me.GetRepeatXPercent / 100, .Gloss = Me.GetKnitterGlossiness() / 100, .Height = Me.GetTextureHeight, .PlacingPointX = Me.GetPlacingPointX / 100, .PlacingPointY = Me.GetPlacingPointY / 100, .Repeat = Not (Me.GetSelectedRepeatMode = RepeatMode.NoRepeat), .Transformation = Me.GetTransformation, .Width = Me.GetTextureWidth}
+        Return New LanraRa.TextureProp With {.Contrast = Me.TexturePropertiesContrast / 100, .DropX = Me.TexturePropertiesRepeatOffsetX / 100, .DropY = Me.TexturePropertiesRepeatOffsety / 100, .Gloss = Me.TexturePropertiesGloss / 100, .Height = Me.TexturePropertiesHeight, .PlacingPointX = Me.TexturePropertiesPlacingPointX / 100, .PlacingPointY = Me.TexturePropertiesPlacingPointY / 100, .Repeat = Not (Me.TexturePropertiesRepeatMode = RepeatMode.NoRepeat), .Transformation = Me.TexturePropertiesTransformation, .Width = Me.TexturePropertiesWidth}
     End Function
 
 #End Region

@@ -45,9 +45,9 @@ Partial Public Class MainWindow
                 fi = LanraRa.ImageFileInfo.Read(FileName)
 
                 Dim iresult As LanraRa.ErrorCode
-                fi.TextureProp = GetTexturePropFromGrid()
+                fi.TextureProp = GetTextureProps()
                 iresult = fi.Write()
-                HandleResult(GetTexturePropertiesFromGrid())
+                HandleResult(SelectedTextureInformation)
             End If
         Catch ex As Exception
             ' The full exception text is shown, and the startup flag is still restored afterwards.
@@ -299,9 +299,9 @@ Partial Public Class MainWindow
             If ForceRedraw Or (Not IsStartingUp And MouseButtons = System.Windows.Forms.MouseButtons.None And Not UserIsDraggingTrackbar) Then
                 ResetImage()
 
-                Project.MapTexture(picFoto, GetTexturePropertiesFromGrid(), SelectedObjectId, ZoomPercentage, Smooth, Nothing)
+                Project.MapTexture(picFoto, SelectedTextureInformation, SelectedObjectId, ZoomFactorValue, Smooth, Nothing)
 
-                HandleFotoInSpeicher(SelectedObjectId, GetTexturePropertiesFromGrid())
+                HandleFotoInSpeicher(SelectedObjectId, SelectedTextureInformation)
                 MapFotomakrProjectFotosToViewport()
             End If
         Catch
@@ -455,7 +455,7 @@ Partial Public Class MainWindow
         ' not from the previous width/height pair.
         If Me.TextureDimensionLocked Then
             Dim Info As ImageInfo
-            Info = LanraRa.ImageInfo.Read(GetTexturePropertiesFromGrid().FileName)
+            Info = LanraRa.ImageInfo.Read(SelectedTextureInformation.FileName)
             ' Pixels / dpi * 25.4 gives millimetres, rounded to whole mm. For example, 2000 px at
             ' 200 dpi gives 254 mm, and 1000 px at 200 dpi gives 127 mm.
             Dim intWidthInMM As Integer = CInt(Info.Width / Info.DpiX * 25.4)
@@ -493,7 +493,7 @@ Partial Public Class MainWindow
         If Me.TextureDimensionLocked Then
             ' Fotoinformationen lesen
             Dim Info As ImageInfo
-            Info = LanraRa.ImageInfo.Read(GetTexturePropertiesFromGrid().FileName)
+            Info = LanraRa.ImageInfo.Read(SelectedTextureInformation.FileName)
             Dim intWidthInMM As Integer = CInt(Info.Width / Info.DpiX * 25.4)
             Dim intHeightInMM As Integer = CInt(Info.Height / Info.DpiY * 25.4)
             Me.IsStartingUp = True
@@ -602,10 +602,10 @@ Partial Public Class MainWindow
         ' The typed loop variable throws InvalidCastException if the client area holds any control
         ' other than an UltraPictureBox.
         For Each myulpic As UltraPictureBox In Me.pnlTextures.ClientArea.Controls
-            RemoveHandler myulpic.MouseUp, AddressOf Me.TextureMouseUp
-            RemoveHandler myulpic.MouseMove, AddressOf Me.TextureMouseMove
-            RemoveHandler myulpic.MouseEnter, AddressOf Me.PictureMouseEnter
-            RemoveHandler myulpic.MouseLeave, AddressOf Me.PictureMouseLeave
+            RemoveHandler myulpic.MouseUp, AddressOf Me.PanelMouseUp
+            RemoveHandler myulpic.MouseMove, AddressOf Me.PanelMouseMove
+            RemoveHandler myulpic.MouseEnter, AddressOf Me.PanelMouseEnter
+            RemoveHandler myulpic.MouseLeave, AddressOf Me.PanelMouseLeave
         Next myulpic
     End Sub
 
@@ -624,7 +624,7 @@ Partial Public Class MainWindow
             ' InitializeControl must add exactly one control per call, or this loop never ends.
             ' DoEvents keeps the window painting while controls are created.
             While Me.pnlTextures.ClientArea.Controls.Count < Project.TextureInformations.Count
-                InitializeControl(Me.pnlTextures.ClientArea.Controls.Count)
+                AddTexturePanel(Me.pnlTextures.ClientArea.Controls.Count)
                 System.Windows.Forms.Application.DoEvents()
             End While
             myProgressBar.Maximum = NewTextureInformations.Count

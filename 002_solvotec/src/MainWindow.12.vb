@@ -165,7 +165,7 @@ Partial Public Class MainWindow
             Dim panel As Infragistics.Win.UltraWinEditors.UltraPictureBox, Informations As TextureInformation
             panel = CType(sender, Infragistics.Win.UltraWinEditors.UltraPictureBox)
             Informations = CType(panel.Tag, TextureInformation)
-            NewTextureInformationSelected(Informations)
+            LoadTexture(Informations)
         ElseIf e.Button = System.Windows.Forms.MouseButtons.Right Then
             Me.pnlTexturesMenuRight.Height = btnRemoveTextureFromList.Top
             ' The clicked thumbnail is parked in the menu's Tag. The menu buttons read it back to
@@ -223,7 +223,7 @@ Partial Public Class MainWindow
         ' drag ends. The payload is the TextureInformation object, not a FileDrop, so the form's
         ' own drag handlers reject it and a thumbnail dragged onto the window is not added again.
         If e.Button = System.Windows.Forms.MouseButtons.Left Then
-            NewTextureInformationSelected(Informations)
+            LoadTexture(Informations)
             panel.DoDragDrop(Informations, DragDropEffects.Copy)
         End If
     End Sub
@@ -378,7 +378,7 @@ Partial Public Class MainWindow
             ' The project is marked changed and saved only when at least one dropped file was
             ' accepted. Dropping nothing usable leaves it untouched.
             If ListAddedTexturesChange.Count > 0 Then
-                AddTexturePanels(Project, ListAddedTexturesChange, Me.UltraProgressBar)
+                TexturesAddTexturesToFlowLayoutManager(Project, ListAddedTexturesChange, Me.UltraProgressBar)
                 Project.Changed = True
 
                 Project.Save()

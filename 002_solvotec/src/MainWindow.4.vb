@@ -237,20 +237,20 @@ Partial Public Class MainWindow
             ' Changes Register
             AddHandler MouseWheel, AddressOf MainWindow_MouseWheel
 
-            AddHandler Application.Idle, AddressOf Application_Idle
+            AddHandler Application.Idle, AddressOf TabChanged
 
             ' TextBoxes
-            AddHandler Me.txtProjectTitle.TextChanged, AddressOf ToolStripTextBoxChanged
-            AddHandler Me.txtProjectDescription.TextChanged, AddressOf ToolStripTextBoxChanged
-            AddHandler Me.txtProjectFREEFoto.TextChanged, AddressOf ToolStripTextBoxChanged
-            AddHandler Me.txtProjectPROFolderFotos.TextChanged, AddressOf ToolStripTextBoxChanged
-            AddHandler Me.txtProjectFolderTextures.TextChanged, AddressOf ToolStripTextBoxChanged
-            AddHandler Me.txtProjectLabelTextCategory1.TextChanged, AddressOf ToolStripTextBoxChanged
-            AddHandler Me.txtProjectLabelTextCategory2.TextChanged, AddressOf ToolStripTextBoxChanged
-            AddHandler Me.txtProjectLabelTextCategory3.TextChanged, AddressOf ToolStripTextBoxChanged
-            AddHandler Me.txtProjectLabelTextCategory4.TextChanged, AddressOf ToolStripTextBoxChanged
-            AddHandler Me.txtProjectPDFTitleText.TextChanged, AddressOf ToolStripTextBoxChanged
-            AddHandler Me.txtProjectPDFFooterText.TextChanged, AddressOf ToolStripTextBoxChanged
+            AddHandler Me.txtProjectTitle.TextChanged, AddressOf EditProject
+            AddHandler Me.txtProjectDescription.TextChanged, AddressOf EditProject
+            AddHandler Me.txtProjectFREEFoto.TextChanged, AddressOf EditProject
+            AddHandler Me.txtProjectPROFolderFotos.TextChanged, AddressOf EditProject
+            AddHandler Me.txtProjectFolderTextures.TextChanged, AddressOf EditProject
+            AddHandler Me.txtProjectLabelTextCategory1.TextChanged, AddressOf EditProject
+            AddHandler Me.txtProjectLabelTextCategory2.TextChanged, AddressOf EditProject
+            AddHandler Me.txtProjectLabelTextCategory3.TextChanged, AddressOf EditProject
+            AddHandler Me.txtProjectLabelTextCategory4.TextChanged, AddressOf EditProject
+            AddHandler Me.txtProjectPDFTitleText.TextChanged, AddressOf EditProject
+            AddHandler Me.txtProjectPDFFooterText.TextChanged, AddressOf EditProject
 
             '' Check for saved projects
             Dim ProjectDirectory As String = ApplicationFolders.MyDocumentsApplication
@@ -287,7 +287,7 @@ Partial Public Class MainWindow
             ' IsInteractive is still True.
             SetUserInterfaceToProject()
 
-            UpdateProjectToUserInterfaceZaltemex()
+            UpdateProjectZaltemexRights()
             UpdateObjectsListView()
             UpdateBackgroundsListView()
 

@@ -14,7 +14,7 @@ Partial Public Class MainWindow
             Select Case e.KeyCode
                 Case Keys.F1
                     'Shortcut Info
-                    btnHelp_Click()
+                    ShowHelp()
 
                 Case Keys.F
                     'Add Foto
@@ -54,7 +54,7 @@ Partial Public Class MainWindow
                         ' Leaving the editor with Escape saves, like the Finished button.
                         btnFinished_Click()
                     Else
-                        btnFotoClose_Click()
+                        UnloadRawFoto()
                     End If
 
 
@@ -128,55 +128,55 @@ Partial Public Class MainWindow
                     ' Ctrl plus an arrow key moves the selected object by 5 per press. Ctrl plus a
                     ' numpad key resizes it by 5.
                     If e.Control Then
-                        nmrPositionX_Changed(PositionXValue() - 5)
+                        TexturePropertiesPlacingPointX = TexturePropertiesPlacingPointX - 5
                     End If
 
                 Case Keys.Right
                     If e.Control Then
-                        nmrPositionX_Changed(PositionXValue() + 5)
+                        TexturePropertiesPlacingPointX = TexturePropertiesPlacingPointX + 5
                     End If
 
                 Case Keys.Up
                     If e.Control Then
-                        nmrPositionY_Changed(PositionYValue() - 5)
+                        TexturePropertiesPlacingPointY = TexturePropertiesPlacingPointY - 5
                     End If
 
                 Case Keys.Down
                     If e.Control Then
-                        nmrPositionY_Changed(PositionYValue() + 5)
+                        TexturePropertiesPlacingPointY = TexturePropertiesPlacingPointY + 5
                     End If
 
                 Case Keys.NumPad4
                     If e.Control Then
-                        nmrDimensionX_Changed(DimensionXValue() - 5)
+                        TexturePropertiesWidth = TexturePropertiesWidth - 5
                         ' With the lock on, the other side is set to the same value, so both sides
                         ' end up equal. For example, width 100 and height 60 become 95 and 95.
                         If TextureDimensionLocked Then
-                            nmrDimensionY_Changed(DimensionXValue())
+                            TexturePropertiesHeight = TexturePropertiesWidth
                         End If
                     End If
 
                 Case Keys.NumPad6
                     If e.Control Then
-                        nmrDimensionX_Changed(DimensionXValue() + 5)
+                        TexturePropertiesWidth = TexturePropertiesWidth + 5
                         If TextureDimensionLocked Then
-                            nmrDimensionY_Changed(DimensionXValue())
+                            TexturePropertiesHeight = TexturePropertiesWidth
                         End If
                     End If
 
                 Case Keys.NumPad8
                     If e.Control Then
-                        nmrDimensionY_Changed(DimensionYValue() - 5)
+                        TexturePropertiesHeight = TexturePropertiesHeight - 5
                         If TextureDimensionLocked Then
-                            nmrDimensionX_Changed(DimensionYValue())
+                            TexturePropertiesWidth = TexturePropertiesHeight
                         End If
                     End If
 
                 Case Keys.NumPad2
                     If e.Control Then
-                        nmrDimensionY_Changed(DimensionYValue() + 5)
+                        TexturePropertiesHeight = TexturePropertiesHeight + 5
                         If TextureDimensionLocked Then
-                            nmrDimensionX_Changed(DimensionYValue())
+                            TexturePropertiesWidth = TexturePropertiesHeight
                         End If
                     End If
 
@@ -230,9 +230,9 @@ Partial Public Class MainWindow
                 ' Each wheel event moves the radius by exactly 1, however large the delta. A delta
                 ' of 0 changes nothing.
                 If e.Delta > 0 Then
-                    nmrRadiusWheel_TextChanged(NmrRadiusWheel() + 1)
+                    ZoomFactor = ZoomFactor + 1
                 ElseIf e.Delta < 0 Then
-                    nmrRadiusWheel_TextChanged(NmrRadiusWheel() - 1)
+                    ZoomFactor = ZoomFactor - 1
                 End If
             End If
         End If
@@ -329,14 +329,14 @@ Partial Public Class MainWindow
         ' If the save fails, the project and state go back to the copies taken before editing. If
         ' it succeeds, the project becomes valid.
         If Not SavedOK Then
-            Project = ProjectBackup
-            ProgramState = ProgramStateBackup
+            Project = LastUsedProject
+            ProgramState = LastProgramState
         Else
             ProgramState = ProgramStateEnum.ValidProject
         End If
         ' The backup is dropped in both cases, so a later failure cannot restore an old copy.
-        ProjectBackup = Nothing
-        ProgramStateBackup = ProgramStateEnum.NoProject
+        LastUsedProject = Nothing
+        LastProgramState = ProgramStateEnum.NoProject
     End Sub
 
 #End Region
@@ -346,7 +346,7 @@ Partial Public Class MainWindow
     Private Sub btnPreview_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnPreview.Click
         Project.ShowWaitForm(My.Resources.MainWindowMessagesWaitFormText)
         ' The wait form covers building the preview.
-        ShowPreview(New DocumentInfo)
+        LoadPreviewContent(New DocumentInfo)
         Project.HideWaitForm()
         ProgramState = ProgramStateEnum.Preview
     End Sub
@@ -400,7 +400,7 @@ Partial Public Class MainWindow
                                 Project.Scene.Write(String.Format("{0}.jpg", ImageName), New LanraRa.FileFormatInfo() With {.FileType = LanraRa.FileTypeEnum.JPG, .Flags = 90})
 
                             Case FotomakrProject.SaveOptions.PDFType1
-                                SaveAsPDFVersion14(New DocumentInfo, String.Format("{0}.pdf", ImageName))
+                                CreatePdf(New DocumentInfo, String.Format("{0}.pdf", ImageName))
 
                             Case FotomakrProject.SaveOptions.JPEGAndPDFType1
                                 ' FilterIndex is 1-based once the dialog returns, so index 1
@@ -410,7 +410,7 @@ Partial Public Class MainWindow
                                 End If
 
                                 If SaveImageDialog.FilterIndex() = 1 Or SaveImageDialog.FilterIndex() = 3 Then
-                                    SaveAsPDFVersion14(New DocumentInfo, String.Format("{0}.pdf", ImageName))
+                                    CreatePdf(New DocumentInfo, String.Format("{0}.pdf", ImageName))
                                 End If
 
                         End Select
@@ -540,22 +540,22 @@ Partial Public Class MainWindow
     Public Sub SendMessage(ByVal MessageType As FotoMakrMessage, ByVal Data As Object) Implements IFotoMakr.SendMessage
         Try
             'Fotos.
-            Main_SendMessage(MessageType, Data)
+            ProcessMessage(MessageType, Data)
 
             'Textures
-            Textures_SendMessage(MessageType, Data)
+            Project_Observe(MessageType, Data)
 
             'Scene
-            Scene_SendMessage(MessageType, Data)
+            _ReceiveMessage(MessageType, Data)
 
             'Edit window
-            EditWindow_SendMessage(MessageType, Data)
+            ChangedApplyZoomLevel(MessageType, Data)
 
             'Texts 
-            TextEditor_SendMessage(MessageType, Data)
+            EinkommendeMessageVerarbeiten(MessageType, Data)
 
             'Filter Manager
-            FilterManager_SendMessage(MessageType, Data)
+            Project_SelectedObjectsIdsChangedEvent(MessageType, Data)
 
         Catch ex As Exception
             MessageBox.Show(ex.ToString, My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)

@@ -26,7 +26,7 @@ Partial Public Class MainWindow
         Project.Changed = True
         Project.Save()
         ' UpdateProject runs before the photo and its colours and textures are redrawn.
-        UpdateProject()
+        SetUserInterfaceToProject()
 
 
         DisplaySelectedFoto()
@@ -42,7 +42,7 @@ Partial Public Class MainWindow
         Project.MappedTextureInformations.Clear()
         Project.Changed = True
         Project.Save()
-        UpdateProject()
+        SetUserInterfaceToProject()
 
 
         DisplaySelectedFoto()
@@ -373,10 +373,10 @@ Partial Public Class MainWindow
 
     Private Property ColorPickerColor As Color
         Get
-            Return m_ColorPickerColor
+            Return _SelectedColor
         End Get
         Set(ByVal value As Color)
-            m_ColorPickerColor = value
+            _SelectedColor = value
             ShowSelectedColor(value)
             ShowMouseColor(value)
         End Set
@@ -581,8 +581,8 @@ Partial Public Class MainWindow
                 .ColorSystemValue1 = ColorPickerColor.R,
                 .ColorSystemValue2 = ColorPickerColor.G,
                 .ColorSystemValue3 = ColorPickerColor.B}
-            Project.MapColor(picFoto, colorInfo, SelectedObjectId, CurrentMapOptions(), Smooth, mapRect)
-            RefreshMappedColors()
+            Project.MapColor(picFoto, colorInfo, SelectedObjectId, ZoomFactorValue, Smooth, mapRect)
+            UpdateColorButtons()
         End If
     End Sub
 

@@ -30,7 +30,7 @@ Partial Public Class MainWindow
 
         If (e.Button = System.Windows.Forms.MouseButtons.Left) Then
 
-            Dim data As New ColorInformation(ToColorInfo(_SelectedColor))
+            Dim data As New ColorInformation(ColorPickerColorIdFromColor(_SelectedColor))
             data.Color = _SelectedColor
             data.FromPalette = False
             data.ColorSystem = ColorInformation.ColorSystemEnum.RGB
@@ -66,7 +66,7 @@ Partial Public Class MainWindow
                                       .Green = trbColorPickerGreen.Value, _
                                       .Blue = trbColorPickerBlue.Value}
 
-        Me.SetColorPickerColorRGB(rgbValue)
+        Me.RGBChanged(rgbValue)
     End Sub
 
     Private Sub numGreen_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles numGreen.Click
@@ -83,7 +83,7 @@ Partial Public Class MainWindow
         Dim rgbValue As New RGB With {.Red = trbColorPickerRed.Value, _
                                       .Green = CInt(numGreen.Value), _
                                       .Blue = trbColorPickerBlue.Value}
-        Me.SetColorPickerColorRGB(rgbValue)
+        Me.RGBChanged(rgbValue)
     End Sub
 
     Private Sub numBlue_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles numBlue.Click
@@ -100,7 +100,7 @@ Partial Public Class MainWindow
         Dim rgbValue As New RGB With {.Red = trbColorPickerRed.Value, _
                                       .Green = trbColorPickerGreen.Value, _
                                       .Blue = CInt(numBlue.Value)}
-        Me.SetColorPickerColorRGB(rgbValue)
+        Me.RGBChanged(rgbValue)
     End Sub
 
 #End Region
@@ -124,7 +124,7 @@ Partial Public Class MainWindow
         Dim hslValue As New HSL With {.Hue = CDec(numHue.Value),
                                       .Saturation = trbColorPickerSaturation.Value / 1000D,
                                       .Luminance = CDec(trbColorPickerLuminance.Value / 1000D)}
-        Me.SetColorPickerColorHSL(hslValue)
+        Me.HSLChanged(hslValue)
     End Sub
 
     Private Sub numSaturation_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles numSaturation.Click
@@ -141,7 +141,7 @@ Partial Public Class MainWindow
         Dim hslValue As New HSL With {.Hue = CDec(trbColorPickerHue.Value / 10D),
                                       .Saturation = CDec(numSaturation.Value) / 100D,
                                       .Luminance = CDec(trbColorPickerLuminance.Value / 1000D)}
-        Me.SetColorPickerColorHSL(hslValue)
+        Me.HSLChanged(hslValue)
     End Sub
 
     Private Sub numLuminance_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles numLuminance.Click
@@ -158,7 +158,7 @@ Partial Public Class MainWindow
         Dim hslValue As New HSL With {.Hue = CDec(trbColorPickerHue.Value / 10D),
                                       .Saturation = CDec(trbColorPickerSaturation.Value / 1000D),
                                       .Luminance = CDec(numLuminance.Value) / 100D}
-        Me.SetColorPickerColorHSL(hslValue)
+        Me.HSLChanged(hslValue)
     End Sub
 
 #End Region
@@ -181,7 +181,7 @@ Partial Public Class MainWindow
         Dim lab As New CIELab With {.L = CDec(numCIEL.Value),
                                     .a = CDec(trbColorPickerCIEa.Value / 10D),
                                     .b = CDec(trbColorPickerCIEb.Value / 10D)}
-        Me.SetColorPickerColorCIELab(lab)
+        Me.CIELabChanged(lab)
     End Sub
 
     Private Sub numCIEa_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles numCIEa.Click
@@ -198,7 +198,7 @@ Partial Public Class MainWindow
         Dim lab As New CIELab With {.L = CDec(trbColorPickerCIEL.Value / 10D),
                                     .a = CDec(numCIEa.Value),
                                     .b = CDec(trbColorPickerCIEb.Value / 10D)}
-        Me.SetColorPickerColorCIELab(lab)
+        Me.CIELabChanged(lab)
     End Sub
 
     Private Sub numCIEb_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles numCIEb.Click
@@ -215,7 +215,7 @@ Partial Public Class MainWindow
         Dim lab As New CIELab With {.L = CDec(trbColorPickerCIEL.Value / 10D),
                                     .a = CDec(trbColorPickerCIEa.Value / 10D),
                                     .b = CDec(numCIEb.Value)}
-        Me.SetColorPickerColorCIELab(lab)
+        Me.CIELabChanged(lab)
     End Sub
 
 #End Region
@@ -286,27 +286,27 @@ Partial Public Class MainWindow
             ' ColorInformation, a ColorInformation as dragged from the selected-colour button, and
             ' a texture. formatColorInfo receives the matching type for GetData. A drop outside
             ' any object changes nothing.
-            If Me.IsCompatibleDataFormat(e.Data, formatColorInfo) Then
+            If Me.TryGetPaletteColor(e.Data, formatColorInfo) Then
                 Dim rctChangedArea As New LanraRa.Rect()
                 Dim clrInfo As ColorInformation = ColorInformation.ToColorInformation(CType(e.Data.GetData(formatColorInfo), PaletteColor))
                 Me.Project.MapColor(Me.picFoto, clrInfo, ltFotoObject.ObjectID, ZoomFactorValue, Smooth, rctChangedArea)
                 AddColorToHistory(ltFotoObject.ObjectID, clrInfo)
 
-                RedrawColorColorslist()
-            ElseIf Me.IsCompatibleDataFormat2(e.Data, formatColorInfo) Then
+                UpdateColorButtons()
+            ElseIf Me.TryGetColorInformation(e.Data, formatColorInfo) Then
                 Dim rctChangedArea As New LanraRa.Rect
                 Dim clrInfo As ColorInformation = CType(e.Data.GetData(formatColorInfo), ColorInformation)
                 Me.Project.MapColor(Me.picFoto, clrInfo, ltFotoObject.ObjectID, ZoomFactorValue, Smooth, rctChangedArea)
                 AddColorToHistory(ltFotoObject.ObjectID, clrInfo)
 
-                RedrawColorColorslist()
-            ElseIf IsCompatibleDataFormat3(e.Data, formatColorInfo) Then
+                UpdateColorButtons()
+            ElseIf TryGetTextureInformation(e.Data, formatColorInfo) Then
                 Dim rctChangedArea As New LanraRa.Rect
                 Dim Texture As TextureInformation = CType(e.Data.GetData(formatColorInfo), TextureInformation)
                 Me.Project.MapTexture(Me.picFoto, Texture, ltFotoObject.ObjectID, ZoomFactorValue, Smooth, rctChangedArea)
                 AddTextureToHistory(ltFotoObject.ObjectID, Texture)
 
-                RedrawColorColorslist()
+                UpdateColorButtons()
             End If
 
         End If
@@ -320,7 +320,7 @@ Partial Public Class MainWindow
         If ltFotoObject IsNot Nothing Then
             Dim formatColorInfo, formatColorInfo2, formatColorInfo3 As Type
             ' Only the yes/no result is needed here. OrElse stops at the first matching format.
-            If IsCompatibleDataFormat(e.Data, formatColorInfo) OrElse IsCompatibleDataFormat2(e.Data, formatColorInfo2) OrElse IsCompatibleDataFormat3(e.Data, formatColorInfo3) Then
+            If TryGetPaletteColor(e.Data, formatColorInfo) OrElse TryGetColorInformation(e.Data, formatColorInfo2) OrElse TryGetTextureInformation(e.Data, formatColorInfo3) Then
                 effect = DragDropEffects.Copy
             End If
         End If

@@ -42,7 +42,7 @@ Partial Public Class MainWindow
                 Next
             Next
 
-            UpdateFoto()
+            RedrawFoto()
         End Set
     End Property
 #End Region
@@ -215,7 +215,7 @@ Partial Public Class MainWindow
         Dim tex As TextureInformation = Nothing
         ' tex stays Nothing when no texture is mapped to this object.
         Project.MappedTextureInformations.TryGetValue(objectNr, tex)
-        SetupStatusScreenProperties(tex)
+        LoadTexture(tex)
         SendMessage(FotoMakrMessage.RedrawFoto, Project)
     End Sub
 
@@ -249,7 +249,7 @@ Partial Public Class MainWindow
             ' A panel is found by its own Tag; if none matches, First throws, the error is shown
             ' and Nothing is returned.
             Dim ctrlCollection As Control.ControlCollection = (From panel As UltraPanel In panels Where panel.Tag = objectNr Select panel.ClientArea.Controls).First()
-            Return (From ctrl In ctrlCollection.Cast(Of Object)() Where TypeOf ctrl Is UltraPictureBox AndAlso IsThumb1Or2(ctrl) Select TryCast(ctrl, UltraPictureBox)).First()
+            Return (From ctrl In ctrlCollection.Cast(Of Object)() Where TypeOf ctrl Is UltraPictureBox AndAlso IsObjectThumbPictureBox(DirectCast(ctrl, UltraPictureBox)) Select TryCast(ctrl, UltraPictureBox)).First()
         Catch ex As Exception
             MessageBox.Show(ex.ToString(), My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
@@ -296,19 +296,19 @@ Partial Public Class MainWindow
             If TryGetPaletteColor(e.Data, actualFormat) Then
                 Dim c1 As ColorInformation = ColorInformation.ToColorInformation(DirectCast(e.Data.GetData(actualFormat), PaletteColor))
                 ' The thumb index picks the object, but the mapping uses that object's ObjectID.
-                Project.MapColor(picFoto, c1, obj.ObjectID, GetMappingMode(), Smooth, region)
+                Project.MapColor(picFoto, c1, obj.ObjectID, ZoomFactorValue, Smooth, region)
                 MapObjectCallbackColor(objectNr, c1)
-                UpdateFoto()
+                RedrawFoto()
             ElseIf TryGetColorInformation(e.Data, actualFormat) Then
                 Dim c2 As ColorInformation = DirectCast(e.Data.GetData(actualFormat), ColorInformation)
-                Project.MapColor(picFoto, c2, obj.ObjectID, GetMappingMode(), Smooth, region)
+                Project.MapColor(picFoto, c2, obj.ObjectID, ZoomFactorValue, Smooth, region)
                 MapObjectCallbackColor(objectNr, c2)
-                UpdateFoto()
+                RedrawFoto()
             ElseIf TryGetTextureInformation(e.Data, actualFormat) Then
                 Dim ti As TextureInformation = DirectCast(e.Data.GetData(actualFormat), TextureInformation)
-                Project.MapTexture(picFoto, ti, obj.ObjectID, GetMappingMode(), Smooth, region)
+                Project.MapTexture(picFoto, ti, obj.ObjectID, ZoomFactorValue, Smooth, region)
                 MapObjectCallbackTexture(objectNr, ti)
-                UpdateFoto()
+                RedrawFoto()
             End If
         Catch ex As Exception
             MessageBox.Show(ex.ToString(), My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
@@ -393,30 +393,30 @@ Partial Public Class MainWindow
         ' SelectPalette.
         If ProjectChanging Then Return
 
-        SelectPalette(DirectCast(cboPalettes.SelectedItem.DataValue, Palette))
+        AddPaletteToUIAsync(DirectCast(cboPalettes.SelectedItem.DataValue, Palette))
     End Sub
 
     Private Sub AddPalette(ByVal p As Palette)
         ' Calls from a non-UI thread are re-run on the UI thread through Invoke.
         If cboPalettes.InvokeRequired Then
-            Dim a As New AddPaletteCallback(AddressOf AddPalette)
+            Dim a As New SetPaletteDelegate(AddressOf AddPalette)
             Invoke(a, New Object() {p})
         Else
             ' The previous flag is restored rather than cleared, so a caller such as
             ' PopulatePalettes that already set it keeps it set.
             Dim value As Boolean = ProjectChanging
             Try
-                SetProjectChanging(True)
+                ProjectChanging = True
                 cboPalettes.Items.Add(p, p.Name)
             Finally
-                SetProjectChanging(value)
+                ProjectChanging = value
             End Try
         End If
     End Sub
 
     Private Sub ClearPalettes()
         If cboPalettes.InvokeRequired Then
-            Dim cpc As New ClearPalettesCallback(AddressOf ClearPalettes)
+            Dim cpc As New LoadFramePhaseDelegate(AddressOf ClearPalettes)
             Invoke(cpc)
         Else
             cboPalettes.Items.Clear()
@@ -427,7 +427,7 @@ Partial Public Class MainWindow
         Dim oldValue As Boolean = ProjectChanging
         Try
             ' prevents SelectedValueChanged from firing
-            SetProjectChanging(True)
+            ProjectChanging = True
 
             ' Items are cleared before re-adding, so calling this again does not duplicate
             ' entries.
@@ -439,11 +439,11 @@ Partial Public Class MainWindow
 
             SetInactivePaletteEntry(0)
             ' The first palette in the dictionary's enumeration order becomes the selected one.
-            SelectPalette(Palettes.Values(0))
+            AddPaletteToUIAsync(Palettes.Values(0))
         Finally
             ' The flag is restored even if loading throws, so later selections still reach
             ' SelectPalette.
-            SetProjectChanging(oldValue)
+            ProjectChanging = oldValue
         End Try
     End Sub
 

@@ -250,8 +250,8 @@ Partial Public Class MainWindow
             objColorButton.Appearance.Image = CreateColorBitmap(objColorButton, objColorButton Is sender, objColor.Color, MainWindow.HighlightColor)
         Next
         Dim R As Rect = Nothing
-        Project.MapColor(Me.picFoto, objColor, Me.SelectedObjectId, GetMappingMode(), Me.Smooth, R)
-        Project_SelectedObjectColorChangedEvent(Me.SelectedObjectId, objColor)
+        Project.MapColor(Me.picFoto, objColor, Me.SelectedObjectId, ZoomFactorValue, Me.Smooth, R)
+        AddColorToHistory(Me.SelectedObjectId, objColor)
         ' This must run after MapColor so the frames show the new mapping. It overwrites the
         ' images set in the loop above.
         UpdateColorButtons()
@@ -294,7 +294,7 @@ Partial Public Class MainWindow
                     RemoveFromUIAsync(strFilename)
                 End If
                 Palettes.Add(strFilename, objAcoPalette)
-                AddToUIAsync(objAcoPalette)
+                AddPalette(objAcoPalette)
                 ' The index is only right if combo items are in the same order as Palettes.Values.
                 ChangeSelectedIndexAsync(Palettes.Values.ToList.IndexOf(objAcoPalette))
             Else
@@ -389,7 +389,7 @@ Partial Public Class MainWindow
                     RemovePaletteByFileName(objAcoPalette.FileName)
                 End If
                 Palettes.Add(objAcoPalette.FileName, objAcoPalette)
-                AddToUIAsync(objAcoPalette)
+                AddPalette(objAcoPalette)
             Finally
                 Me.EnableEvents = bEvents
             End Try

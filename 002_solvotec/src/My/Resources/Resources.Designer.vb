@@ -387,5 +387,293 @@ Namespace My.Resources
                 Return ResourceManager.GetString("ZoomLevelTooBig", resourceCulture)
             End Get
         End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to *.xml.
+        '''</summary>
+        Friend ReadOnly Property Filter_Palette() As String
+            Get
+                Return ResourceManager.GetString("Filter_Palette", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to *.aco.
+        '''</summary>
+        Friend ReadOnly Property Filter_Palette_Aco() As String
+            Get
+                Return ResourceManager.GetString("Filter_Palette_Aco", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Palettes.
+        '''</summary>
+        Friend ReadOnly Property FolderName_MyPalettes() As String
+            Get
+                Return ResourceManager.GetString("FolderName_MyPalettes", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Palettes.
+        '''</summary>
+        Friend ReadOnly Property FolderName_Palettes() As String
+            Get
+                Return ResourceManager.GetString("FolderName_Palettes", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to TestFotos/Fabric.pfi.
+        '''</summary>
+        Friend ReadOnly Property FotoFabric() As String
+            Get
+                Return ResourceManager.GetString("FotoFabric", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to TestFotos/FabricDetail.pfi.
+        '''</summary>
+        Friend ReadOnly Property FotoFabricDetail() As String
+            Get
+                Return ResourceManager.GetString("FotoFabricDetail", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to TestFotos/Surface.pfi.
+        '''</summary>
+        Friend ReadOnly Property FotoSurface() As String
+            Get
+                Return ResourceManager.GetString("FotoSurface", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to This operating system is not supported..
+        '''</summary>
+        Friend ReadOnly Property MainWindowMessagesAppNotSupportedOperatingSystemOnly32Bit() As String
+            Get
+                Return ResourceManager.GetString("MainWindowMessagesAppNotSupportedOperatingSystemOnly32Bit", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Building the preview....
+        '''</summary>
+        Friend ReadOnly Property MainWindowMessagesWaitFormText() As String
+            Get
+                Return ResourceManager.GetString("MainWindowMessagesWaitFormText", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Object .
+        '''</summary>
+        Friend ReadOnly Property MainWindow_MousePos_ObjectId() As String
+            Get
+                Return ResourceManager.GetString("MainWindow_MousePos_ObjectId", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to {0} at {1}.
+        '''</summary>
+        Friend ReadOnly Property MainWindow_MousePosition() As String
+            Get
+                Return ResourceManager.GetString("MainWindow_MousePosition", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Fit.
+        '''</summary>
+        Friend ReadOnly Property MainWindow_ZoomFitAll() As String
+            Get
+                Return ResourceManager.GetString("MainWindow_ZoomFitAll", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Position {0} {1}.
+        '''</summary>
+        Friend ReadOnly Property MainWindow_picFoto_CursorPos() As String
+            Get
+                Return ResourceManager.GetString("MainWindow_picFoto_CursorPos", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to *.*.
+        '''</summary>
+        Friend ReadOnly Property PaletteFilter() As String
+            Get
+                Return ResourceManager.GetString("PaletteFilter", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Palettes.
+        '''</summary>
+        Friend ReadOnly Property PaletteFolder() As String
+            Get
+                Return ResourceManager.GetString("PaletteFolder", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to %.
+        '''</summary>
+        Friend ReadOnly Property Percent() As String
+            Get
+                Return ResourceManager.GetString("Percent", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Save the changes to the project?.
+        '''</summary>
+        Friend ReadOnly Property ProjectCurrentChangesSaved() As String
+            Get
+                Return ResourceManager.GetString("ProjectCurrentChangesSaved", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to The project file {0} was not found..
+        '''</summary>
+        Friend ReadOnly Property ProjectFileNotFound() As String
+            Get
+                Return ResourceManager.GetString("ProjectFileNotFound", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Open project.
+        '''</summary>
+        Friend ReadOnly Property ProjectLoadDialogTitle() As String
+            Get
+                Return ResourceManager.GetString("ProjectLoadDialogTitle", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to The project could not be saved..
+        '''</summary>
+        Friend ReadOnly Property ProjectSaveFailed() As String
+            Get
+                Return ResourceManager.GetString("ProjectSaveFailed", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to {0} exists already. Replace it?.
+        '''</summary>
+        Friend ReadOnly Property ProjectSaveOverwrite() As String
+            Get
+                Return ResourceManager.GetString("ProjectSaveOverwrite", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to .ACO.
+        '''</summary>
+        Friend ReadOnly Property Str_Aco_File_Extension() As String
+            Get
+                Return ResourceManager.GetString("Str_Aco_File_Extension", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to .XML.
+        '''</summary>
+        Friend ReadOnly Property Str_Palette_File_Extension() As String
+            Get
+                Return ResourceManager.GetString("Str_Palette_File_Extension", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to {0}: {1} / {2} / {3}{4}.
+        '''</summary>
+        Friend ReadOnly Property Str_ColorSystemToolTip() As String
+            Get
+                Return ResourceManager.GetString("Str_ColorSystemToolTip", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to  / {0}.
+        '''</summary>
+        Friend ReadOnly Property Str_ColorSystemValue4ToolTip() As String
+            Get
+                Return ResourceManager.GetString("Str_ColorSystemValue4ToolTip", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to {0}: {1}.
+        '''</summary>
+        Friend ReadOnly Property Str_LabelValue_TooltipText() As String
+            Get
+                Return ResourceManager.GetString("Str_LabelValue_TooltipText", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to : .
+        '''</summary>
+        Friend ReadOnly Property Str_LabelValueSeparator() As String
+            Get
+                Return ResourceManager.GetString("Str_LabelValueSeparator", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to btnPaletteColor.
+        '''</summary>
+        Friend ReadOnly Property Str_UltraButtonNamePrefix() As String
+            Get
+                Return ResourceManager.GetString("Str_UltraButtonNamePrefix", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Loading textures....
+        '''</summary>
+        Friend ReadOnly Property TexturesLoading() As String
+            Get
+                Return ResourceManager.GetString("TexturesLoading", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to UILayoutAllUsers.bin.
+        '''</summary>
+        Friend ReadOnly Property UIAllUsersLayoutFileName() As String
+            Get
+                Return ResourceManager.GetString("UIAllUsersLayoutFileName", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to UILayoutCurrentUser.bin.
+        '''</summary>
+        Friend ReadOnly Property UICurrentUsersLayoutFileName() As String
+            Get
+                Return ResourceManager.GetString("UICurrentUsersLayoutFileName", resourceCulture)
+            End Get
+        End Property
+        
+        '''<summary>
+        '''  Looks up a localized string similar to Fit width.
+        '''</summary>
+        Friend ReadOnly Property ZoomFitWidth() As String
+            Get
+                Return ResourceManager.GetString("ZoomFitWidth", resourceCulture)
+            End Get
+        End Property
     End Module
 End Namespace
