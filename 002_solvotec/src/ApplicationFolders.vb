@@ -32,9 +32,9 @@ Public NotInheritable Class ApplicationFolders
 	''' </summary>
 	Private Shared Function MoveDir(ByVal a As String, ByVal b As String) As Boolean
 		Try
-			If My.Computer.FileSystem.DirectoryExists(a) Then
-				My.Computer.FileSystem.MoveDirectory(a, b, True)
-			End If
+			' With no old folder there is nothing to move, and the new one is used.
+			If Not My.Computer.FileSystem.DirectoryExists(a) Then Return True
+			My.Computer.FileSystem.MoveDirectory(a, b, True)
 			Return Not My.Computer.FileSystem.DirectoryExists(a) _
 			  And My.Computer.FileSystem.DirectoryExists(b)
 		Catch ex As System.Exception
@@ -77,7 +77,7 @@ Public NotInheritable Class ApplicationFolders
 	Private Shared Function GetProgramDataFolder(ByVal Folder As String) As String
 		Return My.Computer.FileSystem.CombinePath( _
 			SpecialFolders.CommonFolders.CommonAppDataPath,
-			String.Format("{0}\{1}{2}", Folder, My.Application.Info.ProductName, If(IsRunningAsAdmin(), "_Admin", String.Empty)))
+			Path.Combine(Folder, My.Application.Info.ProductName & If(IsRunningAsAdmin(), "_Admin", String.Empty)))
 	End Function
 
 
@@ -91,7 +91,7 @@ Public NotInheritable Class ApplicationFolders
 	''' </summary>
 	Public Const Projects As String = "Projects"
 	Public Const ImageLibrary As String = "ImageLibrary"
-	Public Const ThemeTemplateIndesigns As String = "Templates\Indesign"
+	Public Shared ReadOnly ThemeTemplateIndesigns As String = Path.Combine("Templates", "Indesign")
 
 	Public Shared ReadOnly Property Help() As String
 		Get
@@ -152,7 +152,7 @@ Public NotInheritable Class ApplicationFolders
 	Private Shared Function GetMyDocumentsFolder(ByVal Folder As String) As String
 		Return My.Computer.FileSystem.CombinePath( _
 			MyDocuments,
-			String.Format("{0}\{1}", Folder, My.Application.Info.ProductName))
+			Path.Combine(Folder, My.Application.Info.ProductName))
 	End Function
 
 End Class

@@ -309,7 +309,9 @@ Partial Public Class FotomakrProject
 			Dim tmpBitmap = New Bitmap(currentScene.Width, currentScene.Height, PixelFormat.Format24bppRgb)
 			Using theGraphics As Graphics = Graphics.FromImage(tmpBitmap)
 				Dim theDrawMode = If(Antialias, LanraRa.DrawModeEnum.AntiAlias, LanraRa.DrawModeEnum.Normal)
-				Dim lastError = currentScene.Draw(theGraphics.GetHdc, 0, 0, currentScene.Width, currentScene.Height, theDrawMode, Rectangle)
+				Dim hdc = theGraphics.GetHdc()
+				Dim lastError = currentScene.Draw(hdc, 0, 0, currentScene.Width, currentScene.Height, theDrawMode, Rectangle)
+				theGraphics.ReleaseHdc(hdc)
 			End Using
 			Return tmpBitmap
 		Catch ex As ArgumentException
@@ -333,6 +335,7 @@ Partial Public Class FotomakrProject
 				Dim theDrawMode = If(AntiAlias, LanraRa.DrawModeEnum.AntiAlias, LanraRa.DrawModeEnum.Normal)
 				Dim theNativeGraphicsHandle = theGraphics.GetHdc()
 				Dim lastError = currentScene.Draw(theNativeGraphicsHandle, 0, 0, Width, Height, theDrawMode, Rectangle)
+				theGraphics.ReleaseHdc(theNativeGraphicsHandle)
 			End Using
 
 			' The picture box is resized to the rendered size, so the zoom decides the control
@@ -382,7 +385,9 @@ Partial Public Class FotomakrProject
 		Dim lastError = ErrorCode.Success
 		Using theGraphics As Graphics = Graphics.FromImage(tmpBitmap)
 			theGraphics.FillRectangle(Brushes.White, 0, 0, PictureBox.Width, PictureBox.Height)
-			lastError = theImage.Draw(theGraphics.GetHdc, 0, 0, PictureBox.Width, PictureBox.Height, DrawMode)
+			Dim hdc = theGraphics.GetHdc()
+			lastError = theImage.Draw(hdc, 0, 0, PictureBox.Width, PictureBox.Height, DrawMode)
+			theGraphics.ReleaseHdc(hdc)
 		End Using
 		If lastError = ErrorCode.Success Then
 			PictureBox.Image = tmpBitmap
@@ -407,7 +412,9 @@ Partial Public Class FotomakrProject
 		Dim tmpBitmap = New Bitmap(Width, Height, PixelFormat.Format24bppRgb)
 		If lastError = ErrorCode.Success Then
 			Using theGraphics As Graphics = Graphics.FromImage(tmpBitmap)
-				lastError = theImage.Draw(theGraphics.GetHdc, 0, 0, Width, Height, DrawModeEnum.Normal)
+				Dim hdc = theGraphics.GetHdc()
+				lastError = theImage.Draw(hdc, 0, 0, Width, Height, DrawModeEnum.Normal)
+				theGraphics.ReleaseHdc(hdc)
 			End Using
 		End If
 		If lastError = ErrorCode.Success Then
@@ -443,7 +450,9 @@ Partial Public Class FotomakrProject
 				theGraphics = Graphics.FromImage(tmpBitmap)
 				Try
 					theGraphics.FillRectangle(Brushes.White, 0, 0, PictureBox.Width, PictureBox.Height)
-					lastError = theImage.Draw(theGraphics.GetHdc, 0, 0, PictureBox.Width, PictureBox.Height, DrawModeEnum.Normal)
+					Dim hdc = theGraphics.GetHdc()
+					lastError = theImage.Draw(hdc, 0, 0, PictureBox.Width, PictureBox.Height, DrawModeEnum.Normal)
+					theGraphics.ReleaseHdc(hdc)
 				Finally
 					If Not theGraphics Is Nothing Then theGraphics.Dispose()
 				End Try

@@ -9,6 +9,26 @@ Partial Public Class MainWindow
     Public Sub New()
         InitializeComponent()
         _RecentProjects = New RecentProjects(RecentProjects.RecentFileName)
+        _NewInstallerSplashScreen = New DevExpress.XtraSplashScreen.SplashScreenManager(Me, GetType(WaitForm), True, True)
+        ' The window hears the project's messages (a new photo selected) through the pool.
+        SuperPoolClients.AddClient(WinKey, Me)
+        AddHandler Load, AddressOf MainWindow_Load
+        AddHandler Load, AddressOf MainWindow_StartUp
+        AddHandler KeyDown, AddressOf MainWindow_KeyDown
+        AddHandler KeyUp, AddressOf MainWindow_KeyUp
+        AddHandler FormClosing, AddressOf Me_FormClosing
+        AddHandler ResizeBegin, AddressOf MainWindow_ResizeBegin
+        AddHandler ResizeEnd, AddressOf MainWindow_ResizeEnd
+        AddHandler DragEnter, AddressOf MainWindow_DragEnter
+        AddHandler DragOver, AddressOf MainWindow_DragOver
+        AddHandler DragDrop, AddressOf MainWindow_DragDrop
+    End Sub
+
+    ''' <summary>After the window's own load: the zoom scale, then the program's start-up.</summary>
+    Private Sub MainWindow_StartUp(ByVal sender As Object, ByVal e As EventArgs)
+        InitializeZoomLevels()
+        ApplicationStartUp()
+        IsStartingUp = False
     End Sub
 
 #Region "State"
@@ -48,7 +68,7 @@ Partial Public Class MainWindow
     ' Flags that keep handlers from reacting to values the code itself sets.
     Private Property ProjectChanging As Boolean
     Private Property EnableEvents As Boolean
-    Private Property IsStartingUp As Boolean
+    Private Property IsStartingUp As Boolean = True
     Private UserIsDraggingTrackbar As Boolean
     Private UserIsEnteringTextureValue As Boolean
     Private IsResizing As Boolean
@@ -148,6 +168,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub UpdateBackgroundsListView()
+        If Project Is Nothing Then Return
         FlowLayoutTexturesFromProject(Project, UltraProgressBar)
     End Sub
 

@@ -260,7 +260,7 @@ Partial Public Class MainWindow
             ' has a file to read.
             If My.Computer.FileSystem.FileExists(LastUsedProjectFile) = False Then
                 ' Only the saved file carries over; this instance is disposed at End Using.
-                Using NewProject As New FotomakrProject(_NewInstallerSplashScreen) With {.FolderTextures = String.Format("Folder_Textures", ProjectDirectory, "Textures")}
+                Using NewProject As New FotomakrProject(_NewInstallerSplashScreen) With {.FolderTextures = My.Computer.FileSystem.CombinePath(ProjectDirectory, "Textures")}
                     NewProject.SaveAs(LastUsedProjectFile)
                 End Using
 
@@ -274,7 +274,7 @@ Partial Public Class MainWindow
 
             ' With no photo loaded, the default object thumbnails from the application folder are
             ' shown instead.
-            If Project.Scene Is Nothing Then
+            If Project Is Nothing OrElse Project.Scene Is Nothing Then
 
                 Dim SourceObjectThumbs As String = My.Computer.FileSystem.CombinePath(My.Application.Info.DirectoryPath, "Source_object_Thumbs")
 
@@ -294,7 +294,7 @@ Partial Public Class MainWindow
             UpdateSelectedAccessoire()
 
             ' Projekt geladen und aktiev > Ok um Objekte und Background zu connecten
-            If Not Project.Scene Is Nothing Then
+            If Project IsNot Nothing AndAlso Project.Scene IsNot Nothing Then
 
                 ApplicationConnectObjectsAndBackgrounds()
                 ApplicationShowProject(Project)
@@ -575,6 +575,7 @@ Partial Public Class MainWindow
 #End Region
 
     Private Sub ClearSelectedObjectHighlight()
+        If Project Is Nothing OrElse Project.Scene Is Nothing OrElse Project.Scene.Objects(CInt(SelectedObjectId)) Is Nothing Then Exit Sub
         Project.Scene.Objects(CInt(SelectedObjectId)).Highlight(False)
 
         SendMessage(FotoMakrMessage.RedrawFoto, Project)

@@ -168,7 +168,11 @@ Public NotInheritable Class SpecialFolders
             Return LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders", False).GetValue("Common Administrative Tools").ToString
         End Function
         Public Shared Function CommonAppDataPath() As String
-            Return LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders", False).GetValue("Common AppData").ToString
+            ' Without Windows' shell folder key (Mono on Linux), the user's application data folder
+            ' holds the program data.
+            Dim shellFolders As RegistryKey = LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders", False)
+            If shellFolders Is Nothing Then Return Environment.GetFolderPath(Environment.SpecialFolder.ApplicationData)
+            Return shellFolders.GetValue("Common AppData").ToString
         End Function
         Public Shared Function CommonDesktopPath() As String
             Return LocalMachine.OpenSubKey("Software\Microsoft\Windows\CurrentVersion\Explorer\Shell Folders", False).GetValue("Common Desktop").ToString

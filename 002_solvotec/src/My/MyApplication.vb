@@ -66,9 +66,9 @@ Partial Friend Class MyApplication
             MessageBox.Show(ex.ToString, Me.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
 
-        ' The trailing "\.." makes this the parent folder of ThemeTemplateIndesigns, so that
+        ' The trailing ".." makes this the parent folder of ThemeTemplateIndesigns, so that
         ' folder itself is not created here.
-        folder = My.Computer.FileSystem.CombinePath(ApplicationFolders.MyDocumentsApplication, ApplicationFolders.ThemeTemplateIndesigns + "\..")
+        folder = My.Computer.FileSystem.CombinePath(ApplicationFolders.MyDocumentsApplication, IO.Path.Combine(ApplicationFolders.ThemeTemplateIndesigns, ".."))
         Try
             If Not My.Computer.FileSystem.DirectoryExists(folder) Then
                 My.Computer.FileSystem.CreateDirectory(folder)

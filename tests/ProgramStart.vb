@@ -1,0 +1,32 @@
+Imports System.Reflection
+
+''' <summary>
+''' Runs the program's start as the application framework does: the application's Startup
+''' handler, then the main window shown (its Load runs the start-up). The test host's HOME is
+''' its own (test.runsettings); Clean removes what an earlier start left there.
+''' </summary>
+Public Module ProgramStart
+    Public Sub Clean()
+        Dim home = Environment.GetEnvironmentVariable("HOME")
+        For Each folder In {Path.Combine(home, "Database"), Path.Combine(home, ".config", "Database"), Path.Combine(home, ".local", "share")}
+            If Directory.Exists(folder) Then Directory.Delete(folder, True)
+        Next
+    End Sub
+
+    Public Function StartMainWindow() As solvotec.MainWindow
+        Dim application As New solvotec.My.MyApplication()
+        GetType(solvotec.My.MyApplication).GetMethod("MyApplication_Startup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(application, {application, Nothing})
+        Dim window As New solvotec.MainWindow()
+        window.Show()
+        System.Windows.Forms.Application.DoEvents()
+        Return window
+    End Function
+
+    ''' <summary>Unlocks the program as a licence would, for a test that begins behind the gate.</summary>
+    Public Sub License(ByVal Licensed As Boolean)
+        Const Module_ As String = "4a2c9dda6fcabebab0436840c23b11d3ddd9c725c6b46419b89fd2ead5e7bbb3"
+        e53sGDWUquTZ2BGJMby.eutILNWPPrm9fif6OtH.eT8Ly09XRq.ebPYRNrvyH = If(Licensed, IntelliLock.Licensing.LicenseStatus.Licensed, IntelliLock.Licensing.LicenseStatus.Unlicensed)
+        solvotec.RegPlus.MyProtectionTabelle.Remove(Module_)
+        If Licensed Then solvotec.RegPlus.MyProtectionTabelle.Add(Module_)
+    End Sub
+End Module
