@@ -30,3 +30,26 @@ Public Module ProgramStart
         If Licensed Then solvotec.RegPlus.MyProtectionTabelle.Add(Module_)
     End Sub
 End Module
+
+''' <summary>
+''' Fills and confirms a dialog the program shows: the action runs on the first form of type T
+''' that opens, from a timer of the dialog's own message loop.
+''' </summary>
+Public Module Dialogs
+    Public Sub WhenShown(Of T As Form)(ByVal action As Action(Of T))
+        Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
+        AddHandler timer.Tick, Sub()
+                                   Dim dialog = System.Windows.Forms.Application.OpenForms.OfType(Of T)().FirstOrDefault()
+                                   If dialog Is Nothing Then Return
+                                   timer.Stop()
+                                   timer.Dispose()
+                                   action(dialog)
+                               End Sub
+        timer.Start()
+    End Sub
+
+    ''' <summary>Calls a private member of the window, as its own handlers do.</summary>
+    Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args As Object()) As Object
+        Return target.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, args.Select(Function(a) a.GetType()).ToArray(), Nothing).Invoke(target, args)
+    End Function
+End Module

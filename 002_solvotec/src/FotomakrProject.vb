@@ -373,7 +373,7 @@ Partial Public Class FotomakrProject
 
 
 	Public Shared Sub DrawFotoThumb(ByVal PictureBox As Infragistics.Win.UltraWinEditors.UltraPictureBox, ByVal SceneFilename As String, ByVal DrawMode As LanraRa.DrawModeEnum)
-		If RegPlus.MyProtectionTabelle.Contains("4a2c9dda6fcabebab0436840c23b11d3ddd9c725c6b46419b89fd2ead5e7bbb3") Then
+		If Not RegPlus.MyProtectionTabelle.Contains("4a2c9dda6fcabebab0436840c23b11d3ddd9c725c6b46419b89fd2ead5e7bbb3") Then
 			Exit Sub
 		End If
 		' The thumbnail is drawn on white and only replaces the current image when drawing
@@ -400,7 +400,7 @@ Partial Public Class FotomakrProject
 
 
 	Sub DrawObjectThumb(ByVal PictureBox As Infragistics.Win.UltraWinEditors.UltraPictureBox, ByVal ObjectId As Short)
-		If RegPlus.MyProtectionTabelle.Contains("4a2c9dda6fcabebab0436840c23b11d3ddd9c725c6b46419b89fd2ead5e7bbb3") Then
+		If Not RegPlus.MyProtectionTabelle.Contains("4a2c9dda6fcabebab0436840c23b11d3ddd9c725c6b46419b89fd2ead5e7bbb3") Then
 			Exit Sub
 		End If
 		' The bitmap is 3 pixels smaller in each direction, for example a 100 × 80 box gives 97 ×
@@ -852,17 +852,19 @@ Partial Public Class FotomakrProject
 							 MessageBoxButtons.YesNo, MessageBoxIcon.Question, MessageBoxDefaultButton.Button2) = Windows.Forms.DialogResult.Yes
 				If Not ForceSave Then Return False
 			End If
+			' The project is serialized first, so a failure leaves the old file as it was.
+			Dim mySerializer = New System.Xml.Serialization.XmlSerializer(GetType(FotomakrProject))
+			Dim serialized As New MemoryStream()
+			Using myFileStream As TextWriter = New StreamWriter(serialized)
+				mySerializer.Serialize(myFileStream, Project)
+				myFileStream.Close()
+			End Using
 			If My.Computer.FileSystem.FileExists(Project.ProjectFileName) And ForceSave Then
 				My.Computer.FileSystem.DeleteFile(Project.ProjectFileName)
 			End If
-
-			Dim mySerializer = New System.Xml.Serialization.XmlSerializer(GetType(FotomakrProject))
-			Using myFileStream As TextWriter = New StreamWriter(Project.ProjectFileName)
-				mySerializer.Serialize(myFileStream, Project)
-				myFileStream.Close()
-				Project.Changed = False
-				Return True
-			End Using
+			File.WriteAllBytes(Project.ProjectFileName, serialized.ToArray())
+			Project.Changed = False
+			Return True
 		Catch ex As Exception
 			MessageBox.Show(ex.ToString, My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
 			Return False
@@ -933,7 +935,7 @@ Partial Public Class FotomakrProject
 	End Function
 
 	Shared Function CurrentChangesSaved(Project As FotomakrProject, ShowMessageToSave As Boolean) As Boolean
-		If RegPlus.MyProtectionTabelle.Contains("4a2c9dda6fcabebab0436840c23b11d3ddd9c725c6b46419b89fd2ead5e7bbb3") Then
+		If Not RegPlus.MyProtectionTabelle.Contains("4a2c9dda6fcabebab0436840c23b11d3ddd9c725c6b46419b89fd2ead5e7bbb3") Then
 			Exit Function
 		End If
 		' Returns True when the caller may go on: nothing changed, the user chose No, or saved, or

@@ -22,6 +22,12 @@ Partial Public Class MainWindow
         AddHandler DragEnter, AddressOf MainWindow_DragEnter
         AddHandler DragOver, AddressOf MainWindow_DragOver
         AddHandler DragDrop, AddressOf MainWindow_DragDrop
+        AddHandler FormClosed, Sub() RemoveHandler Application.Idle, AddressOf Application_Idle
+    End Sub
+
+    ''' <summary>Whenever the program is idle, the tabs, panels and buttons follow the state.</summary>
+    Private Sub Application_Idle(ByVal sender As Object, ByVal e As EventArgs)
+        TabChanged(sender, e)
     End Sub
 
     ''' <summary>After the window's own load: the zoom scale, then the program's start-up.</summary>

@@ -237,7 +237,7 @@ Partial Public Class MainWindow
             ' Changes Register
             AddHandler MouseWheel, AddressOf MainWindow_MouseWheel
 
-            AddHandler Application.Idle, AddressOf TabChanged
+            AddHandler Application.Idle, AddressOf Application_Idle
 
             ' TextBoxes
             AddHandler Me.txtProjectTitle.TextChanged, AddressOf EditProject
@@ -425,7 +425,12 @@ Partial Public Class MainWindow
 
             LastProgramState = ProgramState
 
-            Project = New solvotec.FotomakrProject(_NewInstallerSplashScreen) With {.Title = "New_Project", .Description = "This_is_my_new_Project", .FolderFotos = "", .FolderTextures = ""}
+            ' The new project takes the photo folder, title and description the user gives.
+            Using NewProjectDialog As New NewProject
+                If NewProjectDialog.ShowDialog(Me) <> DialogResult.OK Then Exit Sub
+                Project = New solvotec.FotomakrProject(_NewInstallerSplashScreen) With {.Title = NewProjectDialog.Title, .Description = NewProjectDialog.Description, .FolderFotos = NewProjectDialog.FolderScenes, .FolderTextures = ""}
+            End Using
+            SetUserInterfaceToProject()
 
         End If
 
@@ -482,12 +487,16 @@ Partial Public Class MainWindow
                     newProject = solvotec.FotomakrProject.Load(lastFile, Me, UltraProgressBar, _NewInstallerSplashScreen)
 
                 Catch ex As Exception
-                    ' A load failure is not shown; an empty project bound to the chosen file name
+                    ' A load failure is shown; an empty project bound to the chosen file name
                     ' replaces the current one.
+                    MessageBox.Show(ex.Message, My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
                     newProject = New FotomakrProject(_NewInstallerSplashScreen) With {.ProjectFileName = lastFile, .MyClientNumberOnline = My.Settings.MyClientNumberOnline}
                 End Try
 
                 Project = newProject
+                SetUserInterfaceToProject()
+                UpdateBackgroundsListView()
+                ApplicationShowProject(Project)
 
             End If
 

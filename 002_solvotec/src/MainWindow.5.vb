@@ -278,7 +278,13 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub EditProject(ByVal sender As Object, ByVal e As System.EventArgs)
-        If ThrottleTimer.Elapsed(308) Then
+        If ThrottleTimer.Elapsed(308) Then TakeOverProjectFields()
+    End Sub
+
+    ''' <summary>
+    ''' Copies the text boxes into the project; a changed texture folder that exists is read again.
+    ''' </summary>
+    Private Sub TakeOverProjectFields()
             If CheckFolderData() Then Exit Sub
 
             Dim FotoItemsChanged As Boolean
@@ -288,6 +294,7 @@ Partial Public Class MainWindow
                 .Title = txtProjectTitle.Text
                 .Description = txtProjectDescription.Text
                 FotoItemsChanged = .FolderFotos <> txtProjectPROFolderFotos.Text
+                .FolderFotos = txtProjectPROFolderFotos.Text
                 TexturesChanged = .FolderTextures <> txtProjectFolderTextures.Text
                 .FolderTextures = txtProjectFolderTextures.Text
 
@@ -316,7 +323,6 @@ Partial Public Class MainWindow
                     End If
                 End If
             End With
-        End If
     End Sub
 
     Private Sub btnFinished_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFinished.Click
@@ -324,6 +330,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub btnFinished_Click()
+        TakeOverProjectFields()
         Dim SavedOK As Boolean = Project.Save()
 
         ' If the save fails, the project and state go back to the copies taken before editing. If

@@ -504,7 +504,9 @@ Partial Public Class MainWindow
         End If
 
         ' The smaller ratio keeps the whole photo visible. An 800x600 panel and a 1600x900 photo
-        ' give Min(0.5, 0.667) = 0.5.
+        ' give Min(0.5, 0.667) = 0.5. A photo or panel without a size (not read, not laid out)
+        ' is shown at 1.0.
+        If width <= 0 OrElse height <= 0 OrElse pictureWidth <= 0 OrElse pictureHeight <= 0 Then Return 1.0
         Return Math.Min(width / pictureWidth, height / pictureHeight)
     End Function
 
@@ -520,6 +522,7 @@ Partial Public Class MainWindow
                 pictureWidth = Scene.ReadInfo(Project.Fotos(Project.SelectedFotoKey).FileName).Width
             End If
         End If
+        If width <= 0 OrElse pictureWidth <= 0 Then Return 1.0
         Return width / pictureWidth
     End Function
 

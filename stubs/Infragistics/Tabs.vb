@@ -128,7 +128,7 @@ Namespace Win.UltraWinTabControl
 
         ''' <summary>Puts the pages of the visible tabs into the tab control, in their order.</summary>
         Friend Sub ShowTabs()
-            Dim selected = MyBase.SelectedTab
+            Dim selected = If(SelectedIndex >= 0 AndAlso SelectedIndex < TabPages.Count, TabPages(SelectedIndex), Nothing)
             Dim wanted = DirectCast(Tabs, IEnumerable).Cast(Of UltraTab)().Where(Function(t) t.Visible).Select(Function(t) DirectCast(t.TabPage, TabPage)).ToList()
             If wanted.SequenceEqual(TabPages.Cast(Of TabPage)()) Then Return
             TabPages.Clear()

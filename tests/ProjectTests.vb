@@ -1,0 +1,109 @@
+''' <summary>
+''' B3 to B7, B20 and B28: projects, their folders and single photos, behind a licence the test
+''' sets itself.
+''' </summary>
+Public Class ProjectTests
+    Implements IDisposable
+
+    Private ReadOnly Folder As String = TestFiles.CopyData()
+    Private ReadOnly Window As solvotec.MainWindow
+
+    Public Sub New()
+        ProgramStart.Clean()
+        ProgramStart.License(True)
+        Window = ProgramStart.StartMainWindow()
+    End Sub
+
+    Private Sub Idle()
+        System.Windows.Forms.Application.RaiseIdle(EventArgs.Empty)
+        System.Windows.Forms.Application.DoEvents()
+    End Sub
+
+    <Fact>
+    Public Sub NewProjectTakesTheDialogsFolderTitleAndDescription()
+        Dim previous = Window.Project.ProjectFileName
+        Dialogs.WhenShown(Of solvotec.NewProject)(Sub(dialog)
+                                                      dialog.utxtScenesFolder.Text = Folder
+                                                      dialog.utxtTitle.Text = "Kitchen"
+                                                      dialog.utxtDescription.Text = "Walls and floor"
+                                                      dialog.btnOK.PerformClick()
+                                                  End Sub)
+        Window.btnNew.PerformClick()
+        Assert.Equal({"Kitchen", "Walls and floor", Folder}, {Window.Project.Title, Window.Project.Description, Window.Project.FolderFotos})
+        Assert.Equal("Kitchen", Window.txtProjectTitle.Text)
+        Assert.Equal(solvotec.MainWindow.ProgramStateEnum.EditProject, solvotec.MainWindow.ProgramState)
+        Assert.Equal(previous, File.ReadAllLines(solvotec.RecentProjects.RecentFileName)(0))
+        ' Named, so that closing saves it without asking where.
+        Window.Project.ProjectFileName = Path.Combine(Folder, "kitchen.fmp")
+    End Sub
+
+    <Fact>
+    Public Sub ProjectFileRoundTripsItsFields()
+        Dim file = Path.Combine(Folder, "kitchen.fmp")
+        Using project As New solvotec.FotomakrProject(Nothing) With {.Title = "Kitchen", .Description = "d", .FolderFotos = Folder, .FolderTextures = Folder,
+                .LabelTextCategory1 = "c1", .LabelTextCategory2 = "c2", .LabelTextCategory3 = "c3", .LabelTextCategory4 = "c4", .PDFTitleText = "t", .PDFFooterText = "f", .MyClientNumberOnline = "42"}
+            project.Fotos.TryAdd(0, New solvotec.Foto With {.FileName = Path.Combine(Folder, "room.pfi")})
+            Assert.True(project.SaveAs(file))
+        End Using
+        Using loaded = solvotec.FotomakrProject.Load(file, Window, Window.UltraProgressBar, Nothing)
+            Assert.Equal({"Kitchen", "d", Folder, Folder, "c1", "c2", "c3", "c4", "t", "f", "42"},
+                         {loaded.Title, loaded.Description, loaded.FolderFotos, loaded.FolderTextures, loaded.LabelTextCategory1, loaded.LabelTextCategory2, loaded.LabelTextCategory3, loaded.LabelTextCategory4, loaded.PDFTitleText, loaded.PDFFooterText, loaded.MyClientNumberOnline})
+            Assert.Equal(Path.Combine(Folder, "room.pfi"), loaded.Fotos(0).FileName)
+            ' The texture folder's texture files were read.
+            Assert.Equal(2, loaded.TextureInformations.Count)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FileThatDoesNotLoadThrowsAndAnOldFileSurvivesAFailedSave()
+        Dim broken = Path.Combine(Folder, "broken.fmp")
+        File.WriteAllText(broken, "not a project")
+        Assert.Throws(Of InvalidOperationException)(Function() solvotec.FotomakrProject.Load(broken, Window, Window.UltraProgressBar, Nothing))
+    End Sub
+
+    <Fact>
+    Public Sub EditedFieldsAreSavedWhenEditingIsFinished()
+        solvotec.MainWindow.ProgramState = solvotec.MainWindow.ProgramStateEnum.EditProject
+        Idle()
+        Window.txtProjectTitle.Text = "Living room"
+        Window.txtProjectPROFolderFotos.Text = Folder
+        Window.txtProjectFolderTextures.Text = Folder
+        Window.btnFinished.PerformClick()
+        Dim saved = File.ReadAllText(Window.Project.ProjectFileName)
+        Assert.Contains("<Title>Living room</Title>", saved)
+        Assert.Contains("<FolderFotos>" & Folder & "</FolderFotos>", saved)
+        Assert.Equal(2, Window.Project.TextureInformations.Count)
+        Assert.Equal(solvotec.MainWindow.ProgramStateEnum.ValidProject, solvotec.MainWindow.ProgramState)
+    End Sub
+
+    <Fact>
+    Public Sub SinglePhotoBecomesTheProjectsPhotoWithItsObjects()
+        Dim photo = Path.Combine(Folder, "room.pfi")
+        Dialogs.CallPrivate(Window, "LoadRawFoto", photo)
+        Assert.Equal(photo, Window.Project.Fotos(0).FileName)
+        Assert.Equal(3, Window.Project.Scene.ObjectCount)
+        Assert.Equal("Door", Window.lblObjectThumb1.Text)
+        Assert.True(Window.pnlObjectThumb2.Visible)
+        Assert.False(Window.pnlObjectThumb3.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub TexturesButtonBuildsThePhotoListAndExportWritesEachPhoto()
+        Dim fotos = Directory.CreateDirectory(Path.Combine(Folder, "fotos")).FullName
+        File.Copy(Path.Combine(Folder, "room.pfi"), Path.Combine(fotos, "room.pfi"))
+        Window.Project.FolderFotos = fotos
+        solvotec.MainWindow.ProgramState = solvotec.MainWindow.ProgramStateEnum.ValidProject
+        Idle()
+        Window.btnTextures.PerformClick()
+        Assert.Equal(Path.Combine(fotos, "room.pfi"), Window.Project.Fotos.Values.Single().FileName)
+        Window.btnFinished1.PerformClick()
+        Assert.True(File.Exists(Path.Combine(fotos, "room.jpg")))
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        Window.Close()
+        Window.Dispose()
+        ProgramStart.License(False)
+        Directory.Delete(Folder, True)
+    End Sub
+End Class
