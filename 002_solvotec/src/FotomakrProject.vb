@@ -321,6 +321,8 @@ Partial Public Class FotomakrProject
 		End Try
 	End Function
 
+	' The pictures shown on screen are 32-bit: on Mono a 24-bit bitmap that a device context was
+	' taken from is not drawn on screen afterwards.
 	Private Sub DrawSceneWholeScene(ByVal PictureBox As Infragistics.Win.UltraWinEditors.UltraPictureBox, ByVal Width As Integer, ByVal Height As Integer, ByVal AntiAlias As Boolean, ByRef Rectangle As LanraRa.Rect)
 		If Not RegPlus.MyProtectionTabelle.Contains("4a2c9dda6fcabebab0436840c23b11d3ddd9c725c6b46419b89fd2ead5e7bbb3") Then
 			Exit Sub
@@ -330,7 +332,7 @@ Partial Public Class FotomakrProject
 			' A zero width or height exits before a bitmap is created.
 			If currentScene Is Nothing OrElse Width = 0 OrElse Height = 0 Then Exit Sub
 
-			Dim tmpBitmap = New Bitmap(Width, Height, PixelFormat.Format24bppRgb)
+			Dim tmpBitmap = New Bitmap(Width, Height, PixelFormat.Format32bppArgb)
 			Using theGraphics As Graphics = Graphics.FromImage(tmpBitmap)
 				Dim theDrawMode = If(AntiAlias, LanraRa.DrawModeEnum.AntiAlias, LanraRa.DrawModeEnum.Normal)
 				Dim theNativeGraphicsHandle = theGraphics.GetHdc()
@@ -378,7 +380,7 @@ Partial Public Class FotomakrProject
 		End If
 		' The thumbnail is drawn on white and only replaces the current image when drawing
 		' succeeds.
-		Dim tmpBitmap = New Bitmap(PictureBox.Width, PictureBox.Height, PixelFormat.Format24bppRgb)
+		Dim tmpBitmap = New Bitmap(PictureBox.Width, PictureBox.Height, PixelFormat.Format32bppArgb)
 		Dim theImage = New LanraRa.Image
 		theImage.Read(SceneFilename, ImageTypeEnum.SceneThumb)
 
@@ -409,7 +411,7 @@ Partial Public Class FotomakrProject
 		Dim Height = PictureBox.Height - 3
 		Dim theImage = New LanraRa.Image
 		Dim lastError = theImage.Read(SelectedFotoFilename, ObjectId)
-		Dim tmpBitmap = New Bitmap(Width, Height, PixelFormat.Format24bppRgb)
+		Dim tmpBitmap = New Bitmap(Width, Height, PixelFormat.Format32bppArgb)
 		If lastError = ErrorCode.Success Then
 			Using theGraphics As Graphics = Graphics.FromImage(tmpBitmap)
 				Dim hdc = theGraphics.GetHdc()

@@ -197,13 +197,17 @@ Namespace Win.Misc
             Next
         End Sub
 
-        Private Sub Container_Changed(sender As Object, e As EventArgs) Handles _ContainerControl.Resize
-            If _Suspended = 0 Then PerformLayout(False)
+        ''' <summary>The container lays out again when it is resized or a child comes, goes, shows or hides.</summary>
+        Private Sub Container_Layout(sender As Object, e As LayoutEventArgs) Handles _ContainerControl.Layout
+            If _Suspended > 0 OrElse _Laying Then Return
+            _Laying = True
+            Try
+                PerformLayout(False)
+            Finally
+                _Laying = False
+            End Try
         End Sub
-
-        Private Sub Container_ControlsChanged(sender As Object, e As ControlEventArgs) Handles _ContainerControl.ControlAdded, _ContainerControl.ControlRemoved
-            If _Suspended = 0 Then PerformLayout(False)
-        End Sub
+        Private _Laying As Boolean
     End Class
 
 End Namespace

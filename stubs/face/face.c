@@ -252,6 +252,15 @@ static void fill(void *graphics, uint32_t argb, int x, int y, int width, int hei
     }
 }
 
+/* An opaque colour: the highlight laid over the object's colour by the highlight's alpha. */
+static uint32_t blend(uint32_t under, uint32_t over)
+{
+    uint32_t a = over >> 24, result = 0xFF000000u;
+    for (int shift = 0; shift < 24; shift += 8)
+        result |= ((((over >> shift) & 0xFF) * a + ((under >> shift) & 0xFF) * (255 - a)) / 255) << shift;
+    return result;
+}
+
 /* Paints every object of the scene, scaled from scene pixels onto x, y, width, height. */
 static void paintScene(void *graphics, FACEFILE *file, int x, int y, int width, int height)
 {
@@ -259,8 +268,8 @@ static void paintScene(void *graphics, FACEFILE *file, int x, int y, int width, 
         OBJECT *o = &file->objects[i];
         int left = x + (int)((long long)o->rc.left * width / file->width), top = y + (int)((long long)o->rc.top * height / file->height);
         int right = x + (int)((long long)o->rc.right * width / file->width), bottom = y + (int)((long long)o->rc.bottom * height / file->height);
-        fill(graphics, o->map.kind ? o->map.argb : o->argb, left, top, right - left, bottom - top);
-        if (o->highlighted) fill(graphics, o->highlight, left, top, right - left, bottom - top);
+        fill(graphics, o->highlighted ? blend(o->map.kind ? o->map.argb : o->argb, o->highlight) : o->map.kind ? o->map.argb : o->argb,
+             left, top, right - left, bottom - top);
     }
 }
 
