@@ -33,6 +33,7 @@ Partial Public Class MainWindow
     ''' <summary>After the window's own load: the zoom scale, then the program's start-up.</summary>
     Private Sub MainWindow_StartUp(ByVal sender As Object, ByVal e As EventArgs)
         InitializeZoomLevels()
+        ShowThumbEvents()
         ApplicationStartUp()
         IsStartingUp = False
     End Sub

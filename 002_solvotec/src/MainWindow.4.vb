@@ -577,7 +577,7 @@ Partial Public Class MainWindow
             Case Keys.Up, Keys.Down, Keys.Left, Keys.Right
                 Return True ' Say that anInputKey is a normal InputKey (it isn't really, though)
             Case Else
-                Return False
+                Return MyBase.IsInputKey(keyData)
         End Select
     End Function
 

@@ -11,7 +11,7 @@ Partial Public Class MainWindow
     Inherits System.Windows.Forms.Form
     Implements IFotoMakr
 
-    Private Shared ReadOnly HighlightColor As Color
+    Private Shared ReadOnly HighlightColor As Color = Color.FromArgb(127, 221, 184, 58)
     Private selectedObjectIdField As Short
     Private palettesField As Dictionary(Of String, Palette)
 #Region "Properties"
@@ -26,6 +26,8 @@ Partial Public Class MainWindow
             ' Every numbered thumb is re-highlighted here, so the old selection is cleared and
             ' only the thumb whose Tag equals the value stays lit.
             If VisualDesignOnly Then Return
+            ' -1 stands for no selection: every thumb loses its highlight.
+            If value = -1 Then selectedObjectIdField = -1
             For Each panel As UltraPanel In pnlObjectThumbs.ClientArea.Controls
                 For Each ctrl In panel.ClientArea.Controls
                     If ctrl.GetType() Is GetType(UltraPictureBox) Then
