@@ -4,15 +4,9 @@
 ''' the test sets itself.
 ''' </summary>
 Public Class MappingTests
-    Implements IDisposable
-
-    Private ReadOnly Folder As String = TestFiles.CopyData()
-    Private ReadOnly Window As solvotec.MainWindow
+    Inherits LicensedWindowTests
 
     Public Sub New()
-        ProgramStart.Clean()
-        ProgramStart.License(True)
-        Window = ProgramStart.StartMainWindow()
         Dialogs.CallPrivate(Window, "LoadRawFoto", Path.Combine(Folder, "room.pfi"))
     End Sub
 
@@ -95,11 +89,4 @@ Public Class MappingTests
         Assert.Contains("Object 1", Window.lblStatus.Text)
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Window.Project.ProjectFileName = Path.Combine(Folder, "room.fmp")
-        Window.Close()
-        Window.Dispose()
-        ProgramStart.License(False)
-        Directory.Delete(Folder, True)
-    End Sub
 End Class

@@ -53,3 +53,29 @@ Public Module Dialogs
         Return target.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, args.Select(Function(a) a.GetType()).ToArray(), Nothing).Invoke(target, args)
     End Function
 End Module
+
+''' <summary>
+''' Tests on the started main window, behind a licence the test sets itself, with the hand-made
+''' files of data/ in a folder of their own.
+''' </summary>
+Public MustInherit Class LicensedWindowTests
+    Implements IDisposable
+
+    Protected ReadOnly Folder As String = TestFiles.CopyData()
+    Protected ReadOnly Window As solvotec.MainWindow
+
+    Protected Sub New()
+        ProgramStart.Clean()
+        ProgramStart.License(True)
+        Window = ProgramStart.StartMainWindow()
+    End Sub
+
+    Public Sub Dispose() Implements IDisposable.Dispose
+        ' A project never saved gets a name, so that closing saves it without asking where.
+        If String.IsNullOrEmpty(Window.Project.ProjectFileName) Then Window.Project.ProjectFileName = Path.Combine(Folder, "project.fmp")
+        Window.Close()
+        Window.Dispose()
+        ProgramStart.License(False)
+        Directory.Delete(Folder, True)
+    End Sub
+End Class

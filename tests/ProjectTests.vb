@@ -3,16 +3,7 @@
 ''' sets itself.
 ''' </summary>
 Public Class ProjectTests
-    Implements IDisposable
-
-    Private ReadOnly Folder As String = TestFiles.CopyData()
-    Private ReadOnly Window As solvotec.MainWindow
-
-    Public Sub New()
-        ProgramStart.Clean()
-        ProgramStart.License(True)
-        Window = ProgramStart.StartMainWindow()
-    End Sub
+    Inherits LicensedWindowTests
 
     Private Sub Idle()
         System.Windows.Forms.Application.RaiseIdle(EventArgs.Empty)
@@ -33,8 +24,6 @@ Public Class ProjectTests
         Assert.Equal("Kitchen", Window.txtProjectTitle.Text)
         Assert.Equal(solvotec.MainWindow.ProgramStateEnum.EditProject, solvotec.MainWindow.ProgramState)
         Assert.Equal(previous, File.ReadAllLines(solvotec.RecentProjects.RecentFileName)(0))
-        ' Named, so that closing saves it without asking where.
-        Window.Project.ProjectFileName = Path.Combine(Folder, "kitchen.fmp")
     End Sub
 
     <Fact>
@@ -100,10 +89,4 @@ Public Class ProjectTests
         Assert.True(File.Exists(Path.Combine(fotos, "room.jpg")))
     End Sub
 
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Window.Close()
-        Window.Dispose()
-        ProgramStart.License(False)
-        Directory.Delete(Folder, True)
-    End Sub
 End Class
