@@ -23,8 +23,12 @@ Public NotInheritable Class ColorHelper
     End Function
 
     Public Shared Function HSBtosRGB(ByVal Value As HSB) As RGB
-        Dim colour = ColorTransformations.ColorFromAhsb(255, Value.Hue, Value.Saturation, Value.Brightness)
-        Return New RGB(colour.R, colour.G, colour.B)
+        Dim chroma As Double = Value.Brightness * Value.Saturation
+        Dim sector As Double = (Value.Hue Mod 360D) / 60.0
+        Dim middle As Double = chroma * (1 - Math.Abs(sector Mod 2 - 1))
+        Dim channels As Double() = {New Double() {chroma, middle, 0}, New Double() {middle, chroma, 0}, New Double() {0, chroma, middle}, New Double() {0, middle, chroma}, New Double() {middle, 0, chroma}, New Double() {chroma, 0, middle}}(CInt(Math.Floor(sector)))
+        Dim lowest As Double = Value.Brightness - chroma
+        Return New RGB(CInt(Math.Round((channels(0) + lowest) * 255)), CInt(Math.Round((channels(1) + lowest) * 255)), CInt(Math.Round((channels(2) + lowest) * 255)))
     End Function
 
     ''' <summary>Cyan, magenta, yellow and black run 0-1.</summary>

@@ -5,6 +5,7 @@ Public Class ColorInformation
 		HSL
 		Lab
 		CMYK
+		HSB
 	End Enum
 
 	Property Color As Drawing.Color
@@ -51,7 +52,7 @@ Public Class ColorInformation
 		' Case Else.
 		Select Case PaletteColor.GetType
 			Case GetType(PaletteColorHSB)
-				ColorInformation.ColorSystem = ColorSystemEnum.Lab
+				ColorInformation.ColorSystem = ColorSystemEnum.HSB
 				ColorInformation.ColorSystemValue1 = CType(PaletteColor, PaletteColorHSB).HSB.Hue
 				ColorInformation.ColorSystemValue2 = CType(PaletteColor, PaletteColorHSB).HSB.Saturation
 				ColorInformation.ColorSystemValue3 = CType(PaletteColor, PaletteColorHSB).HSB.Brightness

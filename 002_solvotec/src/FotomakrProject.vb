@@ -656,7 +656,7 @@ Partial Public Class FotomakrProject
 			End If
 			If My.Computer.FileSystem.DirectoryExists(Project.FolderFotos) Then
 				Dim complete = True
-				Dim RetValue = My.Computer.FileSystem.GetFiles(Project.FolderFotos, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.pfi", "*.pfb")
+				Dim RetValue = Fenmerel.Tools.GetFiles(Project.FolderFotos, "*.pfi", "*.pfb")
 				With UltraProgressBar
 					.Minimum = 0
 					.Maximum = RetValue.Count
@@ -752,7 +752,7 @@ Partial Public Class FotomakrProject
 			' A full scan replaces the queue; otherwise only the queued files are read again and
 			' their entries replaced.
 			If Modified Or TextureList.Count = 0 Then
-				TextureList = My.Computer.FileSystem.GetFiles(Project.FolderTextures, Microsoft.VisualBasic.FileIO.SearchOption.SearchTopLevelOnly, "*.ppt", "*.pet", "*.pcb", "*.pdt").ToList
+				TextureList = Fenmerel.Tools.GetFiles(Project.FolderTextures, "*.ppt", "*.pet", "*.pcb", "*.pdt")
 			End If
 
 			With UltraProgressBar

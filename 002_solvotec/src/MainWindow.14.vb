@@ -34,6 +34,8 @@ Partial Public Class MainWindow
     Private Sub MainWindow_StartUp(ByVal sender As Object, ByVal e As EventArgs)
         InitializeZoomLevels()
         ShowThumbEvents()
+        InitPalettes()
+        InitializeColorPicker()
         ApplicationStartUp()
         IsStartingUp = False
     End Sub

@@ -378,7 +378,7 @@ Partial Public Class MainWindow
         LoadPalettes()
         PopulatePalettes()
         ' watch folder for new palettes
-        FileSystemWatcherPalettes = New IO.FileSystemWatcher(My.Computer.FileSystem.CombinePath(ApplicationFolders.MyDocumentsApplication, My.Resources.PaletteFolder)) With {.EnableRaisingEvents = True, .Filter = My.Resources.PaletteFilter}
+        FileSystemWatcherPalettes = New IO.FileSystemWatcher(My.Computer.FileSystem.CombinePath(ApplicationFolders.MyDocumentsApplication, My.Resources.PaletteFolder)) With {.EnableRaisingEvents = True, .Filter = My.Resources.PaletteFilter, .SynchronizingObject = Me}
     End Sub
 
     Private Sub cboPalettes_MouseWheel(ByVal sender As Object, ByVal e As MouseEventArgs) Handles cboPalettes.MouseWheel

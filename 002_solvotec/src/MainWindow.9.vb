@@ -36,7 +36,7 @@ Partial Public Class MainWindow
         ' The user folder is scanned before the program folder. Keys are full paths, so a file
         ' with the same name in both folders is loaded twice, and files that Palette.Load rejects
         ' are skipped.
-        For Each strPaletteFile In My.Computer.FileSystem.GetFiles(strMyDocumentsPalettePath, FileIO.SearchOption.SearchTopLevelOnly, My.Resources.Filter_Palette, My.Resources.Filter_Palette_Aco)
+        For Each strPaletteFile In Fenmerel.Tools.GetFiles(strMyDocumentsPalettePath, My.Resources.Filter_Palette, My.Resources.Filter_Palette_Aco)
             objPalette = Palette.Load(strPaletteFile)
             If objPalette IsNot Nothing AndAlso Not Palettes.Keys.Contains(strPaletteFile) Then
                 Palettes.Add(strPaletteFile, objPalette)
@@ -45,7 +45,7 @@ Partial Public Class MainWindow
             ' events run mid-load, so those handlers can see Palettes only partly filled.
             Application.DoEvents()
         Next
-        For Each strPaletteFile In My.Computer.FileSystem.GetFiles(strPalettePath, FileIO.SearchOption.SearchTopLevelOnly, My.Resources.Filter_Palette, My.Resources.Filter_Palette_Aco)
+        For Each strPaletteFile In Fenmerel.Tools.GetFiles(strPalettePath, My.Resources.Filter_Palette, My.Resources.Filter_Palette_Aco)
             objPalette = Palette.Load(strPaletteFile)
             If objPalette IsNot Nothing AndAlso Not Palettes.Keys.Contains(strPaletteFile) Then
                 Palettes.Add(strPaletteFile, objPalette)
@@ -88,6 +88,7 @@ Partial Public Class MainWindow
     ''' form a reusable pool that only grows; surplus buttons are hidden, not removed.
     ''' </summary>
     Private Sub AddPaletteToUIAsync(ByVal objPalette As Palette)
+        If objPalette Is Nothing Then Return
         If Me.cboPalettes.InvokeRequired Then
             Me.Invoke(Sub() AddPaletteToUIAsync(objPalette))
         Else
@@ -287,7 +288,7 @@ Partial Public Class MainWindow
         Try
             Me.EnableEvents = True
             Dim objSelectedPalette As Palette = If(Me.cboPalettes.SelectedIndex = -1, Nothing, Me.cboPalettes.Value)
-            Dim objAcoPalette = Palette.LoadAcoPalette(strFilename)
+            Dim objAcoPalette = Palette.Load(strFilename)
             If objAcoPalette IsNot Nothing Then
                 If Palettes.ContainsKey(strFilename) Then
                     Palettes.Remove(strFilename)
@@ -378,7 +379,7 @@ Partial Public Class MainWindow
 
     Private Sub FileSystemWatcherPalettes_Created(sender As Object, e As System.IO.FileSystemEventArgs) Handles FileSystemWatcherPalettes.Created
         If Not IsPaletteFileName(e.FullPath) Then Return
-        Dim objAcoPalette = Palette.LoadAcoPalette(e.FullPath)
+        Dim objAcoPalette = Palette.Load(e.FullPath)
         If objAcoPalette IsNot Nothing Then
             Dim bEvents As Boolean = EnableEvents
             Try
@@ -403,15 +404,17 @@ Partial Public Class MainWindow
     End Sub
 
     ''' <summary>
-    ''' The copy shows the shell's progress and overwrite dialogs. With DoNothing, cancelling
-    ''' returns without an exception.
+    ''' Copies the palette file into the user's palette folder, replacing one of the same name,
+    ''' and returns the copy's path.
     ''' </summary>
-    Private Shared Sub AddToMyPalettes(ByVal strFilename As String)
+    Private Shared Function AddToMyPalettes(ByVal strFilename As String) As String
         Dim strTargetPath = My.Computer.FileSystem.CombinePath(ApplicationFolders.MyDocumentsApplication, My.Resources.FolderName_MyPalettes)
+        Dim strCopy = My.Computer.FileSystem.CombinePath(strTargetPath, My.Computer.FileSystem.GetName(strFilename))
         If IsPaletteFileName(strFilename) Then
-            My.Computer.FileSystem.CopyFile(strFilename, My.Computer.FileSystem.CombinePath(strTargetPath, My.Computer.FileSystem.GetName(strFilename)), FileIO.UIOption.AllDialogs, FileIO.UICancelOption.DoNothing)
+            My.Computer.FileSystem.CopyFile(strFilename, strCopy, True)
         End If
-    End Sub
+        Return strCopy
+    End Function
 
     ''' <summary>
     ''' The watcher is paused so that copying into the watched folder does not also raise
@@ -425,10 +428,8 @@ Partial Public Class MainWindow
                     Dim objFiles() As String = e.Data.GetData(DataFormats.FileDrop)
                     For Each objFile In objFiles
                         If IsPaletteFileName(objFile) Then
-                            AddToMyPalettes(objFile)
-                            ' The palette is registered under the dropped file's own path, not
-                            ' under the path of the copy.
-                            AddPaletteFromFile(objFile)
+                            ' The palette is registered under the path of the copy.
+                            AddPaletteFromFile(AddToMyPalettes(objFile))
                         End If
                     Next
                 End If

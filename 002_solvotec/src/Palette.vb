@@ -110,11 +110,10 @@ Public Class Palette
         If String.IsNullOrEmpty(FileName) Then Return False
 
         If My.Computer.FileSystem.FileExists(FileName) Then
-            ' The old file goes to the recycle bin, and errors during deletion are shown in a
-            ' dialog.
+            ' The old file is deleted first.
             If OverWrite Then
                 'Remove existing file
-                My.Computer.FileSystem.DeleteFile(FileName, FileIO.UIOption.OnlyErrorDialogs, FileIO.RecycleOption.SendToRecycleBin)
+                My.Computer.FileSystem.DeleteFile(FileName)
             End If
         End If
         Try
@@ -492,7 +491,7 @@ Public Class Palette
         'Now we can read the colorname
         Dim bytes2(length - 1) As Byte
         fs.Read(bytes2, 0, length)
-        Return New String(System.Text.Encoding.BigEndianUnicode.GetChars(bytes2))
+        Return New String(System.Text.Encoding.BigEndianUnicode.GetChars(bytes2)).TrimEnd(ChrW(0))
     End Function
 
     ''' <summary>
@@ -586,6 +585,9 @@ Public Class Palette
                 R = CType(reader.Deserialize(textReader), Palette)
                 ' The stored file name is replaced with the path actually loaded.
                 R.FileName = FileName
+                For Each C In R.Colors.Values
+                    C.PaletteName = R.Name
+                Next
                 textReader.Close()
             End Using
         Catch ex As Exception

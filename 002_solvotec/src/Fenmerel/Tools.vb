@@ -15,6 +15,15 @@ Public NotInheritable Class Tools
     End Function
 
     ''' <summary>
+    ''' The files at the top of a folder whose names match one of the patterns in any letter case
+    ''' (file systems such as Linux' tell case apart); none for a folder that does not exist.
+    ''' </summary>
+    Public Shared Function GetFiles(ByVal Folder As String, ParamArray Patterns As String()) As List(Of String)
+        If Not IO.Directory.Exists(Folder) Then Return New List(Of String)
+        Return IO.Directory.GetFiles(Folder).Where(Function(f) Patterns.Any(Function(p) IO.Path.GetFileName(f).ToLowerInvariant() Like p.ToLowerInvariant())).OrderBy(Function(f) f).ToList()
+    End Function
+
+    ''' <summary>
     ''' The special folders a stored path may start with, by the placeholder that stands for them.
     ''' </summary>
     Private Shared Function SpecialDirectories() As Dictionary(Of String, String)
