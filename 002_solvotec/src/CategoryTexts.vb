@@ -18,15 +18,14 @@ Public Class CategoryTexts
 
 	Public Shared Function BuildCategoryfilename(ByVal TextureFileName As String) As String
 		Dim fi As FileInfo = My.Computer.FileSystem.GetFileInfo(TextureFileName)
-		' The result has no folder part. For example, "C:\img\tree.jpg" gives "tree.cat.xml".
-		Dim result As String = String.Format("{0}.cat.xml", fi.Name.Substring(0, fi.Name.Length - fi.Extension.Length))
+		' The file lies beside the texture. For example, "C:\img\tree.jpg" gives "C:\img\tree.cat.xml".
+		Dim result As String = Path.Combine(fi.DirectoryName, String.Format("{0}.cat.xml", fi.Name.Substring(0, fi.Name.Length - fi.Extension.Length)))
 		Return result
 	End Function
 
 	Public Function Save() As Boolean
 		Try
-			' The target is the bare name from BuildCategoryfilename, so it is resolved against
-			' the current directory.
+			' The target lies beside the texture (BuildCategoryfilename).
 			Return Save(Me, BuildCategoryfilename(FileName))
 		Catch ex As Exception
 			MessageBox.Show(ex.ToString, My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)

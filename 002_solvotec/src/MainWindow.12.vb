@@ -167,7 +167,7 @@ Partial Public Class MainWindow
             Informations = CType(panel.Tag, TextureInformation)
             LoadTexture(Informations)
         ElseIf e.Button = System.Windows.Forms.MouseButtons.Right Then
-            Me.pnlTexturesMenuRight.Height = btnRemoveTextureFromList.Top
+            Me.pnlTexturesMenuRight.Height = btnRemoveTextureFromList.Bottom
             ' The clicked thumbnail is parked in the menu's Tag. The menu buttons read it back to
             ' know which design they act on.
             popTexturesMenuRight.PopupControl.Tag = sender
@@ -249,7 +249,7 @@ Partial Public Class MainWindow
 #Region "PopBigPicture"
 
     Private Sub BigPicture(sender As Object, e As EventArgs)
-        If ForDeveloper Then
+        If Not ForDeveloper Then
             ' No preview while the description editor is open, so the two popups do not overlap.
             If popDesignDescriptionEditor.IsDisplayed = True Then Exit Sub
             Dim panel As Infragistics.Win.UltraWinEditors.UltraPictureBox, informations As TextureInformation, location, offset As Point
@@ -333,10 +333,6 @@ Partial Public Class MainWindow
 
     End Sub
 
-    Private Sub CloseDescriptionEditor(sender As Object, e As EventArgs) Handles btnCancelTextureDescriptionEditor.Click
-        popDesignDescriptionEditor.Close()
-    End Sub
-
 #End Region
 
 #Region " Drag'N'Drop"
@@ -363,7 +359,7 @@ Partial Public Class MainWindow
             Files = e.Data.GetData(DataFormats.FileDrop)
             For Each Name As String In Files
 
-                If My.Computer.FileSystem.FileExists(Name) And Not (Name.ToUpper.EndsWith(".dll")) Then
+                If My.Computer.FileSystem.FileExists(Name) And Not (Name.ToUpper.EndsWith(".DLL")) Then
                     Dim TextureInfo = FotomakrProject.GetTextureInformation(Name)
                     If Not TextureInfo Is Nothing Then
                         ' A file whose Key is already in the project replaces the stored entry

@@ -206,7 +206,8 @@ Partial Public Class MainWindow
     Private Sub btnFinishTextureTest_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnFinishTextureTest.Click
         ' This puts back the photo that was open before the test texture. The field is emptied
         ' afterwards so a stale path is not reused by a later test.
-        LoadRawFoto(mRawFotoToRestore)
+        ' With no photo before the test, the test photo is unloaded.
+        If String.IsNullOrEmpty(mRawFotoToRestore) Then UnloadRawFoto() Else LoadRawFoto(mRawFotoToRestore)
         mRawFotoToRestore = String.Empty
 
         btnFinishTextureTest.Visible = False
@@ -227,7 +228,7 @@ Partial Public Class MainWindow
         btnFinishTextureTest.BringToFront()
         ' This has to be read before LoadRawFoto, because that call disposes the scene. The test
         ' button's click handler reloads this path afterwards.
-        mRawFotoToRestore = Project.Scene.FileName
+        mRawFotoToRestore = If(Project.Scene Is Nothing, String.Empty, Project.Scene.FileName)
         LoadRawFoto(My.Computer.FileSystem.CombinePath(My.Application.Info.DirectoryPath, pattern))
         ' Zoom stays off while a test texture is shown and is turned back on by the finish button.
         trbZoomFactor.Enabled = False

@@ -85,8 +85,9 @@ Public Class TextureInformation
     Public Property FileName() As String
         Set(ByVal value As String)
             fileName_ = value
-            ' Setting FileName replaces any CategoryTexts that was assigned before.
-            CategoryTexts = solvotec.CategoryTexts.Load(solvotec.CategoryTexts.BuildCategoryfilename(value), False)
+            ' A category file beside the texture replaces the CategoryTexts assigned before;
+            ' without one they are kept.
+            CategoryTexts = If(solvotec.CategoryTexts.Load(solvotec.CategoryTexts.BuildCategoryfilename(value), False), CategoryTexts)
             If CategoryTexts Is Nothing Then
                 ' When no category file loads, a new set is made and tagged with the texture's own
                 ' file name, not the derived category filename.

@@ -601,6 +601,11 @@ int FACE_ReadImageFileInfo2(const char *path, TEXTUREDATA *data, TEXTUREPROP *pr
         GdipGetImageHeight(image, &h);
         width = (int)w; height = (int)h;
         GdipDisposeImage(image);
+    } else {
+        /* Neither an image nor a FACE file: it has no texture properties. */
+        error = readFaceFile(path, &file);
+        free(file.objects);
+        if (error != OK) return E_UNSUPPORTEDFORMAT;
     }
     sideFileName(path, pfi, sizeof pfi);
     error = readFaceFile(pfi, &file);
