@@ -36,7 +36,7 @@ Partial Public Class MainWindow
         ' page width minus both margins, so the title centres between the margins.
         doc.Brush = New SolidBrush(Color.Black)
         doc.Font = font
-        doc.WriteText(Project.PDFTitleText, bounds, PDFAlignment.TopCenter)
+        doc.WriteText(Project.Replace(Project.PDFTitleText), bounds, PDFAlignment.TopCenter)
     End Sub
 
     Private Sub WriteMetaData(ByVal doc As PDFDocument, di As DocumentInfo)
@@ -97,6 +97,7 @@ Partial Public Class MainWindow
     Private Function CreatePdf(doc As DocumentInfo, filePath As String) As PDFDocument
         '-----Aktuell selektierte ID speichern
         Dim tmpSelectedObjectId As Short = Me.SelectedObjectId
+        Dim tmpPicFotoVisible As Boolean = Me.picFoto.Visible
 
         Try
             ' Objekt belegen
@@ -255,7 +256,7 @@ Partial Public Class MainWindow
 
                             Project.DrawTextureThumb(targetPictureBox, texture)
 
-                            gnsdoc.DrawImage(CType(targetPictureBox.Image, Bitmap), New System.Drawing.RectangleF() With {.X = x + textMargin, .Y = y - 10, .Width = 30, .Height = 30})
+                            If targetPictureBox.Image IsNot Nothing Then gnsdoc.DrawImage(CType(targetPictureBox.Image, Bitmap), New System.Drawing.RectangleF() With {.X = x + textMargin, .Y = y - 10, .Width = 30, .Height = 30})
                             text = GetTextureText(Project, texture)
                         End Using
 
@@ -277,8 +278,8 @@ Partial Public Class MainWindow
                     gnsdoc.Font = New PDFFont(StdType1Font.Helvetica, PDFFontStyle.Bold, 6)
                     gnsdoc.WriteText(text, New System.Drawing.RectangleF(x, y + 30 + 1 - 10, 30, stringMargin), PDFAlignment.TopCenter)
 
-                    ' The loop ends after the eleventh swatch, so at most two rows are drawn.
-                    If PreviewCount + 1 >= (PreviewImagesCount * 2) Then
+                    ' The loop ends after the second full row of swatches.
+                    If PreviewCount >= (PreviewImagesCount * 2) Then
                         Exit For
                     End If
                 End If
@@ -295,11 +296,12 @@ Partial Public Class MainWindow
             If Not String.IsNullOrEmpty(Project.PDFFooterText) Then
                 gnsdoc.Brush = New SolidBrush(System.Drawing.Color.Black)
                 gnsdoc.Font = New PDFFont(StdType1Font.Helvetica, PDFFontStyle.Bold, 11)
-                gnsdoc.WriteText(Project.PDFFooterText, New System.Drawing.RectangleF() With {.X = 0, .Y = sizeHeight - 10 - 10 - 15 + 5, .Width = sizeWidth - 10 - 10, .Height = 15}, PDFAlignment.TopCenter)
+                gnsdoc.WriteText(Project.Replace(Project.PDFFooterText), New System.Drawing.RectangleF() With {.X = 0, .Y = sizeHeight - 10 - 10 - 15 + 5, .Width = sizeWidth - 10 - 10, .Height = 15}, PDFAlignment.TopCenter)
             End If
 
             gnsdoc.Save(filePath)
             Me.SelectedObjectId = tmpSelectedObjectId
+            Me.picFoto.Visible = tmpPicFotoVisible
 
             Return result
         Catch ex As Exception

@@ -392,8 +392,8 @@ Partial Public Class MainWindow
 
     Private Sub cboPalettes_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles cboPalettes.ValueChanged
         ' ProjectChanging is set while the list is being filled, so adding items does not trigger
-        ' SelectPalette.
-        If ProjectChanging Then Return
+        ' SelectPalette. Removing the selected palette leaves no selection until another is chosen.
+        If ProjectChanging OrElse cboPalettes.SelectedItem Is Nothing Then Return
 
         AddPaletteToUIAsync(DirectCast(cboPalettes.SelectedItem.DataValue, Palette))
     End Sub

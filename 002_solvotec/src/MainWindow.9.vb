@@ -487,7 +487,7 @@ Partial Public Class MainWindow
 
 
     Private Shared Function GetTextureText(ByVal objProject As FotomakrProject, ByVal objTexture As TextureInformation) As String
-        Dim strKeywords = String.Join(",", {GetKeywordString(objProject.LabelTextCategory1, objTexture.CategoryTexts.Category1Value), GetKeywordString(objProject.LabelTextCategory2, objTexture.CategoryTexts.Category2Value), GetKeywordString(objProject.LabelTextCategory3, objTexture.CategoryTexts.Category3Value), GetKeywordString(objProject.LabelTextCategory4, objTexture.CategoryTexts.Category4Value)})
+        Dim strKeywords = String.Join("|", {GetKeywordString(objProject.LabelTextCategory1, objTexture.CategoryTexts.Category1Value), GetKeywordString(objProject.LabelTextCategory2, objTexture.CategoryTexts.Category2Value), GetKeywordString(objProject.LabelTextCategory3, objTexture.CategoryTexts.Category3Value), GetKeywordString(objProject.LabelTextCategory4, objTexture.CategoryTexts.Category4Value)})
         ' Empty segments between "|" are removed, so "a||b" becomes "a|b".
         Dim strToolTipText = String.Join("|", strKeywords.Split(New String() {"|"}, StringSplitOptions.RemoveEmptyEntries))
         If Not String.IsNullOrEmpty(strToolTipText) Then
