@@ -32,14 +32,14 @@ Public Module ProgramStart
 End Module
 
 ''' <summary>
-''' Fills and confirms a dialog the program shows: the action runs on the first modal form of type T
+''' Fills and confirms a dialog the program shows: the action runs on the latest modal form of type T
 ''' that opens, from a timer of the dialog's own message loop.
 ''' </summary>
 Public Module Dialogs
     Public Sub WhenShown(Of T As Form)(ByVal action As Action(Of T))
         Dim timer As New System.Windows.Forms.Timer With {.Interval = 50}
         AddHandler timer.Tick, Sub()
-                                   Dim dialog = System.Windows.Forms.Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Modal)
+                                   Dim dialog = System.Windows.Forms.Application.OpenForms.OfType(Of T)().LastOrDefault(Function(f) f.Modal)
                                    If dialog Is Nothing Then Return
                                    timer.Stop()
                                    timer.Dispose()

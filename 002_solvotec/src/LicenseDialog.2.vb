@@ -41,7 +41,7 @@ Partial Public Class LicenseDialog
         If mLicenseDebug Is Nothing OrElse mLicenseDebug.IsDisposed Then
             mLicenseDebug = New LicenseDialogDebug
         End If
-        mLicenseDebug.Write(value, lineBeginning)
+        mLicenseDebug.Write(If(lineBeginning, Environment.NewLine, "") & value)
     End Sub
 
     Private Shared Sub WriteLicenseDebug()

@@ -46,6 +46,49 @@ Partial Public Class LicenseDialog
         End If
     End Sub
 
+    ''' <summary>Asks the activation service for an activation of this hardware, in the background.</summary>
+    Private Sub btnCheckDownloadActivation_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCheckDownloadActivation.Click
+        If bwActivationWorker.IsBusy Then Return
+        AddHandler bwActivationWorker.DoWork, AddressOf ActivationWorker_DoWork
+        AddHandler bwActivationWorker.RunWorkerCompleted, AddressOf ActivationWorker_RunWorkerCompleted
+        WriteLicenseDebug(String.Format("Activation: {0} {1}", HardwareID, eqB8FSiBwX), True)
+        bwActivationWorker.RunWorkerAsync(HardwareID)
+    End Sub
+
+    Private Sub ActivationWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs)
+        e.Result = IntelliLock.Licensing.ActivationService.RequestActivation(CStr(e.Argument), eqB8FSiBwX)
+    End Sub
+
+    ''' <summary>Reports the service's answer and shows the licence as it now stands.</summary>
+    Private Sub ActivationWorker_RunWorkerCompleted(ByVal sender As Object, ByVal e As System.ComponentModel.RunWorkerCompletedEventArgs)
+        RemoveHandler bwActivationWorker.DoWork, AddressOf ActivationWorker_DoWork
+        RemoveHandler bwActivationWorker.RunWorkerCompleted, AddressOf ActivationWorker_RunWorkerCompleted
+        Dim answer As String = If(e.Error Is Nothing, CStr(e.Result), e.Error.Message)
+        WriteLicenseDebug(answer, True)
+        MessageBox.Show(Me, answer, My.Application.Info.AssemblyName, MessageBoxButtons.OK, If(e.Error Is Nothing, MessageBoxIcon.Information, MessageBoxIcon.Error))
+        ShowCurrentLicenseInformation()
+    End Sub
+
+    Private Sub btnToggleLicenseDebug_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnToggleLicenseDebug.Click
+        My.Settings.LicenseDebug = Not My.Settings.LicenseDebug
+        My.Settings.Save()
+        UpdateLicenseDebugButtonText()
+    End Sub
+
+    ''' <summary>Name and company fields: selected on focus, proper case on leave; the e-mail address keeps its case.</summary>
+    Private Sub AddressField_GotFocus(ByVal sender As Object, ByVal e As EventArgs) Handles txtFirstName.GotFocus, txtLastName.GotFocus, txtCompany.GotFocus, txtEmail.GotFocus
+        DirectCast(sender, UltraTextEditor).SelectAll()
+    End Sub
+
+    Private Sub AddressField_LostFocus(ByVal sender As Object, ByVal e As EventArgs) Handles txtFirstName.LostFocus, txtLastName.LostFocus, txtCompany.LostFocus
+        Dim field = DirectCast(sender, UltraTextEditor)
+        field.Text = StrConv(field.Text, VbStrConv.ProperCase)
+    End Sub
+
+    Private Sub AddressField_ValueChanged(ByVal sender As Object, ByVal e As EventArgs) Handles txtFirstName.ValueChanged, txtLastName.ValueChanged, txtCompany.ValueChanged, txtEmail.ValueChanged
+        RefreshCustomerInvoice()
+    End Sub
+
     <System.Diagnostics.DebuggerStepThrough()>
     Private Sub InitializeComponent()
         components = New System.ComponentModel.Container()

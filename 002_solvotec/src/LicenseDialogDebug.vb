@@ -34,7 +34,7 @@ Partial Public Class LicenseDialogDebug
         Else
             Try
                 If Clear Then Me.UltraTextEditor1.Text = Nothing
-                Me.UltraTextEditor1.Text &= String.Format("", Text, "")
+                Me.UltraTextEditor1.Text &= String.Format("{0}{1}", Text, "")
                 Me.UltraTextEditor1.SelectionStart = Me.UltraTextEditor1.TextLength
                 Me.UltraTextEditor1.ScrollToCaret()
                 ' DoEvents lets the window repaint during long work on the UI thread, and it
