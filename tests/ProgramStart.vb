@@ -13,9 +13,10 @@ Public Module ProgramStart
         Next
     End Sub
 
-    Public Function StartMainWindow() As solvotec.MainWindow
+    Public Function StartMainWindow(Optional ByVal LicenseAgreed As Boolean = True) As solvotec.MainWindow
         Dim application As New solvotec.My.MyApplication()
         GetType(solvotec.My.MyApplication).GetMethod("MyApplication_Startup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(application, {application, Nothing})
+        solvotec.My.MySettings.Default.LicenseAgree = LicenseAgreed
         Dim window As New solvotec.MainWindow()
         window.Show()
         System.Windows.Forms.Application.DoEvents()

@@ -44,4 +44,22 @@ Public Class ProgramStartTests
             ProgramStart.License(False)
         End Try
     End Sub
+
+    <Fact>
+    Public Sub LicenceAgreementIsShownUntilAgreedAndTheStartGoesOnEitherWay()
+        ProgramStart.Clean()
+        For Each agree In {False, True}
+            Dim shown = False
+            Dialogs.WhenShown(Of solvotec.Licenses)(Sub(eula)
+                                                        shown = True
+                                                        Dialogs.CallPrivate(eula, If(agree, "btnAgree_Click", "btnDisagree_Click"), If(agree, eula.btnAgree, eula.btnDisagree), EventArgs.Empty)
+                                                    End Sub)
+            Using window = ProgramStart.StartMainWindow(False)
+                Assert.True(shown)
+                Assert.NotNull(window.Project)
+                Assert.Equal(agree, solvotec.My.MySettings.Default.LicenseAgree)
+                window.Close()
+            End Using
+        Next
+    End Sub
 End Class

@@ -220,6 +220,13 @@ Partial Public Class MainWindow
 
         UltraDockManager.ImageSizeTab = New System.Drawing.Size(-1, 30)
 
+        ' The licence agreement is shown until it is agreed to; the start goes on either way.
+        If Not My.Settings.LicenseAgree Then
+            Using Eula As New Licenses
+                Eula.ShowDialog(Me)
+            End Using
+        End If
+
         LicensingRequestingTrialKey()
 
         UpdateUserInterface()
