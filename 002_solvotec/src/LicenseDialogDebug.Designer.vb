@@ -36,7 +36,7 @@ Partial Public Class LicenseDialogDebug
                     Or System.Windows.Forms.AnchorStyles.Right, System.Windows.Forms.AnchorStyles)
         Me.UltraTextEditor1.Location = New System.Drawing.Point(0, 44)
         Me.UltraTextEditor1.Multiline = True
-        Me.UltraTextEditor1.Name = ""
+        Me.UltraTextEditor1.Name = "UltraTextEditor1"
         Me.UltraTextEditor1.ReadOnly = True
         Me.UltraTextEditor1.Scrollbars = System.Windows.Forms.ScrollBars.Both
         Me.UltraTextEditor1.Size = New System.Drawing.Size(820, 519)
@@ -45,10 +45,10 @@ Partial Public Class LicenseDialogDebug
         'btnDeactivate
         '
         Me.btnDeactivate.Location = New System.Drawing.Point(12, 12)
-        Me.btnDeactivate.Name = ""
+        Me.btnDeactivate.Name = "btnDeactivate"
         Me.btnDeactivate.Size = New System.Drawing.Size(75, 23)
         Me.btnDeactivate.TabIndex = 1
-        Me.btnDeactivate.Text = ""
+        Me.btnDeactivate.Text = "Deactivate"
         '
         'LicenseDialogDebug
         '
@@ -59,10 +59,10 @@ Partial Public Class LicenseDialogDebug
         Me.Controls.Add(Me.UltraTextEditor1)
         Me.MaximizeBox = False
         Me.MinimizeBox = False
-        Me.Name = ""
+        Me.Name = "LicenseDialogDebug"
         Me.ShowInTaskbar = False
         Me.StartPosition = System.Windows.Forms.FormStartPosition.CenterParent
-        Me.Text = ""
+        Me.Text = "Licence debug"
         Me.TopMost = True
         CType(Me.UltraTextEditor1, System.ComponentModel.ISupportInitialize).EndInit()
         Me.ResumeLayout(False)
