@@ -45,6 +45,10 @@ Public Class LicenseTests
             Assert.Contains("refuses", refusal)
             Assert.Contains(hardwareId, refusal)
             Assert.Equal(IntelliLock.Licensing.LicenseStatus.Unlicensed, e53sGDWUquTZ2BGJMby.eutILNWPPrm9fif6OtH.eT8Ly09XRq.ebPYRNrvyH)
+            ' The next dialog shows the address as it was left.
+            Using again As New solvotec.LicenseDialog({""}, "", Guid.Empty)
+                Assert.Equal({"Anna Maria", "Anna@Example.org"}, {again.txtFirstName.Text, again.txtEmail.Text})
+            End Using
             For Each debugWindow In System.Windows.Forms.Application.OpenForms.OfType(Of solvotec.LicenseDialogDebug)().ToList()
                 debugWindow.Close()
             Next

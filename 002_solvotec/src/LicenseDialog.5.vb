@@ -16,6 +16,18 @@ Partial Public Class LicenseDialog
         UltraLabel13.Text = String.Join(Environment.NewLine, Contacts)
         UltraLabel14.Text = CopyHint
         fillCountry()
+        With My.Settings
+            Dim saved = {.FirstName, .LastName, .Company, .Address1, .Address2, .ZIP, .Town, .Email, .CountryCode}
+            txtFirstName.Text = saved(0)
+            txtLastName.Text = saved(1)
+            txtCompany.Text = saved(2)
+            txtAddress1.Text = saved(3)
+            txtAddress2.Text = saved(4)
+            txtZIP.Text = saved(5)
+            txtTown.Text = saved(6)
+            txtEmail.Text = saved(7)
+            cboCountry.Value = saved(8)
+        End With
         DisplayHardwareID()
         UpdateLicenseDebugButtonText()
         ShowCurrentLicenseInformation()
@@ -67,6 +79,22 @@ Partial Public Class LicenseDialog
         WriteLicenseDebug(answer, True)
         MessageBox.Show(Me, answer, My.Application.Info.AssemblyName, MessageBoxButtons.OK, If(e.Error Is Nothing, MessageBoxIcon.Information, MessageBoxIcon.Error))
         ShowCurrentLicenseInformation()
+    End Sub
+
+    ''' <summary>The address fields keep their values in the settings of the same names.</summary>
+    Private Sub LicenseDialog_FormClosed(ByVal sender As Object, ByVal e As FormClosedEventArgs) Handles Me.FormClosed
+        With My.Settings
+            .FirstName = txtFirstName.Text
+            .LastName = txtLastName.Text
+            .Company = txtCompany.Text
+            .Address1 = txtAddress1.Text
+            .Address2 = txtAddress2.Text
+            .ZIP = txtZIP.Text
+            .Town = txtTown.Text
+            .Email = txtEmail.Text
+            .CountryCode = CStr(cboCountry.Value)
+            .Save()
+        End With
     End Sub
 
     Private Sub btnToggleLicenseDebug_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnToggleLicenseDebug.Click
