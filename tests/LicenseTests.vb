@@ -56,4 +56,61 @@ Public Class LicenseTests
             window.Close()
         End Using
     End Sub
+
+    <Fact>
+    Public Sub RegistrationMailGoesToTheMailServerTheSettingsNameAndAMissingSenderIsReported()
+        Dim sink = Net.Sockets.TcpListener.Create(0)
+        sink.Start()
+        solvotec.My.MySettings.Default.SmtpHost = "localhost"
+        solvotec.My.MySettings.Default.SmtpPort = DirectCast(sink.LocalEndpoint, Net.IPEndPoint).Port
+        Dim received = Threading.Tasks.Task.Run(Function() Receive(sink))
+        Using dialog As New solvotec.LicenseDialog({""}, "", Guid.Empty)
+            dialog.txtFirstName.Text = "Anna"
+            dialog.txtEmail.Text = "anna@example.org"
+            Dialogs.CallPrivate(dialog, "btnSendRegistrationEmail_Click", dialog.btnSendRegistrationEmail, EventArgs.Empty)
+            Dim mail = received.Result
+            For Each expected In {"Anna", "anna@example.org", dialog.txtHardwareID.Text}
+                Assert.Contains(expected, mail)
+            Next
+            dialog.txtEmail.Text = ""
+            Dim reported = False
+            Dialogs.WhenShown(Of Form)(Sub(box)
+                                           reported = True
+                                           box.Close()
+                                       End Sub)
+            Dialogs.CallPrivate(dialog, "btnSendRegistrationEmail_Click", dialog.btnSendRegistrationEmail, EventArgs.Empty)
+            Assert.True(reported)
+        End Using
+        sink.Stop()
+    End Sub
+
+    ''' <summary>A mail server on this machine for one mail: answers SMTP and returns the mail.</summary>
+    Private Shared Function Receive(ByVal sink As Net.Sockets.TcpListener) As String
+        Using client = sink.AcceptTcpClient(), reader As New StreamReader(client.GetStream()), writer As New StreamWriter(client.GetStream()) With {.AutoFlush = True, .NewLine = vbCrLf}
+            Dim mail As New Text.StringBuilder()
+            Dim inData = False
+            writer.WriteLine("220 localhost")
+            Do
+                Dim line = reader.ReadLine()
+                If line Is Nothing Then Exit Do
+                If inData Then
+                    If line = "." Then
+                        inData = False
+                        writer.WriteLine("250 OK")
+                    Else
+                        mail.AppendLine(line)
+                    End If
+                ElseIf line.StartsWith("DATA") Then
+                    inData = True
+                    writer.WriteLine("354 Go on")
+                ElseIf line.StartsWith("QUIT") Then
+                    writer.WriteLine("221 Bye")
+                    Exit Do
+                Else
+                    writer.WriteLine("250 OK")
+                End If
+            Loop
+            Return mail.ToString()
+        End Using
+    End Function
 End Class

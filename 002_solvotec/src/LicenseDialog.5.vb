@@ -44,10 +44,10 @@ Partial Public Class LicenseDialog
 
     ''' <summary>
     ''' Sends the registration: the address, the e-mail address, the hardware id and the product
-    ''' id, through the mail server of this machine.
+    ''' id, through the mail server the settings name.
     ''' </summary>
     Private Sub efL3BTgtt6(ByVal ProductUID As Guid)
-        MailMan = New Chilkat.MailMan With {.SmtpHost = "localhost"}
+        MailMan = New Chilkat.MailMan With {.SmtpHost = My.Settings.SmtpHost, .SmtpPort = My.Settings.SmtpPort}
         Dim registration As New Chilkat.Email With {
             .From = txtEmail.Text,
             .Subject = String.Format("{0} {1}", My.Application.Info.AssemblyName, ProductUID),

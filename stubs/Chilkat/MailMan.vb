@@ -7,13 +7,6 @@ Public Class Email
     Friend ReadOnly Message As New MailMessage
 
     Public Property From As String
-        Get
-            Return If(Message.From Is Nothing, Nothing, Message.From.ToString())
-        End Get
-        Set(value As String)
-            Message.From = New MailAddress(value)
-        End Set
-    End Property
 
     Public Property Subject As String
         Get
@@ -49,6 +42,7 @@ Public Class MailMan
 
     Public Function SendEmail(email As Email) As Boolean
         Try
+            email.Message.From = New MailAddress(email.From)
             Using client As New SmtpClient(SmtpHost, SmtpPort)
                 If Not String.IsNullOrEmpty(SmtpUsername) Then client.Credentials = New Net.NetworkCredential(SmtpUsername, SmtpPassword)
                 client.Send(email.Message)
