@@ -17,16 +17,15 @@ Partial Public Class LicenseDialog
         UltraLabel14.Text = CopyHint
         fillCountry()
         With My.Settings
-            Dim saved = {.FirstName, .LastName, .Company, .Address1, .Address2, .ZIP, .Town, .Email, .CountryCode}
-            txtFirstName.Text = saved(0)
-            txtLastName.Text = saved(1)
-            txtCompany.Text = saved(2)
-            txtAddress1.Text = saved(3)
-            txtAddress2.Text = saved(4)
-            txtZIP.Text = saved(5)
-            txtTown.Text = saved(6)
-            txtEmail.Text = saved(7)
-            cboCountry.Value = saved(8)
+            txtFirstName.Text = .FirstName
+            txtLastName.Text = .LastName
+            txtCompany.Text = .Company
+            txtAddress1.Text = .Address1
+            txtAddress2.Text = .Address2
+            txtZIP.Text = .ZIP
+            txtTown.Text = .Town
+            txtEmail.Text = .Email
+            cboCountry.Value = .CountryCode
         End With
         DisplayHardwareID()
         UpdateLicenseDebugButtonText()
