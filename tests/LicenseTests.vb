@@ -20,16 +20,10 @@ Public Class LicenseTests
                     invoice = dialog.txtAdress1.Text
                     Dialogs.CallPrivate(dialog, "btnToggleLicenseDebug_Click", dialog.btnToggleLicenseDebug, EventArgs.Empty)
                     ' The answer is reported in a message box, once the debug window has it.
-                    Dim closeReport As Action = Nothing
-                    closeReport = Sub() Dialogs.WhenShown(Of Form)(Sub(report)
-                                                                       If report Is dialog Then
-                                                                           closeReport()
-                                                                           Return
-                                                                       End If
-                                                                       refusal = System.Windows.Forms.Application.OpenForms.OfType(Of solvotec.LicenseDialogDebug)().Single().UltraTextEditor1.Text
-                                                                       report.Close()
-                                                                   End Sub)
-                    closeReport()
+                    Dialogs.WhenShownOver(dialog, Sub(report)
+                                                      refusal = System.Windows.Forms.Application.OpenForms.OfType(Of solvotec.LicenseDialogDebug)().Single().UltraTextEditor1.Text
+                                                      report.Close()
+                                                  End Sub)
                     Dialogs.CallPrivate(dialog, "btnCheckDownloadActivation_Click", dialog.btnCheckDownloadActivation, EventArgs.Empty)
                     Dim waited = Stopwatch.StartNew()
                     While refusal Is Nothing AndAlso waited.ElapsedMilliseconds < 5000
@@ -49,10 +43,12 @@ Public Class LicenseTests
             Using again As New solvotec.LicenseDialog({""}, "", Guid.Empty)
                 Assert.Equal({"Anna Maria", "Anna@Example.org"}, {again.txtFirstName.Text, again.txtEmail.Text})
             End Using
-            For Each debugWindow In System.Windows.Forms.Application.OpenForms.OfType(Of solvotec.LicenseDialogDebug)().ToList()
-                debugWindow.Close()
-            Next
-            solvotec.My.MySettings.Default.LicenseDebug = False
+            ' The debug window's own button turns the debug setting off.
+            Dim debugWindow = System.Windows.Forms.Application.OpenForms.OfType(Of solvotec.LicenseDialogDebug)().Single()
+            Assert.True(solvotec.My.MySettings.Default.LicenseDebug)
+            Dialogs.CallPrivate(debugWindow, "btnDeactivate_Click", debugWindow.btnDeactivate, EventArgs.Empty)
+            Assert.False(solvotec.My.MySettings.Default.LicenseDebug)
+            debugWindow.Close()
             window.Close()
         End Using
     End Sub
@@ -82,6 +78,39 @@ Public Class LicenseTests
             Assert.True(reported)
         End Using
         sink.Stop()
+    End Sub
+
+    <Fact>
+    Public Sub ALicensedStartAfterTheFirstClosesTheSplashAndOpensTheLicenceView()
+        ProgramStart.Clean()
+        ProgramStart.License(True)
+        e53sGDWUquTZ2BGJMby.eutILNWPPrm9fif6OtH.eT8Ly09XRq.HardwareID = "ABCD-1234"
+        Dim splash As New solvotec.SplashScreen()
+        splash.Show()
+        solvotec.My.MyProject.Application.SplashScreen = splash
+        Dim status As String = Nothing, licenceTab As String = Nothing, registrationTab As String = Nothing, deactivation As String = Nothing
+        Dialogs.WhenShown(Of solvotec.LicenseDialog)(
+            Sub(dialog)
+                Dialogs.CallPrivate(dialog, "btnShowCurrentLicense_Click", dialog.btnShowCurrentLicense, EventArgs.Empty)
+                status = dialog.grpValidLicenseAvailable.Text
+                licenceTab = dialog.UltraTabControl1.SelectedTab.Key
+                Dialogs.WhenShownOver(dialog, Sub(report)
+                                                  deactivation = Clipboard.GetText()
+                                                  report.Close()
+                                              End Sub)
+                Dialogs.CallPrivate(dialog, "btnDeactivateLicenseAndCopyToClipboard_Click", dialog.btnDeactivateLicenseAndCopyToClipboard, EventArgs.Empty)
+                Dialogs.CallPrivate(dialog, "btnBackToRegistration_Click", dialog.btnBackToRegistration, EventArgs.Empty)
+                registrationTab = dialog.UltraTabControl1.SelectedTab.Key
+                dialog.Close()
+            End Sub)
+        Using window = ProgramStart.StartMainWindow(FirstStart:=False)
+            Assert.False(splash.Visible)
+            Assert.EndsWith("Licensed", status)
+            Assert.Equal({"8032", "8066", "ABCD-1234"}, {licenceTab, registrationTab, deactivation})
+            window.Close()
+        End Using
+        e53sGDWUquTZ2BGJMby.eutILNWPPrm9fif6OtH.eT8Ly09XRq.HardwareID = ""
+        ProgramStart.License(False)
     End Sub
 
     ''' <summary>A mail server on this machine for one mail: answers SMTP and returns the mail.</summary>

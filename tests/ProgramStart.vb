@@ -13,10 +13,11 @@ Public Module ProgramStart
         Next
     End Sub
 
-    Public Function StartMainWindow(Optional ByVal LicenseAgreed As Boolean = True) As solvotec.MainWindow
+    Public Function StartMainWindow(Optional ByVal LicenseAgreed As Boolean = True, Optional ByVal FirstStart As Boolean = True) As solvotec.MainWindow
         Dim application As New solvotec.My.MyApplication()
         GetType(solvotec.My.MyApplication).GetMethod("MyApplication_Startup", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(application, {application, Nothing})
         solvotec.My.MySettings.Default.LicenseAgree = LicenseAgreed
+        solvotec.My.MySettings.Default.FirstStart = FirstStart
         Dim window As New solvotec.MainWindow()
         window.Show()
         System.Windows.Forms.Application.DoEvents()
@@ -47,6 +48,17 @@ Public Module Dialogs
                                    action(dialog)
                                End Sub
         timer.Start()
+    End Sub
+
+    ''' <summary>Acts on the next modal form that opens over the given dialog, such as its message box.</summary>
+    Public Sub WhenShownOver(ByVal dialog As Form, ByVal action As Action(Of Form))
+        WhenShown(Of Form)(Sub(shown)
+                               If shown Is dialog Then
+                                   WhenShownOver(dialog, action)
+                               Else
+                                   action(shown)
+                               End If
+                           End Sub)
     End Sub
 
     ''' <summary>Calls a private member of the window, as its own handlers do.</summary>

@@ -229,6 +229,8 @@ Partial Public Class MainWindow
 
         LicensingRequestingTrialKey()
 
+        LicensingRequestingRegistration(UAC.IsRunningAsAdmin())
+
         UpdateUserInterface()
 
         Licensing_UpdateUserInterface()
