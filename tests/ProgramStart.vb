@@ -31,6 +31,23 @@ Public Module ProgramStart
         solvotec.RegPlus.MyProtectionTabelle.Remove(Module_)
         If Licensed Then solvotec.RegPlus.MyProtectionTabelle.Add(Module_)
     End Sub
+
+    ''' <summary>
+    ''' Puts a desktop opener first on the PATH that writes down the address it is given, and
+    ''' returns the file it writes to.
+    ''' </summary>
+    Public Function RecordingOpener() As String
+        Dim folder = Path.Combine(Path.GetTempPath(), "fotomakr-tests-opener")
+        Directory.CreateDirectory(folder)
+        Dim opened = Path.Combine(folder, "opened.txt")
+        File.Delete(opened)
+        Dim opener = Path.Combine(folder, "xdg-open")
+        File.WriteAllText(opener, "#!/bin/sh" & vbLf & "echo ""$1"" > " & opened & vbLf)
+        Process.Start(New ProcessStartInfo("chmod", "+x " & opener) With {.UseShellExecute = False}).WaitForExit()
+        Dim searchPath = Environment.GetEnvironmentVariable("PATH")
+        If Not searchPath.StartsWith(folder) Then Environment.SetEnvironmentVariable("PATH", folder & ":" & searchPath)
+        Return opened
+    End Function
 End Module
 
 ''' <summary>
@@ -60,6 +77,16 @@ Public Module Dialogs
                                End If
                            End Sub)
     End Sub
+
+    ''' <summary>Waits, handling the window's messages, until the condition holds (at most 5 s).</summary>
+    Public Function Eventually(ByVal condition As Func(Of Boolean)) As Boolean
+        Dim waited = Stopwatch.StartNew()
+        While Not condition() AndAlso waited.ElapsedMilliseconds < 5000
+            System.Windows.Forms.Application.DoEvents()
+            Threading.Thread.Sleep(20)
+        End While
+        Return condition()
+    End Function
 
     ''' <summary>Calls a private member of the window, as its own handlers do.</summary>
     Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args As Object()) As Object

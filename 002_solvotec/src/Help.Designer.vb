@@ -398,7 +398,7 @@ Partial Class Help
         Me.UltraLabel22.Name = "UltraLabel22"
         Me.UltraLabel22.Size = New System.Drawing.Size(370, 18)
         Me.UltraLabel22.TabIndex = 3
-        Me.UltraLabel22.Text = "Change image dimensions."
+        Me.UltraLabel22.Text = "Change image Color Balance."
         '
         'UltraLabel24
         '

@@ -30,8 +30,9 @@ Partial Public Class MainWindow
         TabChanged(sender, e)
     End Sub
 
-    ''' <summary>After the window's own load: the zoom scale, then the program's start-up.</summary>
+    ''' <summary>After the window's own load: the header images, the zoom scale, then the program's start-up.</summary>
     Private Sub MainWindow_StartUp(ByVal sender As Object, ByVal e As EventArgs)
+        SetupTopLeftPictureBox()
         InitializeZoomLevels()
         ShowThumbEvents()
         InitPalettes()
@@ -276,8 +277,8 @@ Partial Public Class MainWindow
     Private Const MainWindowMessagesEditorButtonToolOpenInExplorer As String = "OPENINEXPLORER"
     Private Const MainWindowMessagesEditorButtonToolLocateFolder As String = "LOCATEFOLDER"
 
-    ''' <summary>The desktop's program that opens a folder.</summary>
-    Private Shared ReadOnly Property MainWindowMessagesMgrEditorButtonToolOpenUrl As String
+    ''' <summary>The desktop's program that opens a folder or a web address.</summary>
+    Friend Shared ReadOnly Property MainWindowMessagesMgrEditorButtonToolOpenUrl As String
         Get
             Return If(Environment.OSVersion.Platform = PlatformID.Win32NT, "explorer.exe", "xdg-open")
         End Get

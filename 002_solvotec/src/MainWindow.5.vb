@@ -253,7 +253,7 @@ Partial Public Class MainWindow
 
     Private Sub picYourServicesCom_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles picYourServicesCom.Click
         Try
-            Process.Start(CI.CI.GetYourServicesURL())
+            Process.Start(MainWindowMessagesMgrEditorButtonToolOpenUrl, CI.CI.GetYourServicesURL())
         Catch ex As Exception
             MessageBox.Show(ex.ToString, My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try

@@ -241,10 +241,17 @@ Partial Public Class MainWindow
 
     End Sub
 
+    ''' <summary>
+    ''' The layout the window opens with. An elevated process uses the all-users layout file, and
+    ''' others the current user's layout file.
+    ''' </summary>
+    Private ReadOnly Property uiFileName As String
+        Get
+            Return My.Computer.FileSystem.CombinePath(ApplicationFolders.ProgramDataFolder, If(UAC.IsRunningAsAdmin, My.Resources.UIAllUsersLayoutFileName, My.Resources.UICurrentUsersLayoutFileName))
+        End Get
+    End Property
+
     Private Sub btnResetLayout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetLayout.Click
-        ' An elevated process reads the all-users layout file, and others read the current user's
-        ' layout file.
-        Dim uiFileName As String = My.Computer.FileSystem.CombinePath(ApplicationFolders.ProgramDataFolder, If(UAC.IsRunningAsAdmin, My.Resources.UIAllUsersLayoutFileName, My.Resources.UICurrentUsersLayoutFileName))
         Try
             UltraDockManager.LoadFromBinary(uiFileName)
         Catch ex As Exception

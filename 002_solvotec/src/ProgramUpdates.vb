@@ -5,7 +5,6 @@ Imports System.ComponentModel
 ''' newer release is listed.
 ''' </summary>
 Public NotInheritable Class ProgramUpdates
-    Private Const cnsUpdateXmlLcation As String = "http://updates.example/CMK/PACKAGES"
     Private ProductUID As Guid
     Private NewUpdateControl As Control
 
@@ -43,7 +42,7 @@ Public NotInheritable Class ProgramUpdates
         Try
             Dim _UrlValue As String = xml.Descendants(_url).Value
             If String.IsNullOrWhiteSpace(_UrlValue) OrElse Not IsWebUrl(_UrlValue) Then
-                _UrlValue = String.Format("{0}{1}?{2}",
+                _UrlValue = String.Format("{0}{1}",
                                           "http://www.vendor.example/brilliance/downloads.aspx#",
                                           My.Application.Info.AssemblyName)
             End If
@@ -53,7 +52,7 @@ Public NotInheritable Class ProgramUpdates
                             My.Application.Info.AssemblyName,
                             MessageBoxButtons.OK,
                             MessageBoxIcon.Error)
-            Return String.Format("{0}{1}?{2}",
+            Return String.Format("{0}{1}",
                                  "http://www.vendor.example/brilliance/downloads.aspx#",
                                  My.Application.Info.AssemblyName)
         End Try
@@ -100,7 +99,7 @@ Public NotInheritable Class ProgramUpdates
 
     Private Sub UpdateBackgroundWorker_DoWork(ByVal sender As Object, ByVal e As System.ComponentModel.DoWorkEventArgs) Handles UpdateBackgroundWorker.DoWork
         Try
-            Dim _PackageXML As XDocument = XDocument.Load(String.Format(cnsUpdateXmlLcation))
+            Dim _PackageXML As XDocument = XDocument.Load(My.Settings.UpdateXmlLocation)
             Dim _Query As IEnumerable(Of XElement) = XElement.Parse(_PackageXML.ToString).Elements
             For Each hXML As XElement In _Query
                 If (GetProductGuid(hXML, Me.ProductUID)) AndAlso
@@ -136,7 +135,7 @@ Public NotInheritable Class ProgramUpdates
     Public Sub Execute()
         ' Tag is set only once a newer version is found, so call this only after the control has
         ' become visible.
-        Process.Start(Me.NewUpdateControl.Tag.ToString)
+        Process.Start(MainWindow.MainWindowMessagesMgrEditorButtonToolOpenUrl, Me.NewUpdateControl.Tag.ToString)
     End Sub
 
     ''' <summary>

@@ -52,7 +52,7 @@ Namespace XtraWaitForm
         Public ReadOnly Property LookAndFeel As New LookAndFeel
         Public Property ImageHorzOffset As Integer
         Public Property AutoHeight As Boolean
-        Private _Caption As String = ""
+        Private _Caption As String = "Please wait"
         Private _Description As String = ""
 
         Public Sub New()

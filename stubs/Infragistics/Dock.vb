@@ -72,6 +72,17 @@ Namespace Win.UltraWinDock
                 found(0).Visible = Boolean.Parse(parts(1))
             Next
         End Sub
+
+        ''' <summary>Saves the layout LoadFromBinary reads: the panes are the controls in the docking areas.</summary>
+        Public Sub SaveAsBinary(fileName As String)
+            Dim lines As New List(Of String)
+            For Each area In HostControl.Controls.OfType(Of WindowDockingArea)()
+                For Each pane As Control In area.Controls
+                    lines.Add(String.Join("|", pane.Name, pane.Visible, pane.Dock))
+                Next
+            Next
+            IO.File.WriteAllLines(fileName, lines)
+        End Sub
     End Class
 
     Public Class DockableWindow

@@ -174,6 +174,18 @@ Namespace My
         
         <Global.System.Configuration.UserScopedSettingAttribute(),  _
          Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
+         Global.System.Configuration.DefaultSettingValueAttribute("http://updates.example/CMK/PACKAGES")>  _
+        Public Property UpdateXmlLocation() As String
+            Get
+                Return CType(Me("UpdateXmlLocation"),String)
+            End Get
+            Set
+                Me("UpdateXmlLocation") = value
+            End Set
+        End Property
+        
+        <Global.System.Configuration.UserScopedSettingAttribute(),  _
+         Global.System.Diagnostics.DebuggerNonUserCodeAttribute(),  _
          Global.System.Configuration.DefaultSettingValueAttribute("False")>  _
         Public Property ProgramDataFolderMoved() As Boolean
             Get
