@@ -221,7 +221,7 @@ Partial Public Class MainWindow
         UltraDockManager.ImageSizeTab = New System.Drawing.Size(-1, 30)
 
         ' The opening layout is kept for btnResetLayout.
-        If Not My.Computer.FileSystem.FileExists(uiFileName) Then UltraDockManager.SaveAsBinary(uiFileName)
+        If Not My.Computer.FileSystem.FileExists(UILayoutFileName) Then UltraDockManager.SaveAsBinary(UILayoutFileName)
 
         ' The licence agreement is shown until it is agreed to; the start goes on either way.
         If Not My.Settings.LicenseAgree Then

@@ -245,7 +245,7 @@ Partial Public Class MainWindow
     ''' The layout the window opens with. An elevated process uses the all-users layout file, and
     ''' others the current user's layout file.
     ''' </summary>
-    Private ReadOnly Property uiFileName As String
+    Private ReadOnly Property UILayoutFileName As String
         Get
             Return My.Computer.FileSystem.CombinePath(ApplicationFolders.ProgramDataFolder, If(UAC.IsRunningAsAdmin, My.Resources.UIAllUsersLayoutFileName, My.Resources.UICurrentUsersLayoutFileName))
         End Get
@@ -253,7 +253,7 @@ Partial Public Class MainWindow
 
     Private Sub btnResetLayout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnResetLayout.Click
         Try
-            UltraDockManager.LoadFromBinary(uiFileName)
+            UltraDockManager.LoadFromBinary(UILayoutFileName)
         Catch ex As Exception
             MessageBox.Show(ex.ToString, My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
         End Try
