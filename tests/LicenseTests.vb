@@ -25,11 +25,7 @@ Public Class LicenseTests
                                                       report.Close()
                                                   End Sub)
                     Dialogs.CallPrivate(dialog, "btnCheckDownloadActivation_Click", dialog.btnCheckDownloadActivation, EventArgs.Empty)
-                    Dim waited = Stopwatch.StartNew()
-                    While refusal Is Nothing AndAlso waited.ElapsedMilliseconds < 5000
-                        System.Windows.Forms.Application.DoEvents()
-                        Threading.Thread.Sleep(20)
-                    End While
+                    Dialogs.Eventually(Function() refusal IsNot Nothing)
                     dialog.Close()
                 End Sub)
             Dialogs.CallPrivate(window, "btnRegister_Click", window.btnRegister, EventArgs.Empty)

@@ -60,11 +60,7 @@ Public Class PaletteTests
         Assert.Contains(Window.cboPalettes.Items, Function(i) i.DisplayText = "Warm")
         ' A palette file that appears in the folder is added by the watcher.
         File.WriteAllBytes(Path.Combine(UserPalettes(), "Cool.aco"), Aco(("Ice", Color.LightBlue)))
-        Dim waited = Stopwatch.StartNew()
-        While Not Window.cboPalettes.Items.Any(Function(i) i.DisplayText = "Cool") AndAlso waited.ElapsedMilliseconds < 5000
-            System.Windows.Forms.Application.DoEvents()
-            Threading.Thread.Sleep(20)
-        End While
+        Dialogs.Eventually(Function() Window.cboPalettes.Items.Any(Function(i) i.DisplayText = "Cool"))
         Assert.Contains(Window.cboPalettes.Items, Function(i) i.DisplayText = "Cool")
     End Sub
 
