@@ -160,10 +160,7 @@ Partial Public Class MainWindow
     ''' without an image are emptied.
     ''' </summary>
     Private Sub LoadObjectsAsThumbs(ByVal Folder As String)
-        Dim images As New List(Of String)
-        If My.Computer.FileSystem.DirectoryExists(Folder) Then
-            images.AddRange(My.Computer.FileSystem.GetFiles(Folder).Where(Function(f) {".png", ".jpg", ".jpeg", ".bmp", ".gif"}.Contains(IO.Path.GetExtension(f).ToLowerInvariant())).OrderBy(Function(f) f))
-        End If
+        Dim images As List(Of String) = Fenmerel.Tools.GetFiles(Folder, "*.png", "*.jpg", "*.jpeg", "*.bmp", "*.gif")
         Dim i As Integer = 0
         For Each panel As UltraPanel In pnlObjectThumbs.ClientArea.Controls
             For Each pic In panel.ClientArea.Controls.OfType(Of UltraPictureBox)().Where(Function(p) IsObjectThumbPictureBox(p))
