@@ -78,6 +78,24 @@ Public Class MappingTests
     End Sub
 
     <Fact>
+    Public Sub PopupsRemoveButtonRemovesTheMappingAndThePopupOpensAgain()
+        DropOnPhoto(Red(), 150, 10)
+        Dim rightClick As New MouseEventArgs(MouseButtons.Right, 1, 5, 5, 0)
+        Dialogs.CallPrivate(Window, "ObjectThumbPictureBox_MouseDown", Window.picObjectThumb1, rightClick)
+        Assert.True(Window.popObjectRemove.IsDisplayed)
+        Window.btnRemoveObject.PerformClick()
+        System.Windows.Forms.Application.DoEvents()
+        Assert.False(Window.popObjectRemove.IsDisplayed)
+        Assert.False(Window.Project.MappedColorInformations.ContainsKey(1))
+        ' The drop-down whose own button closed it is not disposed under that click (Mono's
+        ' message loop still uses it after the click).
+        Dim dropDown = Window.popObjectRemove.PopupControl.Parent
+        Assert.True(dropDown IsNot Nothing AndAlso Not dropDown.IsDisposed)
+        Dialogs.CallPrivate(Window, "ObjectThumbPictureBox_MouseDown", Window.picObjectThumb1, rightClick)
+        Assert.True(Window.popObjectRemove.IsDisplayed)
+    End Sub
+
+    <Fact>
     Public Sub ZoomChangesTheDrawnSizeAndHoverNamesTheObject()
         Dim fitted = Window.picFoto.Image.Width
         Window.trbZoomFactor.Value = Window.trbZoomFactor.MinValue

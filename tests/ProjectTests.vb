@@ -66,6 +66,31 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
+    Public Sub FinishingWhileAProjectFieldHasTheFocusShowsTheOtherPagesAgain()
+        solvotec.MainWindow.ProgramState = solvotec.MainWindow.ProgramStateEnum.EditProject
+        Idle()
+        Window.Activate()
+        Window.txtProjectTitle.Focus()
+        Idle()
+        Window.btnFinished.PerformClick()
+        Idle()
+        Assert.Equal(solvotec.MainWindow.ProgramStateEnum.ValidProject, solvotec.MainWindow.ProgramState)
+        Assert.Equal(Window.tabCenter.Tabs.Count, Window.tabCenter.TabPages.Count)
+    End Sub
+
+    <Fact>
+    Public Sub NewProjectDialogShowsEachControlInsideItsWindow()
+        Using dialog As New solvotec.NewProject()
+            dialog.Show()
+            System.Windows.Forms.Application.DoEvents()
+            For Each shown In {dialog.utxtTitle, dialog.utxtDescription, dialog.utxtScenesFolder, DirectCast(dialog.btnOK, Control), dialog.btnCancel}
+                Dim bounds = dialog.RectangleToClient(shown.RectangleToScreen(shown.ClientRectangle))
+                Assert.True(dialog.ClientRectangle.Contains(bounds), shown.Name & " at " & bounds.ToString())
+            Next
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub SinglePhotoBecomesTheProjectsPhotoWithItsObjects()
         Dim photo = Path.Combine(Folder, "room.pfi")
         Dialogs.CallPrivate(Window, "LoadRawFoto", photo)

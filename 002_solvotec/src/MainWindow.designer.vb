@@ -468,6 +468,7 @@ Partial Class MainWindow
         End With
         With Me.pnlObjectThumbs
             .Name = "pnlObjectThumbs"
+            .Text = "Objects"
             .Dock = DockStyle.Fill
         End With
         Me.pnlObjectThumbs.ClientArea.AutoScroll = True
@@ -835,6 +836,7 @@ Partial Class MainWindow
         Me.UltraFlowLayoutManagerObjectThumbs.ContainerControl = Me.pnlObjectThumbs.ClientArea
         With Me.pnlFotoPickerFotos
             .Name = "pnlFotoPickerFotos"
+            .Text = "Photos"
             .Dock = DockStyle.Left
             .Width = 120
             .Visible = False
@@ -854,6 +856,7 @@ Partial Class MainWindow
         End With
         With Me.pnlPalettes
             .Name = "pnlPalettes"
+            .Text = "Palettes"
             .Dock = DockStyle.Top
             .Height = 140
         End With
@@ -870,6 +873,7 @@ Partial Class MainWindow
         Me.pnlPalettes.ClientArea.Controls.AddRange(New Control() {Me.pnlPaletteColors, Me.cboPalettes})
         With Me.pnlColorPicker
             .Name = "pnlColorPicker"
+            .Text = "Colour picker"
             .Dock = DockStyle.Fill
         End With
         With Me.picColorPicker
@@ -1125,6 +1129,7 @@ Partial Class MainWindow
         Me.pnlColorPicker.ClientArea.Controls.AddRange(New Control() {Me.pnlColorPickerSliders, Me.picColorPicker})
         With Me.pnlTextureProperties
             .Name = "pnlTextureProperties"
+            .Text = "Texture properties"
             .Dock = DockStyle.Bottom
             .Height = 300
         End With
@@ -1321,6 +1326,7 @@ Partial Class MainWindow
         Next
         With Me.pnlTextures
             .Name = "pnlTextures"
+            .Text = "Textures"
             .Dock = DockStyle.Fill
         End With
         Me.pnlTextures.ClientArea.AutoScroll = True

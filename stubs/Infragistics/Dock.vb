@@ -89,8 +89,23 @@ Namespace Win.UltraWinDock
         Inherits Panel
     End Class
 
+    ''' <summary>
+    ''' A docking area: each pane that comes into it gets a caption with its text and a close
+    ''' button that hides the pane, as DockableControlPane.Close does.
+    ''' </summary>
     Public Class WindowDockingArea
         Inherits Panel
+
+        Protected Overrides Sub OnControlAdded(e As ControlEventArgs)
+            MyBase.OnControlAdded(e)
+            Dim pane = e.Control
+            Dim caption As New Label With {.Dock = DockStyle.Top, .Height = 20, .Text = pane.Text, .TextAlign = ContentAlignment.MiddleLeft, .BackColor = SystemColors.ActiveCaption, .ForeColor = SystemColors.ActiveCaptionText}
+            Dim close As New Label With {.Name = pane.Name & "Close", .Dock = DockStyle.Right, .Width = 20, .Text = "X", .TextAlign = ContentAlignment.MiddleCenter, .BorderStyle = BorderStyle.FixedSingle, .Cursor = Cursors.Hand}
+            AddHandler close.Click, Sub() pane.Visible = False
+            AddHandler pane.TextChanged, Sub() caption.Text = pane.Text
+            caption.Controls.Add(close)
+            pane.Controls.Add(caption)
+        End Sub
     End Class
 
     Public Class UnpinnedTabArea

@@ -217,6 +217,11 @@ Namespace Win.UltraWinEditors
         Public Sub New()
             DropDownStyle = ComboBoxStyle.DropDownList
             Items = New ValueListItemsCollection(MyBase.Items)
+            ' Mono's ComboBox turns its selection on the wheel in a MouseWheel handler of its own,
+            ' even when a handler of the program marks the wheel Handled: that handler is taken
+            ' out, and OnMouseWheel turns the selection after the program's handlers.
+            Dim key = GetType(Control).GetField("MouseWheelEvent", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Static)?.GetValue(Nothing)
+            If key IsNot Nothing Then Events.RemoveHandler(key, Events(key))
         End Sub
 
         Public Shadows ReadOnly Property Items As ValueListItemsCollection
@@ -246,7 +251,9 @@ Namespace Win.UltraWinEditors
         End Sub
 
         Protected Overrides Sub OnMouseWheel(e As MouseEventArgs)
-            MyBase.OnMouseWheel(If(TryCast(e, HandledMouseEventArgs), New HandledMouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta)))
+            Dim wheel = If(TryCast(e, HandledMouseEventArgs), New HandledMouseEventArgs(e.Button, e.Clicks, e.X, e.Y, e.Delta))
+            MyBase.OnMouseWheel(wheel)
+            If Not wheel.Handled AndAlso MyBase.Items.Count > 0 Then SelectedIndex = Math.Max(0, Math.Min(MyBase.Items.Count - 1, SelectedIndex - e.Delta \ 120))
         End Sub
     End Class
 

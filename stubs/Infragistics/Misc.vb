@@ -88,8 +88,27 @@ Namespace Win.Misc
             End Get
         End Property
 
+        ''' <summary>Enables the panel's contents, its client area; a pane caption beside it stays usable.</summary>
+        Public Shadows Property Enabled As Boolean
+            Get
+                Return _ClientArea.Enabled
+            End Get
+            Set(value As Boolean)
+                _ClientArea.Enabled = value
+            End Set
+        End Property
+
         Private Sub _ClientArea_DoubleClick(sender As Object, e As EventArgs) Handles _ClientArea.DoubleClick
             RaiseEvent DoubleClickClient(Me, e)
+        End Sub
+
+        ''' <summary>
+        ''' The client area takes the panel's size at once, even while layout is suspended, so that
+        ''' its anchored controls keep the distances the designer gives them.
+        ''' </summary>
+        Protected Overrides Sub OnSizeChanged(e As EventArgs)
+            MyBase.OnSizeChanged(e)
+            _ClientArea.Size = DisplayRectangle.Size
         End Sub
     End Class
 
@@ -121,25 +140,29 @@ Namespace Win.Misc
             Show(Cursor.Position)
         End Sub
 
+        ''' <summary>Shows the popup for the control at a point in screen coordinates.</summary>
         Public Sub Show(control As Control, location As Point)
-            Show(control.PointToScreen(location))
+            Show(location)
         End Sub
 
+        ''' <summary>Shows the PopupControl in its drop-down, made once for that control and kept for the next time.</summary>
         Public Sub Show(location As Point)
             If PopupControl Is Nothing Then Return
             Close()
-            _Host = New ToolStripDropDown With {.Padding = Padding.Empty}
-            _Host.Items.Add(New ToolStripControlHost(PopupControl) With {.Margin = Padding.Empty, .Padding = Padding.Empty, .AutoSize = False, .Size = PopupControl.Size})
+            If _Item Is Nothing OrElse _Item.Control IsNot PopupControl Then
+                _Host = New ToolStripDropDown With {.Padding = Padding.Empty}
+                _Item = New ToolStripControlHost(PopupControl) With {.Margin = Padding.Empty, .Padding = Padding.Empty, .AutoSize = False}
+                _Host.Items.Add(_Item)
+            End If
+            _Item.Size = PopupControl.Size
             _Host.Show(location)
         End Sub
 
+        ''' <summary>Hides the drop-down, not disposing it: a click of its own control may still be under way.</summary>
         Public Sub Close()
-            If _Host Is Nothing Then Return
-            _Host.Close()
-            _Host.Items.Clear()
-            _Host.Dispose()
-            _Host = Nothing
+            If _Host IsNot Nothing Then _Host.Close()
         End Sub
+        Private _Item As ToolStripControlHost
     End Class
 
     ''' <summary>Lays the controls of its container out in a flow, left to right, wrapping.</summary>

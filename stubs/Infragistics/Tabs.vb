@@ -126,13 +126,21 @@ Namespace Win.UltraWinTabControl
             End Set
         End Property
 
-        ''' <summary>Puts the pages of the visible tabs into the tab control, in their order.</summary>
+        ''' <summary>
+        ''' Puts the pages of the visible tabs into the tab control, in their order; only the pages
+        ''' that come or go are touched, and the focus leaves a page before it goes.
+        ''' </summary>
         Friend Sub ShowTabs()
             Dim selected = If(SelectedIndex >= 0 AndAlso SelectedIndex < TabPages.Count, TabPages(SelectedIndex), Nothing)
             Dim wanted = DirectCast(Tabs, IEnumerable).Cast(Of UltraTab)().Where(Function(t) t.Visible).Select(Function(t) DirectCast(t.TabPage, TabPage)).ToList()
             If wanted.SequenceEqual(TabPages.Cast(Of TabPage)()) Then Return
-            TabPages.Clear()
-            TabPages.AddRange(wanted.ToArray())
+            For Each page In TabPages.Cast(Of TabPage)().Where(Function(p) Not wanted.Contains(p)).ToList()
+                If page.ContainsFocus Then Focus()
+                TabPages.Remove(page)
+            Next
+            For index = 0 To wanted.Count - 1
+                If index >= TabPages.Count OrElse TabPages(index) IsNot wanted(index) Then TabPages.Insert(index, wanted(index))
+            Next
             If selected IsNot Nothing AndAlso wanted.Contains(selected) Then MyBase.SelectedTab = selected
         End Sub
     End Class
