@@ -42,6 +42,13 @@ Public Class MappingTests
     End Sub
 
     <Fact>
+    Public Sub AnotherPhotoMakesItsFirstObjectTheSelection()
+        Window.SelectedObjectId = 2
+        Dialogs.CallPrivate(Window, "LoadRawFoto", Path.Combine(Folder, "room.pfi"))
+        Assert.Equal(0S, Window.SelectedObjectId)
+    End Sub
+
+    <Fact>
     Public Sub NoSelectionClearsEveryHighlight()
         Window.SelectedObjectId = 1
         Window.SelectedObjectId = -1

@@ -12,6 +12,8 @@ Public Class ProjectTests
 
     <Fact>
     Public Sub NewProjectTakesTheDialogsFolderTitleAndDescription()
+        Dialogs.CallPrivate(Window, "LoadRawFoto", Path.Combine(Folder, "room.pfi"))
+        Window.Project.ProjectFileName = Path.Combine(Folder, "previous.fmp")
         Dim previous = Window.Project.ProjectFileName
         Dialogs.WhenShown(Of solvotec.NewProject)(Sub(dialog)
                                                       dialog.utxtScenesFolder.Text = Folder
@@ -24,6 +26,18 @@ Public Class ProjectTests
         Assert.Equal("Kitchen", Window.txtProjectTitle.Text)
         Assert.Equal(solvotec.MainWindow.ProgramStateEnum.EditProject, solvotec.MainWindow.ProgramState)
         Assert.Equal(previous, File.ReadAllLines(solvotec.RecentProjects.RecentFileName)(0))
+        ' The previous project's photo and objects are gone from the window.
+        Assert.Null(Window.picFoto.Image)
+        Assert.False(Window.pnlObjectThumb0.Visible)
+    End Sub
+
+    <Fact>
+    Public Sub ShortcutTypedRightAfterItsModifierActs()
+        solvotec.MainWindow.ProgramState = solvotec.MainWindow.ProgramStateEnum.ValidProject
+        Idle()
+        Dialogs.CallPrivate(Window, "OnKeyDown", New KeyEventArgs(Keys.ControlKey Or Keys.Control))
+        Dialogs.CallPrivate(Window, "OnKeyDown", New KeyEventArgs(Keys.E Or Keys.Control))
+        Assert.Equal(solvotec.MainWindow.ProgramStateEnum.EditProject, solvotec.MainWindow.ProgramState)
     End Sub
 
     <Fact>
@@ -102,16 +116,21 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
-    Public Sub TexturesButtonBuildsThePhotoListAndExportWritesEachPhoto()
+    Public Sub TexturesButtonShowsTheNewListsFirstPhotoAndExportWritesItWithoutTheSelection()
+        Dialogs.CallPrivate(Window, "LoadRawFoto", Path.Combine(Folder, "room.pfi"))
         Dim fotos = Directory.CreateDirectory(Path.Combine(Folder, "fotos")).FullName
-        File.Copy(Path.Combine(Folder, "room.pfi"), Path.Combine(fotos, "room.pfi"))
+        File.WriteAllText(Path.Combine(fotos, "garage.pfi"), File.ReadAllText(Path.Combine(Folder, "room.pfi")).Replace("808080 Wall", "3050C0 Wall"))
         Window.Project.FolderFotos = fotos
         solvotec.MainWindow.ProgramState = solvotec.MainWindow.ProgramStateEnum.ValidProject
         Idle()
         Window.btnTextures.PerformClick()
-        Assert.Equal(Path.Combine(fotos, "room.pfi"), Window.Project.Fotos.Values.Single().FileName)
+        Assert.Equal(Path.Combine(fotos, "garage.pfi"), Window.Project.Fotos.Values.Single().FileName)
+        Window.SelectedObjectId = 0
         Window.btnFinished1.PerformClick()
-        Assert.True(File.Exists(Path.Combine(fotos, "room.jpg")))
+        Using written As New Bitmap(Path.Combine(fotos, "garage.jpg"))
+            Dim wall = written.GetPixel(50, 25)
+            Assert.True(Math.Abs(wall.R - &H30) < 12 AndAlso Math.Abs(wall.G - &H50) < 12 AndAlso Math.Abs(wall.B - &HC0) < 12, wall.ToString())
+        End Using
     End Sub
 
 End Class

@@ -14,7 +14,11 @@ Partial Public Class MainWindow
         SuperPoolClients.AddClient(WinKey, Me)
         AddHandler Load, AddressOf MainWindow_Load
         AddHandler Load, AddressOf MainWindow_StartUp
-        AddHandler KeyDown, AddressOf MainWindow_KeyDown
+        AddHandler KeyDown, Sub(sender, e)
+                                ThrottleTimer.Key = e.KeyData
+                                MainWindow_KeyDown(sender, e)
+                                ThrottleTimer.Key = Keys.None
+                            End Sub
         AddHandler KeyUp, AddressOf MainWindow_KeyUp
         AddHandler FormClosing, AddressOf Me_FormClosing
         AddHandler ResizeBegin, AddressOf MainWindow_ResizeBegin
@@ -227,6 +231,9 @@ Partial Public Class MainWindow
     Private Sub BuildProjectFotos()
         If Project Is Nothing Then Exit Sub
         Project.Fotos.Clear()
+        ' The selection is cleared first, so that the new first photo is read and shown even
+        ' under the same key.
+        Project.SelectedFotoKey = -1
         FotomakrProject.InitializeFotoList(Project, UltraProgressBar, _NewInstallerSplashScreen)
         Project.SelectedFotoKey = If(Project.Fotos.Count > 0, Project.Fotos.Keys.Min(), -1)
         Project.Changed = True
@@ -238,8 +245,11 @@ Partial Public Class MainWindow
     Private Sub ExportProjectFotos()
         If Project Is Nothing Then Exit Sub
         Dim selected As Integer = Project.SelectedFotoKey
+        Dim selectedObject As Short = SelectedObjectId
         For Each key In Project.Fotos.Keys.OrderBy(Function(k) k).ToList()
             Project.SelectedFotoKey = key
+            ' Each photo is written with no object selected, as Save does.
+            SelectedObjectId = -1
             Dim currentScene As LanraRa.Scene = Project.Scene
             If currentScene Is Nothing Then Continue For
             currentScene.Render()
@@ -247,6 +257,7 @@ Partial Public Class MainWindow
             currentScene.Write(IO.Path.ChangeExtension(fileName, ".jpg"), New LanraRa.FileFormatInfo() With {.FileType = LanraRa.FileTypeEnum.JPG, .Flags = 90})
         Next
         Project.SelectedFotoKey = selected
+        SelectedObjectId = selectedObject
     End Sub
 
     Private Sub btnFoto_Click()

@@ -443,6 +443,7 @@ Partial Public Class MainWindow
                 Project = New solvotec.FotomakrProject(_NewInstallerSplashScreen) With {.Title = NewProjectDialog.Title, .Description = NewProjectDialog.Description, .FolderFotos = NewProjectDialog.FolderScenes, .FolderTextures = ""}
             End Using
             SetUserInterfaceToProject()
+            DisplaySelectedFoto()
 
         End If
 

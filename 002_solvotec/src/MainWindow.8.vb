@@ -103,7 +103,8 @@ Partial Public Class MainWindow
     Private Sub PopulateObjectThumbs(ByVal fotoProject As FotomakrProject)
         If VisualDesignOnly Then Return
 
-        If fotoProject Is Nothing OrElse fotoProject.Scene Is Nothing Then Return
+        ' With no photo every panel is hidden below.
+        If fotoProject Is Nothing Then Return
         Try
             Dim i As Short = 0
             ' Panels are matched to objects by position: the i-th panel shows object i, and panels
@@ -125,9 +126,10 @@ Partial Public Class MainWindow
                                 ' and mouse handlers read back with CShort.
                                 pic.Tag = i
                                 If i = 0 Then
-                                    ' Only the first thumb is highlighted here; other thumbs keep
-                                    ' whatever highlight they had before.
+                                    ' The first object becomes the selection and its thumb is
+                                    ' highlighted; other thumbs keep whatever highlight they had.
                                     HighlightThumb(pic, 0, True)
+                                    selectedObjectIdField = 0
                                 End If
                                 pic.AllowDrop = False
                             Else
