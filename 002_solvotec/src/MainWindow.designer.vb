@@ -1368,7 +1368,7 @@ Partial Class MainWindow
         With Me.txtProjectTitle
             .Name = "txtProjectTitle"
             .Location = New Point(140, 12)
-            .Width = 420
+            .Width = 360
         End With
         With Me.UltraLabel2
             .Name = "UltraLabel2"
@@ -1379,7 +1379,7 @@ Partial Class MainWindow
         With Me.txtProjectDescription
             .Name = "txtProjectDescription"
             .Location = New Point(140, 42)
-            .Width = 420
+            .Width = 360
         End With
         With Me.lblProjectFoto
             .Name = "lblProjectFoto"
@@ -1390,7 +1390,7 @@ Partial Class MainWindow
         With Me.txtProjectFREEFoto
             .Name = "txtProjectFREEFoto"
             .Location = New Point(140, 72)
-            .Width = 420
+            .Width = 360
         End With
         With Me.UltraLabel3
             .Name = "UltraLabel3"
@@ -1401,7 +1401,7 @@ Partial Class MainWindow
         With Me.txtProjectPROFolderFotos
             .Name = "txtProjectPROFolderFotos"
             .Location = New Point(140, 102)
-            .Width = 420
+            .Width = 360
         End With
         With Me.UltraLabel4
             .Name = "UltraLabel4"
@@ -1412,7 +1412,7 @@ Partial Class MainWindow
         With Me.txtProjectFolderTextures
             .Name = "txtProjectFolderTextures"
             .Location = New Point(140, 132)
-            .Width = 420
+            .Width = 360
         End With
         With Me.UltraLabel5
             .Name = "UltraLabel5"
@@ -1423,7 +1423,7 @@ Partial Class MainWindow
         With Me.txtProjectLabelTextCategory1
             .Name = "txtProjectLabelTextCategory1"
             .Location = New Point(140, 162)
-            .Width = 420
+            .Width = 360
         End With
         With Me.UltraLabel6
             .Name = "UltraLabel6"
@@ -1434,7 +1434,7 @@ Partial Class MainWindow
         With Me.txtProjectLabelTextCategory2
             .Name = "txtProjectLabelTextCategory2"
             .Location = New Point(140, 192)
-            .Width = 420
+            .Width = 360
         End With
         With Me.UltraLabel7
             .Name = "UltraLabel7"
@@ -1445,7 +1445,7 @@ Partial Class MainWindow
         With Me.txtProjectLabelTextCategory3
             .Name = "txtProjectLabelTextCategory3"
             .Location = New Point(140, 222)
-            .Width = 420
+            .Width = 360
         End With
         With Me.UltraLabel8
             .Name = "UltraLabel8"
@@ -1456,7 +1456,7 @@ Partial Class MainWindow
         With Me.txtProjectLabelTextCategory4
             .Name = "txtProjectLabelTextCategory4"
             .Location = New Point(140, 252)
-            .Width = 420
+            .Width = 360
         End With
         With Me.UltraLabel9
             .Name = "UltraLabel9"
@@ -1467,7 +1467,7 @@ Partial Class MainWindow
         With Me.txtProjectPDFTitleText
             .Name = "txtProjectPDFTitleText"
             .Location = New Point(140, 282)
-            .Width = 420
+            .Width = 360
         End With
         With Me.UltraLabel10
             .Name = "UltraLabel10"
@@ -1478,7 +1478,7 @@ Partial Class MainWindow
         With Me.txtProjectPDFFooterText
             .Name = "txtProjectPDFFooterText"
             .Location = New Point(140, 312)
-            .Width = 420
+            .Width = 360
         End With
         Me.txtProjectFREEFoto.ButtonsRight.Add(New EditorButton("LOADFOTO") With {.Text = "..."})
         Me.txtProjectPROFolderFotos.ButtonsRight.Add(New EditorButton(MainWindowMessagesEditorButtonToolLocateFolder) With {.Text = "..."})
@@ -1518,7 +1518,7 @@ Partial Class MainWindow
         With Me.trbZoomFactor
             .Name = "trbZoomFactor"
             .Location = New Point(4, 4)
-            .Width = 200
+            .Width = 150
             .AutoSize = False
             .Height = 26
             .TickStyle = TickStyle.None
@@ -1528,24 +1528,24 @@ Partial Class MainWindow
         With Me.lblZoomLevel
             .Name = "lblZoomLevel"
             .Text = ""
-            .Location = New Point(210, 8)
-            .Size = New Size(80, 18)
+            .Location = New Point(158, 8)
+            .Size = New Size(60, 18)
         End With
         With Me.btnZoomLevelFit
             .Name = "btnZoomLevelFit"
             .Text = "Fit"
-            .Location = New Point(294, 3)
+            .Location = New Point(222, 3)
             .Size = New Size(60, 26)
         End With
         With Me.chkSmooth
             .Name = "chkSmooth"
             .Text = "Smooth"
-            .Location = New Point(360, 6)
+            .Location = New Point(288, 6)
         End With
         With Me.btnFotoSettingsReset
             .Name = "btnFotoSettingsReset"
             .Text = "Reset"
-            .Location = New Point(470, 3)
+            .Location = New Point(392, 3)
             .Size = New Size(60, 26)
         End With
         Me.pnlFotoSettings.ClientArea.Controls.AddRange(New Control() {Me.trbZoomFactor, Me.lblZoomLevel, Me.btnZoomLevelFit, Me.chkSmooth, Me.btnFotoSettingsReset})
@@ -1701,7 +1701,7 @@ Partial Class MainWindow
         ' Form
         Me.Controls.AddRange(New Control() {Me.pnlBackground, Me.WindowDockingArea1, Me.WindowDockingArea3, Me.WindowDockingArea2, Me.pnlCompany, Me.pnlHeader})
         Me.AllowDrop = True
-        Me.ClientSize = New Size(1400, 860)
+        Me.ClientSize = New Size(1360, 730)
         Me.KeyPreview = True
         Me.Name = "MainWindow"
         Me.StartPosition = FormStartPosition.CenterScreen
