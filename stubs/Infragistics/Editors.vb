@@ -41,7 +41,10 @@ Namespace Win.UltraWinEditors
 
         Protected Overrides Sub InsertItem(index As Integer, item As EditorButton)
             MyBase.InsertItem(index, item)
-            Dim shown As New Button With {.Text = If(String.IsNullOrEmpty(item.Text), "...", item.Text), .Dock = DockStyle.Right, .Width = 24, .Cursor = Cursors.Default, .Tag = item}
+            Dim shown As New Button With {.Text = If(String.IsNullOrEmpty(item.Text), "...", item.Text), .Dock = DockStyle.Right, .BackColor = SystemColors.Control, .ForeColor = SystemColors.ControlText, .Cursor = Cursors.Default, .Tag = item}
+            shown.Width = Math.Max(24, TextRenderer.MeasureText(shown.Text, shown.Font).Width + 8)
+            ' Mono draws no text on a button lower than its font with its padding: the caption is drawn here.
+            AddHandler shown.Paint, Sub(sender, e) TextRenderer.DrawText(e.Graphics, shown.Text, shown.Font, shown.ClientRectangle, shown.ForeColor, TextFormatFlags.HorizontalCenter Or TextFormatFlags.VerticalCenter)
             AddHandler shown.Click, Sub() _Owner.OnEditorButtonClick(New EditorButtonEventArgs(item))
             _Owner.Controls.Add(shown)
         End Sub
