@@ -51,6 +51,21 @@ Public Class TextureTests
     End Sub
 
     <Fact>
+    Public Sub EngineTexturesChangedPropertyIsShownAgainAndMapped()
+        ClickTexture("silk.ppt", MouseButtons.Left)
+        Window.numTexturePropertiesGloss.Value = 45
+        ClickTexture("linen.pet", MouseButtons.Left)
+        ClickTexture("silk.ppt", MouseButtons.Left)
+        Assert.Equal({45D, 640D}, {CDec(Window.numTexturePropertiesGloss.Value), CDec(Window.numTexturePropertiesWidth.Value)})
+        Dim mapped = Window.Project.Scene.Objects(2).CreateTexture(LanraRa.TextureTypeEnum.File)
+        Assert.Equal(LanraRa.ErrorCode.Success, mapped.Read(Path.Combine(Folder, "silk.ppt")))
+        Assert.Equal(0.45, mapped.TextureProp.Gloss, 3)
+        ' The side file written for the texture holds the texture's own size.
+        Dim written = LanraRa.ImageFileInfo.Read(Path.Combine(Folder, "silk.ppt")).TextureData
+        Assert.Equal({64, 32}, {written.Width, written.Height})
+    End Sub
+
+    <Fact>
     Public Sub LockSetsTheSizeInMillimetresFromTheImagesResolution()
         DropFiles("wall.png")
         ClickTexture("wall.png", MouseButtons.Left)

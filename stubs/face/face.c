@@ -225,6 +225,20 @@ static void sideFileName(const char *image, char *pfi, size_t size)
     snprintf(pfi, size, "%.*s_%s.pfi", (int)(dot - image), image, dot + 1);
 }
 
+/* Reads a texture file: the properties written into its side file stand before its own. */
+static int readTextureFile(const char *path, FACEFILE *file)
+{
+    FACEFILE side;
+    char pfi[1024];
+    int error = readFaceFile(path, file);
+    if (error == OK && file->kind != 2) error = E_INVALIDFORMAT;
+    if (error != OK) return error;
+    sideFileName(path, pfi, sizeof pfi);
+    if (readFaceFile(pfi, &side) == OK && side.hasProp) file->prop = side.prop;
+    free(side.objects);
+    return OK;
+}
+
 static SCENE *findScene(int id)
 {
     for (int i = 0; i < sceneCount; i++) if (scenes[i].id == id) return &scenes[i];
@@ -524,8 +538,7 @@ int FACE_ReadTexture(char *path)
     int error;
     if (!path) return E_NULLPOINTER;
     if (!o) return E_NOSELECTION;
-    error = readFaceFile(path, &file);
-    if (error == OK && file.kind != 2) error = E_INVALIDFORMAT;
+    error = readTextureFile(path, &file);
     if (error != OK) { free(file.objects); return error; }
     memset(&o->map, 0, sizeof o->map);
     o->map.kind = 2;
@@ -574,9 +587,9 @@ int FACE_ReadTextureProperties(const char *path, TEXTUREPROP *prop)
     char pfi[1024];
     int error;
     if (!path || !prop) return E_NULLPOINTER;
-    error = readFaceFile(path, &file);
+    error = readTextureFile(path, &file);
     free(file.objects);
-    if (error == OK && file.kind == 2) { *prop = file.prop; return OK; }
+    if (error == OK) { *prop = file.prop; return OK; }
     sideFileName(path, pfi, sizeof pfi);
     error = readFaceFile(pfi, &file);
     free(file.objects);
@@ -589,9 +602,9 @@ int FACE_ReadTextureProperties(const char *path, TEXTUREPROP *prop)
 /* Reads an image's side file; E_OPEN (with defaults filled in) while there is none. */
 int FACE_ReadImageFileInfo2(const char *path, TEXTUREDATA *data, TEXTUREPROP *prop, IMAGEEXTRAINFO *extra)
 {
-    FACEFILE file;
+    FACEFILE file, own;
     char pfi[1024];
-    int error, width = 0, height = 0;
+    int error;
     void *image;
     if (!path || !data || !prop || !extra) return E_NULLPOINTER;
     if (!fileExists(path)) return E_OPEN;
@@ -599,12 +612,14 @@ int FACE_ReadImageFileInfo2(const char *path, TEXTUREDATA *data, TEXTUREPROP *pr
         uint32_t w = 0, h = 0;
         GdipGetImageWidth(image, &w);
         GdipGetImageHeight(image, &h);
-        width = (int)w; height = (int)h;
+        memset(&own, 0, sizeof own);
+        own.width = (int)w; own.height = (int)h;
+        defaultProp(&own.prop, own.width, own.height);
         GdipDisposeImage(image);
     } else {
         /* Neither an image nor a FACE file: it has no texture properties. */
-        error = readFaceFile(path, &file);
-        free(file.objects);
+        error = readFaceFile(path, &own);
+        free(own.objects);
         if (error != OK) return E_UNSUPPORTEDFORMAT;
     }
     sideFileName(path, pfi, sizeof pfi);
@@ -613,14 +628,16 @@ int FACE_ReadImageFileInfo2(const char *path, TEXTUREDATA *data, TEXTUREPROP *pr
     if (error == OK && !file.hasProp) error = E_OPEN;
     if (error != OK && error != E_OPEN) return error;
     if (error == E_OPEN) {
-        defaultProp(&file.prop, width, height);
+        /* No side file yet: the file's own size and properties. */
+        file.prop = own.prop;
         memset(&file.data, 0, sizeof file.data);
         file.data.nTextureType = TT_FILE;
-        file.data.nWidth = width;
-        file.data.nHeight = height;
+        file.data.nWidth = own.width;
+        file.data.nHeight = own.height;
         file.data.nBitCount = 32;
         file.data.dwColor = 0xFFFFFFFFu;
-        file.copyright[0] = file.application[0] = 0;
+        copyText(file.copyright, own.copyright, sizeof file.copyright);
+        copyText(file.application, own.application, sizeof file.application);
     }
     if (!file.data.szImageFile[0]) copyText(file.data.szImageFile, path, sizeof file.data.szImageFile);
     file.data.dwSize = sizeof *data;
