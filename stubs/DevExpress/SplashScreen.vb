@@ -121,19 +121,19 @@ Namespace XtraSplashScreen
                 _WaitForm.StartPosition = FormStartPosition.CenterScreen
                 _WaitForm.Show()
             End If
-            _WaitForm.Refresh()
+            PaintWaitForm()
         End Sub
 
         Public Sub SetWaitFormCaption(caption As String)
             If _WaitForm Is Nothing Then Return
             _WaitForm.SetCaption(caption)
-            _WaitForm.Refresh()
+            PaintWaitForm()
         End Sub
 
         Public Sub SetWaitFormDescription(description As String)
             If _WaitForm Is Nothing Then Return
             _WaitForm.SetDescription(description)
-            _WaitForm.Refresh()
+            PaintWaitForm()
         End Sub
 
         Public Sub CloseWaitForm()
@@ -141,6 +141,33 @@ Namespace XtraSplashScreen
             _WaitForm.Close()
             _WaitForm.Dispose()
             _WaitForm = Nothing
+        End Sub
+
+        ''' <summary>
+        ''' The caller goes on working on this thread after showing or changing the wait form, and
+        ''' under Mono a form is mapped and painted only through the X events that come back: they
+        ''' are handled here until each innermost control of the wait form has painted (half a
+        ''' second at most).
+        ''' </summary>
+        Private Sub PaintWaitForm()
+            Dim watched As New List(Of Control)
+            Dim watch As Action(Of Control) = Nothing
+            watch = Sub(control)
+                        If control.Controls.Count = 0 Then watched.Add(control)
+                        For Each child As Control In control.Controls
+                            watch(child)
+                        Next
+                    End Sub
+            watch(_WaitForm)
+            Dim unpainted As New HashSet(Of Control)(watched)
+            Dim painted As PaintEventHandler = Sub(sender, e) unpainted.Remove(DirectCast(sender, Control))
+            watched.ForEach(Sub(control) AddHandler control.Paint, painted)
+            _WaitForm.Invalidate(True)
+            Dim giveUp = Date.Now.AddMilliseconds(500)
+            Do While unpainted.Count > 0 AndAlso Date.Now < giveUp
+                Application.DoEvents()
+            Loop
+            watched.ForEach(Sub(control) RemoveHandler control.Paint, painted)
         End Sub
 
         ''' <summary>The wait form runs on the calling thread, so it is closed already.</summary>

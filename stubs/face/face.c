@@ -18,6 +18,7 @@
  * Rectangles are in scene pixels with y growing downwards; FACE_GetObjectFromPoint takes y
  * counted from the bottom, as the library passes it. Plain images (jpg, png, bmp) are read
  * through libgdiplus; their texture properties live in the side file <dir>/<base>_<ext>.pfi.
+ * A texture file's side file, once written, holds its properties too.
  */
 #include <ctype.h>
 #include <stdint.h>
