@@ -600,7 +600,7 @@ int FACE_ReadTextureProperties(const char *path, TEXTUREPROP *prop)
     return OK;
 }
 
-/* Reads an image's side file; E_OPEN (with defaults filled in) while there is none. */
+/* Reads an image's side file; E_OPEN (with the file's own size and properties filled in) while there is none. */
 int FACE_ReadImageFileInfo2(const char *path, TEXTUREDATA *data, TEXTUREPROP *prop, IMAGEEXTRAINFO *extra)
 {
     FACEFILE file, own;
