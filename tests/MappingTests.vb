@@ -103,6 +103,24 @@ Public Class MappingTests
     End Sub
 
     <Fact>
+    Public Sub ExportKeepsTheCurrentPhotosColoursAndSelectionOnScreenAndInTheNextExport()
+        Dim other = Path.Combine(Folder, "other.pfi")
+        File.Copy(Path.Combine(Folder, "room.pfi"), other)
+        Window.Project.Fotos.TryAdd(1, New solvotec.Foto With {.FileName = other})
+        DropOnPhoto(Red(), 150, 10)
+        Window.SelectedObjectId = 2
+        Dim selectedFloor = PhotoAt(100, 80)
+        Window.btnFinished1.PerformClick()
+        Assert.Equal({Color.Red.ToArgb(), selectedFloor.ToArgb()}, {PhotoAt(150, 10).ToArgb(), PhotoAt(100, 80).ToArgb()})
+        Window.btnFinished1.PerformClick()
+        Using written As New Bitmap(Path.Combine(Folder, "room.jpg")), otherWritten As New Bitmap(Path.Combine(Folder, "other.jpg"))
+            Dim door = written.GetPixel(150, 10)
+            Assert.True(door.R > 200 AndAlso door.G < 40 AndAlso door.B < 40, door.ToString())
+            Assert.True(otherWritten.GetPixel(150, 10).R < 200)
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub ZoomChangesTheDrawnSizeAndHoverNamesTheObject()
         Dim fitted = Window.picFoto.Image.Width
         Window.trbZoomFactor.Value = Window.trbZoomFactor.MinValue

@@ -13,6 +13,9 @@ Public Class ProjectTests
     <Fact>
     Public Sub NewProjectTakesTheDialogsFolderTitleAndDescription()
         Dialogs.CallPrivate(Window, "LoadRawFoto", Path.Combine(Folder, "room.pfi"))
+        Window.Project.FolderTextures = Folder
+        solvotec.FotomakrProject.InitializeTextureList(Window.Project, Window.UltraProgressBar, Nothing)
+        Dialogs.CallPrivate(Window, "FlowLayoutTexturesFromProject", Window.Project, Window.UltraProgressBar)
         Window.Project.ProjectFileName = Path.Combine(Folder, "previous.fmp")
         Dim previous = Window.Project.ProjectFileName
         Dialogs.WhenShown(Of solvotec.NewProject)(Sub(dialog)
@@ -29,6 +32,8 @@ Public Class ProjectTests
         ' The previous project's photo and objects are gone from the window.
         Assert.Null(Window.picFoto.Image)
         Assert.False(Window.pnlObjectThumb0.Visible)
+        ' And so are its textures: the new project has none.
+        Assert.False(Window.pnlTextures.ClientArea.Controls.Cast(Of Control)().Any(Function(c) c.Visible))
     End Sub
 
     <Fact>

@@ -66,6 +66,20 @@ Public Class TextureTests
     End Sub
 
     <Fact>
+    Public Sub DigitTypedIntoAPropertyBoxStaysThereAndSelectsNoObject()
+        ClickTexture("silk.ppt", MouseButtons.Left)
+        System.Windows.Forms.Application.RaiseIdle(EventArgs.Empty)
+        Window.ActiveControl = Window.numTexturePropertiesGloss
+        Assert.Same(Window.numTexturePropertiesGloss, Window.ActiveControl)
+        Dialogs.CallPrivate(Window, "OnKeyDown", New KeyEventArgs(Keys.D1))
+        Assert.Equal(2S, Window.SelectedObjectId)
+        ' The photo's zoom bar, not a box, has the focus.
+        Window.ActiveControl = Window.trbZoomFactor
+        Dialogs.CallPrivate(Window, "OnKeyDown", New KeyEventArgs(Keys.D1))
+        Assert.Equal(0S, Window.SelectedObjectId)
+    End Sub
+
+    <Fact>
     Public Sub LockSetsTheSizeInMillimetresFromTheImagesResolution()
         DropFiles("wall.png")
         ClickTexture("wall.png", MouseButtons.Left)

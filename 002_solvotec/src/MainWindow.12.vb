@@ -209,6 +209,7 @@ Partial Public Class MainWindow
             Dim tmpti As TextureInformation = Nothing
             Project.TextureInformations.TryRemove(textureinfo.Key, tmpti)
             pnlTextures.ClientArea.Controls.RemoveByKey(picbox.Name)
+            picbox.Dispose()
             Project.Changed = True
             Project.Save()
         Catch ex As Exception

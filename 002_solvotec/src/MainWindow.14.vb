@@ -15,6 +15,8 @@ Partial Public Class MainWindow
         AddHandler Load, AddressOf MainWindow_Load
         AddHandler Load, AddressOf MainWindow_StartUp
         AddHandler KeyDown, Sub(sender, e)
+                                ' A digit typed into a text or number box is that box's, not an object key.
+                                If e.KeyCode >= Keys.D0 AndAlso e.KeyCode <= Keys.D9 AndAlso (TypeOf ActiveControl Is TextBoxBase OrElse TypeOf ActiveControl Is UpDownBase) Then Return
                                 ThrottleTimer.Key = e.KeyData
                                 MainWindow_KeyDown(sender, e)
                                 ThrottleTimer.Key = Keys.None
@@ -244,19 +246,30 @@ Partial Public Class MainWindow
     ''' <summary>Writes each photo of the project, as it is rendered, as a JPEG beside it.</summary>
     Private Sub ExportProjectFotos()
         If Project Is Nothing Then Exit Sub
-        Dim selected As Integer = Project.SelectedFotoKey
-        Dim selectedObject As Short = SelectedObjectId
-        For Each key In Project.Fotos.Keys.OrderBy(Function(k) k).ToList()
-            Project.SelectedFotoKey = key
-            ' Each photo is written with no object selected, as Save does.
-            SelectedObjectId = -1
-            Dim currentScene As LanraRa.Scene = Project.Scene
-            If currentScene Is Nothing Then Continue For
-            currentScene.Render()
-            Dim fileName As String = Project.Fotos(key).FileName
-            currentScene.Write(IO.Path.ChangeExtension(fileName, ".jpg"), New LanraRa.FileFormatInfo() With {.FileType = LanraRa.FileTypeEnum.JPG, .Flags = 90})
+        Dim jpeg As New LanraRa.FileFormatInfo() With {.FileType = LanraRa.FileTypeEnum.JPG, .Flags = 90}
+        ' The other photos are read from their files, each into a scene of its own.
+        For Each key In Project.Fotos.Keys.Where(Function(k) k <> Project.SelectedFotoKey).ToList()
+            Using other As New LanraRa.Scene
+                other.Read(Project.Fotos(key).FileName)
+                other.Render()
+                other.Write(IO.Path.ChangeExtension(Project.Fotos(key).FileName, ".jpg"), jpeg)
+            End Using
         Next
-        Project.SelectedFotoKey = selected
+        If Project.Scene Is Nothing Then Exit Sub
+        ' The engine's calls act on its current scene, which the others took; drawing the current
+        ' photo's scene makes it the current one again.
+        Dim drawn As New LanraRa.Rect
+        Using bitmap As New Bitmap(1, 1), graphics As Graphics = Graphics.FromImage(bitmap)
+            Dim hdc = graphics.GetHdc()
+            Project.Scene.Draw(hdc, 0, 0, 1, 1, LanraRa.DrawModeEnum.Normal, drawn)
+            graphics.ReleaseHdc(hdc)
+        End Using
+        ' The current photo is written as it is shown, with its colours and textures, but with no
+        ' object selected, as Save does.
+        Dim selectedObject As Short = SelectedObjectId
+        SelectedObjectId = -1
+        Project.Scene.Render()
+        Project.Scene.Write(IO.Path.ChangeExtension(Project.SelectedFotoFilename, ".jpg"), jpeg)
         SelectedObjectId = selectedObject
     End Sub
 

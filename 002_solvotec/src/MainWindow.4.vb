@@ -444,6 +444,7 @@ Partial Public Class MainWindow
             End Using
             SetUserInterfaceToProject()
             DisplaySelectedFoto()
+            UpdateProjectColorsTextures(Project)
 
         End If
 

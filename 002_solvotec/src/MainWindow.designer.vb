@@ -67,6 +67,17 @@ Partial Class MainWindow
     Friend WithEvents pnlColorPickerSliders As Infragistics.Win.Misc.UltraPanel
     Friend WithEvents lblHexColorValueText As Infragistics.Win.Misc.UltraLabel
 
+    ''' <summary>The components (the popups among them) go with the window.</summary>
+    Protected Overrides Sub Dispose(ByVal disposing As Boolean)
+        Try
+            If disposing AndAlso components IsNot Nothing Then
+                components.Dispose()
+            End If
+        Finally
+            MyBase.Dispose(disposing)
+        End Try
+    End Sub
+
     ''' <summary>
     ''' The window's layout: header buttons, the object thumbnails on the left, palettes, colour
     ''' picker, textures and texture properties on the right, and the project, photo and preview

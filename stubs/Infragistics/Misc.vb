@@ -163,6 +163,12 @@ Namespace Win.Misc
             If _Host IsNot Nothing Then _Host.Close()
         End Sub
         Private _Item As ToolStripControlHost
+
+        ''' <summary>The drop-down, and the control it holds, go with the container.</summary>
+        Protected Overrides Sub Dispose(disposing As Boolean)
+            If disposing AndAlso _Host IsNot Nothing Then _Host.Dispose()
+            MyBase.Dispose(disposing)
+        End Sub
     End Class
 
     ''' <summary>Lays the controls of its container out in a flow, left to right, wrapping.</summary>
