@@ -80,6 +80,20 @@ Public Class TextureTests
     End Sub
 
     <Fact>
+    Public Sub TexturePanelScrollsToItsLastThumbnail()
+        Dim many = Directory.CreateDirectory(Path.Combine(Folder, "many")).FullName
+        For i = 1 To 40
+            File.Copy(Path.Combine(Folder, "tiles.png"), Path.Combine(many, i & ".png"))
+        Next
+        DropFiles(Directory.GetFiles(many))
+        System.Windows.Forms.Application.DoEvents()
+        Dim area = Window.pnlTextures.ClientArea
+        Dim last = area.Controls.Cast(Of Control)().Last(Function(c) c.Visible)
+        area.AutoScrollPosition = New Point(0, 100000)
+        Assert.InRange(last.Bottom, last.Height, area.ClientSize.Height)
+    End Sub
+
+    <Fact>
     Public Sub LockSetsTheSizeInMillimetresFromTheImagesResolution()
         DropFiles("wall.png")
         ClickTexture("wall.png", MouseButtons.Left)
@@ -106,6 +120,23 @@ Public Class TextureTests
         Dialogs.CallPrivate(Window, "btnRemoveTextureFromList_Click", Window.btnRemoveTextureFromList, EventArgs.Empty)
         Assert.False(Window.Project.TextureInformations.Values.Any(Function(t) t.FileName.EndsWith("tiles.png")))
         Assert.DoesNotContain("tiles.png", File.ReadAllText(Window.Project.ProjectFileName))
+    End Sub
+
+    <Fact>
+    Public Sub EngineTextureHoldingAnImageOpensInTheDescriptionEditor()
+        File.Copy(Path.Combine(Folder, "wall.png"), Path.Combine(Folder, "marble.ppt"))
+        Window.Project.TextureInformations.Clear()
+        solvotec.FotomakrProject.InitializeTextureList(Window.Project, Window.UltraProgressBar, Nothing)
+        Dialogs.CallPrivate(Window, "FlowLayoutTexturesFromProject", Window.Project, Window.UltraProgressBar)
+        ' The folder scan takes it as a texture file, not as a plain image.
+        Assert.True(DirectCast(TexturePanel("marble.ppt").Tag, solvotec.TextureInformation).IsPFT)
+        ClickTexture("marble.ppt", MouseButtons.Right)
+        Window.btnShowDescriptionEditor.PerformClick()
+        Assert.True(Window.popDesignDescriptionEditor.IsDisplayed)
+        Assert.NotNull(Window.picDesignDescriptionEditor.Image)
+        Window.txtCategoryValue1.Text = "Marble"
+        Window.btnSaveTextureDescriptionEditor.PerformClick()
+        Assert.Equal("Marble", solvotec.CategoryTexts.Load(Path.Combine(Folder, "marble.cat.xml"), False).Category1Value)
     End Sub
 
     <Fact>

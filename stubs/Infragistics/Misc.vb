@@ -74,7 +74,7 @@ Namespace Win.Misc
     ''' <summary>A panel whose controls live in ClientArea, a child panel that fills it.</summary>
     Public Class UltraPanel
         Inherits Panel
-        Private WithEvents _ClientArea As New Panel With {.Dock = DockStyle.Fill}
+        Private WithEvents _ClientArea As New ClientAreaPanel With {.Dock = DockStyle.Fill}
 
         Public Event DoubleClickClient As EventHandler
 
@@ -110,6 +110,34 @@ Namespace Win.Misc
             MyBase.OnSizeChanged(e)
             _ClientArea.Size = DisplayRectangle.Size
         End Sub
+
+        ''' <summary>
+        ''' The client area. Mono hands the mouse wheel to the control with the focus, or to none, so a
+        ''' wheel turned over a scrolling client area, with the focus in its window or nowhere,
+        ''' scrolls the client area.
+        ''' </summary>
+        Private Class ClientAreaPanel
+            Inherits Panel
+            Implements IMessageFilter
+
+            Public Sub New()
+                Application.AddMessageFilter(Me)
+            End Sub
+
+            Private Function PreFilterMessage(ByRef m As Message) As Boolean Implements IMessageFilter.PreFilterMessage
+                Const WM_MOUSEWHEEL As Integer = &H20A
+                If m.Msg <> WM_MOUSEWHEEL OrElse Not AutoScroll OrElse Not VerticalScroll.Visible OrElse Not Visible OrElse (ModifierKeys And Keys.Control) = Keys.Control Then Return False
+                If FindForm() Is Nothing OrElse Not (m.HWnd = IntPtr.Zero OrElse FindForm().ContainsFocus) OrElse Not RectangleToScreen(ClientRectangle).Contains(MousePosition) Then Return False
+                Dim delta = CInt((m.WParam.ToInt64() >> 16) And &HFFFF)
+                OnMouseWheel(New MouseEventArgs(MouseButtons.None, 0, 0, 0, If(delta >= &H8000, delta - &H10000, delta)))
+                Return True
+            End Function
+
+            Protected Overrides Sub Dispose(disposing As Boolean)
+                Application.RemoveMessageFilter(Me)
+                MyBase.Dispose(disposing)
+            End Sub
+        End Class
     End Class
 
     Public Class UltraGroupBox
@@ -212,18 +240,33 @@ Namespace Win.Misc
 
         Public Sub PerformLayout(force As Boolean)
             If _ContainerControl Is Nothing OrElse (_Suspended > 0 AndAlso Not force) Then Return
-            Dim x = HorizontalGap, y = VerticalGap, rowHeight = 0
+            ' A scrolled container's controls are placed from its scrolled origin.
+            Dim scrollable = TryCast(_ContainerControl, ScrollableControl)
+            Dim origin = If(scrollable IsNot Nothing, scrollable.AutoScrollPosition, Point.Empty)
+            ' The width beside a vertical scroll bar, which Mono keeps inside the client area.
+            Dim width = Math.Min(_ContainerControl.ClientSize.Width, _ContainerControl.DisplayRectangle.Width)
+            Dim x = HorizontalGap, y = VerticalGap, rowHeight = 0, moved = False
             For Each child As Control In _ContainerControl.Controls
                 If Not child.Visible Then Continue For
-                If x > HorizontalGap AndAlso x + child.Width > _ContainerControl.ClientSize.Width Then
+                If x > HorizontalGap AndAlso x + child.Width > width Then
                     x = HorizontalGap
                     y += rowHeight + VerticalGap
                     rowHeight = 0
                 End If
-                child.Location = New Point(x, y)
+                moved = moved OrElse child.Location <> New Point(origin.X + x, origin.Y + y)
+                child.Location = New Point(origin.X + x, origin.Y + y)
                 x += child.Width + HorizontalGap
                 rowHeight = Math.Max(rowHeight, child.Height)
             Next
+            ' Mono sizes a scrolling container's scroll range before its Layout event, in which the
+            ' controls are placed here, so the container lays out once more: at once when this is
+            ' called from outside its layout, else after it.
+            If scrollable Is Nothing OrElse Not scrollable.AutoScroll Then Return
+            If Not _Laying Then
+                _ContainerControl.PerformLayout()
+            ElseIf moved AndAlso _ContainerControl.IsHandleCreated Then
+                _ContainerControl.BeginInvoke(New MethodInvoker(AddressOf _ContainerControl.PerformLayout))
+            End If
         End Sub
 
         ''' <summary>The container lays out again when it is resized or a child comes, goes, shows or hides.</summary>

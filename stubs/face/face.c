@@ -10,6 +10,7 @@
  *   photo (scene), e.g. room.pfi:   FACE-SCENE <width> <height> <background RRGGBB>
  *                                   object <left> <top> <right> <bottom> <RRGGBB> <name>   (one a line)
  *   texture, e.g. silk.ppt:         FACE-TEXTURE <width> <height> <RRGGBB>
+ *                                   (or a plain image under a texture file's name, read as below)
  *   side file of an image, e.g. wall_jpg.pfi beside wall.jpg:   FACE-PFI
  * Any of them may hold the lines
  *   prop <gloss> <contrast> <repeat> <dropX> <dropY> <placingX> <placingY> <width> <height> <transformation>
@@ -226,12 +227,30 @@ static void sideFileName(const char *image, char *pfi, size_t size)
     snprintf(pfi, size, "%.*s_%s.pfi", (int)(dot - image), image, dot + 1);
 }
 
-/* Reads a texture file: the properties written into its side file stand before its own. */
+/* Reads a texture file: its text form, or a plain image under a texture file's name (.ppt, .pet,
+   .pcb, .pdt), read through libgdiplus with its size, its centre pixel's colour and default
+   properties. The properties written into its side file stand before its own. */
 static int readTextureFile(const char *path, FACEFILE *file)
 {
+    static const char *names[] = { ".ppt", ".pet", ".pcb", ".pdt" };
     FACEFILE side;
     char pfi[1024];
+    const char *dot = strrchr(path, '.');
+    void *image;
     int error = readFaceFile(path, file);
+    for (size_t i = 0; error == E_INVALIDFORMAT && dot && i < sizeof names / sizeof *names; i++) {
+        uint32_t width = 0, height = 0;
+        if (strcasecmp(dot, names[i]) || !(image = loadImage(path))) continue;
+        GdipGetImageWidth(image, &width);
+        GdipGetImageHeight(image, &height);
+        GdipBitmapGetPixel(image, width / 2, height / 2, &file->argb);
+        GdipDisposeImage(image);
+        file->kind = 2;
+        file->width = (int)width;
+        file->height = (int)height;
+        defaultProp(&file->prop, file->width, file->height);
+        error = OK;
+    }
     if (error == OK && file->kind != 2) error = E_INVALIDFORMAT;
     if (error != OK) return error;
     sideFileName(path, pfi, sizeof pfi);
@@ -568,9 +587,8 @@ int FACE_ReadTextureInfo(const char *path, TEXTUREINFO *info)
     FACEFILE file;
     int error;
     if (!path || !info) return E_NULLPOINTER;
-    error = readFaceFile(path, &file);
+    error = readTextureFile(path, &file);
     free(file.objects);
-    if (error == OK && file.kind != 2) error = E_INVALIDFORMAT;
     if (error != OK) return error;
     copyText(info->szCopyright, file.copyright, sizeof info->szCopyright);
     copyText(info->szApplication, file.application, sizeof info->szApplication);
