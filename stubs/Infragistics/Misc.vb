@@ -253,8 +253,9 @@ Namespace Win.Misc
                     y += rowHeight + VerticalGap
                     rowHeight = 0
                 End If
-                moved = moved OrElse child.Location <> New Point(origin.X + x, origin.Y + y)
-                child.Location = New Point(origin.X + x, origin.Y + y)
+                Dim place As New Point(origin.X + x, origin.Y + y)
+                moved = moved OrElse child.Location <> place
+                child.Location = place
                 x += child.Width + HorizontalGap
                 rowHeight = Math.Max(rowHeight, child.Height)
             Next

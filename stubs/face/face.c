@@ -227,30 +227,35 @@ static void sideFileName(const char *image, char *pfi, size_t size)
     snprintf(pfi, size, "%.*s_%s.pfi", (int)(dot - image), image, dot + 1);
 }
 
+/* A plain image as a texture, read through libgdiplus: its size, its centre pixel's colour and
+   default properties (file zeroed by the caller). */
+static int readPlainImage(const char *path, FACEFILE *file)
+{
+    uint32_t width = 0, height = 0;
+    void *image = loadImage(path);
+    if (!image) return E_UNSUPPORTEDFORMAT;
+    GdipGetImageWidth(image, &width);
+    GdipGetImageHeight(image, &height);
+    GdipBitmapGetPixel(image, width / 2, height / 2, &file->argb);
+    GdipDisposeImage(image);
+    file->kind = 2;
+    file->width = (int)width;
+    file->height = (int)height;
+    defaultProp(&file->prop, file->width, file->height);
+    return OK;
+}
+
 /* Reads a texture file: its text form, or a plain image under a texture file's name (.ppt, .pet,
-   .pcb, .pdt), read through libgdiplus with its size, its centre pixel's colour and default
-   properties. The properties written into its side file stand before its own. */
+   .pcb, .pdt). The properties written into its side file stand before its own. */
 static int readTextureFile(const char *path, FACEFILE *file)
 {
     static const char *names[] = { ".ppt", ".pet", ".pcb", ".pdt" };
     FACEFILE side;
     char pfi[1024];
     const char *dot = strrchr(path, '.');
-    void *image;
     int error = readFaceFile(path, file);
-    for (size_t i = 0; error == E_INVALIDFORMAT && dot && i < sizeof names / sizeof *names; i++) {
-        uint32_t width = 0, height = 0;
-        if (strcasecmp(dot, names[i]) || !(image = loadImage(path))) continue;
-        GdipGetImageWidth(image, &width);
-        GdipGetImageHeight(image, &height);
-        GdipBitmapGetPixel(image, width / 2, height / 2, &file->argb);
-        GdipDisposeImage(image);
-        file->kind = 2;
-        file->width = (int)width;
-        file->height = (int)height;
-        defaultProp(&file->prop, file->width, file->height);
-        error = OK;
-    }
+    for (size_t i = 0; error == E_INVALIDFORMAT && dot && i < sizeof names / sizeof *names; i++)
+        if (!strcasecmp(dot, names[i]) && readPlainImage(path, file) == OK) error = OK;
     if (error == OK && file->kind != 2) error = E_INVALIDFORMAT;
     if (error != OK) return error;
     sideFileName(path, pfi, sizeof pfi);
@@ -522,18 +527,14 @@ int FACE_DeleteTexture(void)
 static int textureColour(const TEXTUREDATA *data, uint32_t *argb)
 {
     FACEFILE file;
-    void *image;
-    uint32_t width = 0, height = 0;
+    int error;
     if (data->nTextureType != TT_FILE) { *argb = abgrToArgb(data->dwColor); return OK; }
     if (readFaceFile(data->szImageFile, &file) == OK && file.kind == 2) { *argb = file.argb; return OK; }
     free(file.objects);
     if (!fileExists(data->szImageFile)) return E_OPEN;
-    if (!(image = loadImage(data->szImageFile))) return E_UNSUPPORTEDFORMAT;
-    GdipGetImageWidth(image, &width);
-    GdipGetImageHeight(image, &height);
-    GdipBitmapGetPixel(image, width / 2, height / 2, argb);
-    GdipDisposeImage(image);
-    return OK;
+    memset(&file, 0, sizeof file);
+    if ((error = readPlainImage(data->szImageFile, &file)) == OK) *argb = file.argb;
+    return error;
 }
 
 int FACE_CreateTexture(TEXTUREDATA *data, TEXTUREPROP *prop)
@@ -624,18 +625,10 @@ int FACE_ReadImageFileInfo2(const char *path, TEXTUREDATA *data, TEXTUREPROP *pr
     FACEFILE file, own;
     char pfi[1024];
     int error;
-    void *image;
     if (!path || !data || !prop || !extra) return E_NULLPOINTER;
     if (!fileExists(path)) return E_OPEN;
-    if ((image = loadImage(path))) {
-        uint32_t w = 0, h = 0;
-        GdipGetImageWidth(image, &w);
-        GdipGetImageHeight(image, &h);
-        memset(&own, 0, sizeof own);
-        own.width = (int)w; own.height = (int)h;
-        defaultProp(&own.prop, own.width, own.height);
-        GdipDisposeImage(image);
-    } else {
+    memset(&own, 0, sizeof own);
+    if (readPlainImage(path, &own) != OK) {
         /* Neither an image nor a FACE file: it has no texture properties. */
         error = readFaceFile(path, &own);
         free(own.objects);
