@@ -141,6 +141,9 @@ Public Class LanraRaJobTests
             Assert.Equal(ErrorCode.Success, thumb.Read(PathOf("room.pfi"), 1S))
             Assert.Equal(New Size(100, 50), New Size(thumb.Info.Width, thumb.Info.Height))
             Assert.Equal(ErrorCode.Success, thumb.Read(PathOf("tiles.png"), ImageTypeEnum.FileThumb))
+            ' An image read later does not take the place of this one.
+            Dim other As New LanraRa.Image()
+            Assert.Equal(ErrorCode.Success, other.Read(PathOf("room.pfi"), 0S))
             Using picture As New Bitmap(30, 30)
                 Using graphics = Drawing.Graphics.FromImage(picture)
                     Dim hdc = graphics.GetHdc()
@@ -149,6 +152,7 @@ Public Class LanraRaJobTests
                 End Using
                 Assert.Equal(Color.FromArgb(&H20, &H80, &H40).ToArgb(), picture.GetPixel(15, 15).ToArgb())
             End Using
+            other.Dispose()
         End Using
     End Sub
 
@@ -160,6 +164,10 @@ Public Class LanraRaJobTests
         Assert.True(File.Exists(info.PFIFileName))
         Assert.True(info.TextureProp.Repeat)
         Assert.Equal(40.0, info.TextureProp.Width)
+        Assert.InRange((info.FileTimeAsDate - File.GetLastWriteTimeUtc(wall)).TotalSeconds, -1, 1)
+        ' A name without an extension has its side file too.
+        File.Copy(wall, PathOf("wall"))
+        Assert.Equal(PathOf("wall_.pfi"), ImageFileInfo.Read(PathOf("wall")).PFIFileName)
 
         Dim changed = info.TextureProp
         changed.Gloss = 0.3
@@ -246,6 +254,15 @@ Public Class LanraRaJobTests
             Using other As New Scene()
                 Assert.Equal(ErrorCode.Success, other.Read(PathOf("small.pfi")))
                 Assert.Equal(3, room.Objects.Count)
+            End Using
+            ' A scene whose container is gone draws nothing and says so.
+            Dim gone As New Scene()
+            gone.Dispose()
+            Using picture As New Bitmap(10, 10), graphics = Drawing.Graphics.FromImage(picture)
+                Dim hdc = graphics.GetHdc()
+                Assert.Equal(ErrorCode.Success, room.Draw(hdc, 0, 0, 10, 10, DrawModeEnum.Normal, New Rect()))
+                Assert.NotEqual(ErrorCode.Success, gone.Draw(hdc, 0, 0, 10, 10, DrawModeEnum.Normal, New Rect()))
+                graphics.ReleaseHdc(hdc)
             End Using
         End Using
     End Sub

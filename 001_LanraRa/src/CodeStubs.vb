@@ -63,20 +63,20 @@ Public Structure FileFormatInfo
             .dwSize = Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_FILEFORMATINFO))
             .dwFileType = FileFormatInfo.FileType
             .dwFlags = FileFormatInfo.Flags
-            Runtime.InteropServices.Marshal.StructureToPtr(LanraRa.ViewInfo.CopyData(FileFormatInfo.ViewInfo), .pViewInfo, True)
+            ' The view info goes into unmanaged memory of its own, which the caller frees with
+            ' FreeCoTaskMem.
+            .pViewInfo = Runtime.InteropServices.Marshal.AllocCoTaskMem(Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_VIEWINFO)))
+            Runtime.InteropServices.Marshal.StructureToPtr(LanraRa.ViewInfo.CopyData(FileFormatInfo.ViewInfo), .pViewInfo, False)
         End With
     End Function
 
     Friend Shared Function CopyData(ByVal pFFI As Definitions.FACE_FILEFORMATINFO) As FileFormatInfo
         ' The native view info is read through the pointer held in the record before the
-        ' managed copy is built.
-        Dim FACE_VIEWINFO As Definitions.FACE_VIEWINFO
-        Runtime.InteropServices.Marshal.PtrToStructure(pFFI.pViewInfo, FACE_VIEWINFO)
-
+        ' managed copy is built. A zero pointer leaves ViewInfo empty.
         With CopyData
             .FileType = pFFI.dwFileType
             .Flags = pFFI.dwFlags
-            .ViewInfo = LanraRa.ViewInfo.CopyData(FACE_VIEWINFO)
+            If pFFI.pViewInfo <> IntPtr.Zero Then .ViewInfo = LanraRa.ViewInfo.CopyData(CType(Runtime.InteropServices.Marshal.PtrToStructure(pFFI.pViewInfo, GetType(Definitions.FACE_VIEWINFO)), Definitions.FACE_VIEWINFO))
         End With
     End Function
 End Structure
@@ -381,8 +381,12 @@ Public Structure ObjectInfo
             .szApplication = ObjectInfo.Application
             .szName = ObjectInfo.Name
             Temp = CopyData
-            Runtime.InteropServices.Marshal.StructureToPtr(ObjectInfo.Child.ToArray, .arChild, True)
-            Runtime.InteropServices.Marshal.StructureToPtr(ObjectInfo.Surface.ToArray, .arSurface, True)
+            ' The id lists are copied into unmanaged memory of their own, which the caller frees
+            ' with FreeCoTaskMem.
+            .arChild = Runtime.InteropServices.Marshal.AllocCoTaskMem(ObjectInfo.Child.Count * 2)
+            Runtime.InteropServices.Marshal.Copy(ObjectInfo.Child.ToArray, 0, .arChild, ObjectInfo.Child.Count)
+            .arSurface = Runtime.InteropServices.Marshal.AllocCoTaskMem(ObjectInfo.Surface.Count * 2)
+            Runtime.InteropServices.Marshal.Copy(ObjectInfo.Surface.ToArray, 0, .arSurface, ObjectInfo.Surface.Count)
         End With
     End Function
 
@@ -576,7 +580,13 @@ Public Structure PluginInfo
                 ' always has one when it is stored back into the array.
                 Array(I) = PluginFormatInfo.CopyData(PluginInfo.FormatInfo(I))
             Next
-            Runtime.InteropServices.Marshal.StructureToPtr(Array, Ptr, True)
+            ' The records are laid one after the other in unmanaged memory of their own, which
+            ' the caller frees with FreeCoTaskMem.
+            Dim Size As Integer = Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_PLUGINFORMATINFO))
+            Ptr = Runtime.InteropServices.Marshal.AllocCoTaskMem(Array.Length * Size)
+            For I As Integer = 0 To Array.Length - 1
+                Runtime.InteropServices.Marshal.StructureToPtr(Array(I), Ptr + I * Size, False)
+            Next
         End If
 
         With CopyData
@@ -600,7 +610,10 @@ Public Structure PluginInfo
         ' list. Callers must check for Nothing before iterating.
         If Not (pFPI.arFormatInfo = Nothing OrElse pFPI.nFormatCount <= 0) Then
             ReDim FACE_PLUGINFORMATINFOARRAY(pFPI.nFormatCount - 1)
-            Runtime.InteropServices.Marshal.PtrToStructure(pFPI.arFormatInfo, FACE_PLUGINFORMATINFOARRAY)
+            ' The native records lie one after the other; each is read in turn.
+            For I As Integer = 0 To pFPI.nFormatCount - 1
+                FACE_PLUGINFORMATINFOARRAY(I) = CType(Runtime.InteropServices.Marshal.PtrToStructure(pFPI.arFormatInfo + I * Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_PLUGINFORMATINFO)), GetType(Definitions.FACE_PLUGINFORMATINFO)), Definitions.FACE_PLUGINFORMATINFO)
+            Next
             PluginFormatInfos = New List(Of PluginFormatInfo)
             For Each FACE_PLUGINFORMATINFO In FACE_PLUGINFORMATINFOARRAY
                 ' This call also goes through the Nullable overload. Every element read from

@@ -34,7 +34,7 @@ Public Module Definitions
     ''' </summary>
     <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_LoadImage(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByVal pData As IntPtr, ByVal nDataSize As Integer, ByVal nImageType As Integer) As Integer
     End Function
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_PrintImage(ByVal hDC As IntPtr, ByVal x As Integer, ByVal y As Integer, ByVal xSize As Integer, ByVal ySize As Integer, ByVal nDrawMode As Integer, ByVal pRect As Rect) As Integer
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_PrintImage(ByVal hDC As IntPtr, ByVal x As Integer, ByVal y As Integer, ByVal xSize As Integer, ByVal ySize As Integer, ByVal nDrawMode As Integer, ByRef pRect As Rect) As Integer
     End Function
     <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_ReadImage(<MarshalAs(UnmanagedType.LPStr)> ByVal pszFilename As String, ByVal nImageType As Integer) As Integer
     End Function
@@ -166,8 +166,8 @@ Public Module Definitions
 #End Region
 
 #Region "General API"
-    ' Returns the descriptive text of an error.
-    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_GetErrorDescription(ByVal nError As Integer) As StringBuilder
+    ' Returns a pointer to the descriptive text of an error; Marshal.PtrToStringAnsi reads it.
+    <DllImport("face.dll", CharSet:=CharSet.Ansi, ExactSpelling:=True, SetLastError:=True)> Friend Function FACE_GetErrorDescription(ByVal nError As Integer) As IntPtr
     End Function
 
 #End Region

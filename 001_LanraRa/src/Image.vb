@@ -7,21 +7,20 @@ Imports System.Runtime.InteropServices
 Public Class Image
     Implements IDisposable
 
-    Private _ReadWriteLock As Object = New Object
+    Private Shared _ReadWriteLock As Object = New Object
     Private _intImageID As Int32 = -1
 
     ''' <summary>
-    ''' Shared by all instances. The first Image gets id 1, and each later construction takes
-    ''' the next number.
+    ''' Shared by all instances, as is the lock that guards it. The first Image gets id 1, and
+    ''' each later construction takes the next number.
     ''' </summary>
     Private Shared _intLastImageID As Int32 = 0
 
     Private Function GetNextImageId() As Int32
         SyncLock _ReadWriteLock
             _intLastImageID = _intLastImageID + 1
+            Return _intLastImageID
         End SyncLock
-
-        Return _intLastImageID
     End Function
 
     Public Property ImageId As Int32
@@ -103,15 +102,17 @@ Public Class Image
     End Function
 
     ''' <summary>
-    ''' FACE_DrawImage takes no id and does not select this container, so it draws whichever
-    ''' container was selected last, which may belong to another instance.
+    ''' FACE_DrawImage takes no id and draws whichever container is selected, so this container
+    ''' is selected first.
     ''' </summary>
     Public Function Draw(ByVal HandleDeviceContext As IntPtr, ByVal x As Integer, ByVal y As Integer, ByVal xSize As Integer, ByVal ySize As Integer, ByVal DrawMode As DrawModeEnum, ByVal Rect As Rect) As ErrorCode
+        Dim erc As ErrorCode = FACE_SelectImageContainer(ImageId)
+        If erc <> ErrorCode.Success Then Return erc
         Return FACE_DrawImage(HandleDeviceContext, x, y, xSize, ySize, DrawMode, Rect)
     End Function
 
     Public Function Draw(ByVal HandleDeviceContext As IntPtr, ByVal x As Integer, ByVal y As Integer, ByVal xSize As Integer, ByVal ySize As Integer, ByVal DrawMode As DrawModeEnum) As ErrorCode
-        Return FACE_DrawImage(HandleDeviceContext, x, y, xSize, ySize, DrawMode, New Rect())
+        Return Draw(HandleDeviceContext, x, y, xSize, ySize, DrawMode, New Rect())
     End Function
 
 #Region "IDisposable Support"

@@ -101,15 +101,15 @@ Public Class ImageFileInfo
         Dim strPFIFile As String = FileName
 
         ' The check is case-insensitive. For any other name, the side file is built in the
-        ' same directory: "pic.jpg" becomes "pic_jpg.pfi". A name without an extension leaves
-        ' Extension empty, and Substring(1) then throws.
+        ' same directory: "pic.jpg" becomes "pic_jpg.pfi", and "pic" without an extension
+        ' "pic_.pfi".
         If Not strPFIFile.ToLower.EndsWith(".pfi") Then
 
             Dim fiImage As Global.System.IO.FileInfo
             fiImage = My.Computer.FileSystem.GetFileInfo(FileName)
 
             strPFIFile = My.Computer.FileSystem.CombinePath(fiImage.DirectoryName, fiImage.Name.Substring(0, fiImage.Name.Length - fiImage.Extension.Length))
-            strPFIFile = strPFIFile & String.Format("_{0}.pfi", fiImage.Extension.Substring(1))
+            strPFIFile = strPFIFile & String.Format("_{0}.pfi", fiImage.Extension.TrimStart("."c))
         End If
 
         ' A zero-length side file is deleted before the native read.
@@ -194,8 +194,8 @@ Public Class ImageFileInfo
     End Function
 
     Public Shared Function GetFileTime(FileName As String) As Long
-        ' This is the file's age in seconds at the time of the call, not a timestamp. The
-        ' Double is rounded to Long, so 90.6 seconds becomes 91.
-        Return (DateTime.UtcNow - My.Computer.FileSystem.GetFileInfo(FileName).LastWriteTimeUtc).TotalSeconds
+        ' The file's last write time in seconds since the Unix epoch, as FileTimeAsDate reads it.
+        ' The Double is rounded to Long, so 90.6 seconds becomes 91.
+        Return (My.Computer.FileSystem.GetFileInfo(FileName).LastWriteTimeUtc - New Date(621355968000000000L)).TotalSeconds
     End Function
 End Class

@@ -7,7 +7,7 @@ Public Class Scene
     Implements IDisposable
     'Global incremental ID for scene containers
     Private Shared _intLastSceneId As Integer = 0
-    Private ReadOnly _ReadWriteLock As Object = New Object()
+    Private Shared ReadOnly _ReadWriteLock As Object = New Object()
 
     ''' <summary>
     ''' -1 means no container. It is set back to -1 on dispose so the container is deleted only
@@ -215,8 +215,8 @@ Public Class Scene
     Private Function GetNextSceneId() As Integer
         SyncLock Me._ReadWriteLock
             _intLastSceneId += 1
+            Return _intLastSceneId
         End SyncLock
-        Return _intLastSceneId
     End Function
 
     Public Sub New()
@@ -292,6 +292,7 @@ Public Class Scene
         Dim udt_ErrorCode As ErrorCode
         ' The engine draws its selected container, so this scene is selected before drawing.
         udt_ErrorCode = CType(Definitions.FACE_SelectSceneContainer(Me.SceneID), ErrorCode)
+        If udt_ErrorCode <> ErrorCode.Success Then Return udt_ErrorCode
         Return CType(Definitions.FACE_DrawScene(HandleDeviceContext, x, y, xSize, ySize, CInt(DrawMode), Rect), ErrorCode)
     End Function
 

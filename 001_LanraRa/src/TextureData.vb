@@ -70,7 +70,7 @@ Public Structure TextureData
             .ImageFile = pFTD.szImageFile,
             .MaskData = arrMaskData,
             .MaskFile = pFTD.szMaskFile,
-            .Palette = pFTD.dwPalette.ToList(),
+            .Palette = If(pFTD.dwPalette Is Nothing, Nothing, pFTD.dwPalette.ToList()),
             .TextureScaling = CType(pFTD.nTextureScaling, TextureScalingEnum),
             .TextureSize = pFTD.nTextureSize,
             .TextureType = CType(pFTD.nTextureType, TextureTypeEnum),
