@@ -45,6 +45,8 @@ Public Class LicenseTests
             Dialogs.CallPrivate(debugWindow, "btnDeactivate_Click", debugWindow.btnDeactivate, EventArgs.Empty)
             Assert.False(solvotec.My.MySettings.Default.LicenseDebug)
             debugWindow.Close()
+            ' Text written to the closed debug window is dropped.
+            debugWindow.Write("after closing")
             window.Close()
         End Using
     End Sub

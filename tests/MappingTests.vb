@@ -46,6 +46,11 @@ Public Class MappingTests
         Window.SelectedObjectId = 2
         Dialogs.CallPrivate(Window, "LoadRawFoto", Path.Combine(Folder, "room.pfi"))
         Assert.Equal(0S, Window.SelectedObjectId)
+        ' The scene of the photo before is released.
+        Dim before = Window.Project.Scene
+        Window.Project.Fotos.TryAdd(1, New solvotec.Foto With {.FileName = Path.Combine(Folder, "room.pfi")})
+        Window.Project.SelectedFotoKey = 1
+        Assert.Equal(-1, before.SceneID)
     End Sub
 
     <Fact>

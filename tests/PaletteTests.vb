@@ -62,6 +62,12 @@ Public Class PaletteTests
         File.WriteAllBytes(Path.Combine(UserPalettes(), "Cool.aco"), Aco(("Ice", Color.LightBlue)))
         Dialogs.Eventually(Function() Window.cboPalettes.Items.Any(Function(i) i.DisplayText = "Cool"))
         Assert.Contains(Window.cboPalettes.Items, Function(i) i.DisplayText = "Cool")
+        ' Saved again, a palette is the selection; one that no longer loads goes from both lists.
+        File.WriteAllBytes(copy, Aco(("Brick", Color.FromArgb(180, 60, 40))))
+        Assert.True(Dialogs.Eventually(Function() DirectCast(Window.cboPalettes.Value, solvotec.Palette).FileName = copy), DirectCast(Window.cboPalettes.Value, solvotec.Palette).Name)
+        File.WriteAllBytes(copy, {0, 1, 0, 1, 0, 3, 0, 0, 0, 0, 0, 0, 0, 0})
+        Assert.True(Dialogs.Eventually(Function() Not Window.Palettes.ContainsKey(copy)))
+        Assert.DoesNotContain(Window.cboPalettes.Items, Function(i) i.DisplayText = "Warm")
     End Sub
 
     <Fact>

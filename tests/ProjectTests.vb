@@ -37,6 +37,26 @@ Public Class ProjectTests
     End Sub
 
     <Fact>
+    Public Sub ClickOrDragOverThePhotoAreaWithoutAPhotoDoesNothing()
+        Dialogs.CallPrivate(Window, "UnloadRawFoto")
+        Assert.Null(Window.Project.Scene)
+        Dialogs.CallPrivate(Window, "picFoto_MouseClick", Window.picFoto, New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0))
+        Dim drag As New DragEventArgs(New DataObject(New solvotec.PaletteColor With {.Name = "Red", .Color = Color.Red}), 0, 0, 0, DragDropEffects.Copy, DragDropEffects.Copy)
+        Dialogs.CallPrivate(Window, "picFoto_DragOver", Window.picFoto, drag)
+        Assert.Equal(DragDropEffects.None, drag.Effect)
+    End Sub
+
+    <Fact>
+    Public Sub ClosingForAnotherReasonSavesAnUnnamedProjectUnderAFreeName()
+        Window.Project.ProjectFileName = ""
+        Window.Project.Title = "Attic"
+        Window.Project.Changed = True
+        Dialogs.CallPrivate(Window, "SaveAsProject")
+        Assert.Equal(Path.Combine(solvotec.ApplicationFolders.MyDocumentsApplication, "Attic 1.fmp"), Window.Project.ProjectFileName)
+        Assert.True(File.Exists(Window.Project.ProjectFileName))
+    End Sub
+
+    <Fact>
     Public Sub ShortcutTypedRightAfterItsModifierActs()
         solvotec.MainWindow.ProgramState = solvotec.MainWindow.ProgramStateEnum.ValidProject
         Idle()

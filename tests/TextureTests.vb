@@ -144,6 +144,8 @@ Public Class TextureTests
         Dialogs.CallPrivate(Window, "btnFabricTest_Click", Window.btnFabricTest, EventArgs.Empty)
         Assert.Equal("Fabric", Window.Project.Scene.Objects(0).Info.Name)
         Assert.True(Window.btnFinishTextureTest.Visible)
+        ' Another test before finishing still leads back to the project's photo.
+        Dialogs.CallPrivate(Window, "btnSurfaceTest_Click", Window.btnSurfaceTest, EventArgs.Empty)
         Dialogs.CallPrivate(Window, "btnFinishTextureTest_Click", Window.btnFinishTextureTest, EventArgs.Empty)
         Assert.Equal(Path.Combine(Folder, "room.pfi"), Window.Project.Scene.FileName)
         Assert.False(Window.btnFinishTextureTest.Visible)

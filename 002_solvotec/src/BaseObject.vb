@@ -41,17 +41,17 @@ Public MustInherit Class BaseObject
             'Clone new Object
             oldType = field.FieldType.GetInterface("ICloneable", True)
             If Not oldType Is Nothing Then
-                ' An ICloneable field must not hold Nothing, or Clone() throws. Other fields are
-                ' assigned as they are, so reference values end up shared.
+                ' An ICloneable field that holds Nothing stays Nothing. Other fields are assigned
+                ' as they are, so reference values end up shared.
                 copy = DirectCast(field.GetValue(Me), ICloneable)
-                newFields(count).SetValue(newObject, copy.Clone())
+                newFields(count).SetValue(newObject, If(copy Is Nothing, Nothing, copy.Clone()))
             Else
                 newFields(count).SetValue(newObject, field.GetValue(Me))
             End If
 
             'IEnumurable
             oldType = field.FieldType.GetInterface("IEnumerable", True)
-            If Not oldType Is Nothing Then
+            If Not oldType Is Nothing AndAlso field.GetValue(Me) IsNot Nothing Then
                 oldEnumerable = DirectCast(field.GetValue(Me), IEnumerable)
                 newType = newFields(count).FieldType.GetInterface("IList", True)
 
@@ -63,8 +63,13 @@ Public MustInherit Class BaseObject
                 'Implements IList
                 If Not newType Is Nothing Then
                     ' This is the value just stored in the new field above, either a clone or the
-                    ' original's own list. An element that is Nothing makes GetType throw.
+                    ' original's own list, which is then replaced by a copy of its own. An element
+                    ' that is Nothing makes GetType throw.
                     newList = DirectCast(newFields(count).GetValue(newObject), IList)
+                    If newList Is oldEnumerable Then
+                        newList = DirectCast(Activator.CreateInstance(newFields(count).FieldType, oldEnumerable), IList)
+                        newFields(count).SetValue(newObject, newList)
+                    End If
                     For Each oldObject In oldEnumerable
                         newType = oldObject.GetType.GetInterface("ICloneable", True)
                         'Only clones objects implementing the ICloneable interface
@@ -78,11 +83,15 @@ Public MustInherit Class BaseObject
                 ElseIf Not dictionaryType Is Nothing Then
                     'Implements IDictionary
                     newDictionary = DirectCast(newFields(count).GetValue(newObject), IDictionary)
+                    If newDictionary Is oldEnumerable Then
+                        newDictionary = DirectCast(Activator.CreateInstance(newFields(count).FieldType, oldEnumerable), IDictionary)
+                        newFields(count).SetValue(newObject, newDictionary)
+                    End If
                     'Index = 0
                     index = 0
-                    ' Entries must convert to DictionaryEntry. Keys are reused, and only cloneable
-                    ' values are replaced.
-                    For Each copyEntry In oldEnumerable
+                    ' The entries are read as DictionaryEntry through IDictionary. Keys are
+                    ' reused, and only cloneable values are replaced.
+                    For Each copyEntry In DirectCast(oldEnumerable, IDictionary)
                         newType = copyEntry.Value.GetType().GetInterface("ICloneable", True)
                         'Only clones key values implementing ICloneable interface
                         If Not newType Is Nothing Then

@@ -81,21 +81,21 @@
     End Property
 
     ''' <summary>
-    ''' Status is stored as text, so a read parses the member name case-sensitively. Nothing, an
-    ''' empty string or an unknown name shows a message box and returns Error, which looks the same
-    ''' as a real Error status. A numeric string such as "3" parses to Unknown. A write stores the
-    ''' member name.
+    ''' Status is stored as text, so a read parses the member name case-sensitively, without its
+    ''' spaces ("Pred Fail" is PredFail). Nothing or an empty string reads as Unknown; an unknown
+    ''' name shows a message box and returns Unknown. A numeric string such as "3" parses to
+    ''' Unknown. A write stores the member name.
     ''' </summary>
     <Xml.Serialization.XmlIgnore()> _
     Public Property StatusAsEnum() As StatusEnum
         Get
             Try
-                Return CType([Enum].Parse(GetType(StatusEnum), Status), StatusEnum)
+                Return CType([Enum].Parse(GetType(StatusEnum), If(String.IsNullOrEmpty(Status), StatusEnum.Unknown.ToString(), Status.Replace(" ", ""))), StatusEnum)
             Catch ex As Exception
                 ' The box blocks until it is closed. Reading this in a loop shows one box for
                 ' every bad value.
                 MessageBox.Show(ex.ToString(), My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                Return StatusEnum.Error
+                Return StatusEnum.Unknown
             End Try
         End Get
         Set(value As StatusEnum)

@@ -57,6 +57,7 @@ Partial Public Class FotomakrProject
 				' The test keys always drop the scene and notify, even when the same test key is
 				' set again.
 				Case INT_FabricTest, INT_FabricDetailTest
+					If _Scene IsNot Nothing Then _Scene.Dispose()
 					_Scene = Nothing
 					SelectedFotoFKey = value
 					' The key is stored before the message goes out, so receivers see the new
@@ -73,6 +74,7 @@ Partial Public Class FotomakrProject
 					Dim fKeyChanged As Boolean = SelectedFotoFKey <> value
 					SelectedFotoFKey = value
 					If fKeyChanged Then
+						If _Scene IsNot Nothing Then _Scene.Dispose()
 						_Scene = Nothing
 						_cp.CallAll(Of IFotoMakr)().SendMessage(FotoMakrMessage.SelectedFotoChanged, Me)
 					End If
@@ -348,6 +350,7 @@ Partial Public Class FotomakrProject
 		Catch ex As ArgumentException
 			Exit Sub
 		Catch ex As Exception
+			Throw
 		End Try
 	End Sub
 

@@ -41,7 +41,7 @@ Partial Public Class LicenseDialogDebug
                 ' also processes any other pending input.
                 Application.DoEvents()
             Catch ex As Exception
-                Me.Invoke(New SetTextDelegate(AddressOf SetText), New Object() {Text, Clear})
+                ' A closed window takes no more text.
             End Try
         End If
     End Sub
@@ -52,7 +52,7 @@ Partial Public Class LicenseDialogDebug
             Try
                 Me.Show()
             Catch ex As Exception
-                Me.Invoke(New ShowMeDelegate(AddressOf ShowMe))
+                ' A closed window is not shown again.
             End Try
         End If
     End Sub

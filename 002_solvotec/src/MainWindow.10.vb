@@ -15,10 +15,10 @@ Partial Public Class MainWindow
         Try
             ' Each call creates a new temp file and overwrites tmpfile, so DeleteTempFile removes
             ' only the latest one. CreatePdf reports its own errors and returns Nothing instead of
-            ' throwing.
+            ' throwing; then the viewer keeps what it shows.
             tmpfile = My.Computer.FileSystem.GetTempFileName()
 
-            CreatePdf(doc, tmpfile)
+            If CreatePdf(doc, tmpfile) Is Nothing Then Exit Sub
 
             Me.PdfViewer.StdZoomType = StandardZoomType.None
             Me.PdfViewer.LoadDocument(tmpfile, "")
@@ -300,13 +300,14 @@ Partial Public Class MainWindow
             End If
 
             gnsdoc.Save(filePath)
-            Me.SelectedObjectId = tmpSelectedObjectId
-            Me.picFoto.Visible = tmpPicFotoVisible
 
             Return result
         Catch ex As Exception
             MessageBox.Show(ex.ToString, My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
             Return Nothing
+        Finally
+            Me.SelectedObjectId = tmpSelectedObjectId
+            Me.picFoto.Visible = tmpPicFotoVisible
         End Try
     End Function
 

@@ -47,6 +47,7 @@ Partial Public Class MainWindow
                 Dim iresult As LanraRa.ErrorCode
                 fi.TextureProp = GetTextureProps()
                 iresult = fi.Write()
+                If iresult <> LanraRa.ErrorCode.Success Then Throw New IO.IOException(LanraRa.System.GetErrorDescription(iresult))
                 HandleResult(SelectedTextureInformation)
             End If
         Catch ex As Exception

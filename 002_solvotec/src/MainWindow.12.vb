@@ -59,6 +59,7 @@ Partial Public Class MainWindow
     Private Function AddTexturePanel(ByVal Index As Integer) As Infragistics.Win.UltraWinEditors.UltraPictureBox
         Dim panel As Infragistics.Win.UltraWinEditors.UltraPictureBox = Nothing
         If ForDeveloper Then
+            Return panel
         Else
             panel = New Infragistics.Win.UltraWinEditors.UltraPictureBox
             pnlTextures.ClientArea.Controls.Add(panel)

@@ -95,7 +95,7 @@ Partial Public Class MainWindow
     Private AddTextureItem As String = String.Empty
 
     ' The photo a texture test replaced, loaded again when the test is finished.
-    Private mRawFotoToRestore As String = String.Empty
+    Private mRawFotoToRestore As String = Nothing
 
     ' Colour picker: an id per colour picked, and the colour it starts with.
     Private ReadOnly mColorPickerColors As New Dictionary(Of Integer, Guid)

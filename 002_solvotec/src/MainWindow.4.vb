@@ -423,7 +423,7 @@ Partial Public Class MainWindow
 
         If Not Project Is Nothing Then
             ' AndAlso saves the recent list only after the project saved. If either fails, no new
-            ' project is created, but the state below still changes to EditProject.
+            ' project is created and the state stays as it is.
             isPrepared = Project.Save() AndAlso RecentProjects.Save(PrivateFilesLoad, RecentProjects.RecentFileName, True)
         Else
             isPrepared = True
@@ -449,7 +449,7 @@ Partial Public Class MainWindow
         End If
 
         ' This overrides the ValidProject state that the setter just set.
-        ProgramState = ProgramStateEnum.EditProject
+        If isPrepared Then ProgramState = ProgramStateEnum.EditProject
     End Sub
 
 
@@ -501,10 +501,9 @@ Partial Public Class MainWindow
                     newProject = solvotec.FotomakrProject.Load(lastFile, Me, UltraProgressBar, _NewInstallerSplashScreen)
 
                 Catch ex As Exception
-                    ' A load failure is shown; an empty project bound to the chosen file name
-                    ' replaces the current one.
+                    ' A load failure is shown, and the current project stays.
                     MessageBox.Show(ex.Message, My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
-                    newProject = New FotomakrProject(_NewInstallerSplashScreen) With {.ProjectFileName = lastFile, .MyClientNumberOnline = My.Settings.MyClientNumberOnline}
+                    Exit Sub
                 End Try
 
                 Project = newProject
@@ -537,8 +536,10 @@ Partial Public Class MainWindow
             If String.IsNullOrEmpty(Project.ProjectFileName) Then
                 Dim lastFile As String = String.Empty
                 Dim cnt As Integer
+                ' The first free name such as "<title> 1.fmp" in the documents folder.
                 Do
                     cnt += 1
+                    lastFile = My.Computer.FileSystem.CombinePath(ApplicationFolders.MyDocumentsApplication, String.Format("{0} {1}.{2}", Project.Title, cnt, My.Resources.DefaultExtention))
                 Loop While My.Computer.FileSystem.FileExists(lastFile)
                 Project.SaveAs(lastFile)
             Else

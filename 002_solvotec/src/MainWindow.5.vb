@@ -60,7 +60,7 @@ Partial Public Class MainWindow
 
                 ' Holding Shift shows the pipette cursor over the photo.
                 Case Keys.ShiftKey
-                    picFoto.Cursor = New Cursor(My.Resources.Pipette_kl.GetHicon)
+                    If picFoto.Cursor Is Cursors.Default Then picFoto.Cursor = New Cursor(My.Resources.Pipette_kl.GetHicon)
 
                 Case Keys.D1
                     '#Selected object

@@ -208,7 +208,7 @@ Partial Public Class MainWindow
         ' afterwards so a stale path is not reused by a later test.
         ' With no photo before the test, the test photo is unloaded.
         If String.IsNullOrEmpty(mRawFotoToRestore) Then UnloadRawFoto() Else LoadRawFoto(mRawFotoToRestore)
-        mRawFotoToRestore = String.Empty
+        mRawFotoToRestore = Nothing
 
         btnFinishTextureTest.Visible = False
         trbZoomFactor.Enabled = True
@@ -227,8 +227,9 @@ Partial Public Class MainWindow
         btnFinishTextureTest.Visible = True
         btnFinishTextureTest.BringToFront()
         ' This has to be read before LoadRawFoto, because that call disposes the scene. The test
-        ' button's click handler reloads this path afterwards.
-        mRawFotoToRestore = If(Project.Scene Is Nothing, String.Empty, Project.Scene.FileName)
+        ' button's click handler reloads this path afterwards. A test started during another
+        ' keeps the photo from before the first.
+        If mRawFotoToRestore Is Nothing Then mRawFotoToRestore = If(Project.Scene Is Nothing, String.Empty, Project.Scene.FileName)
         LoadRawFoto(My.Computer.FileSystem.CombinePath(My.Application.Info.DirectoryPath, pattern))
         ' Zoom stays off while a test texture is shown and is turned back on by the finish button.
         trbZoomFactor.Enabled = False

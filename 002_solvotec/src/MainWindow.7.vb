@@ -313,6 +313,11 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub picFoto_DragOver(ByVal sender As Object, ByVal e As System.Windows.Forms.DragEventArgs) Handles picFoto.DragOver
+        ' Without a photo there is nothing to drop on.
+        If Me.Project Is Nothing OrElse Me.Project.Scene Is Nothing Then
+            e.Effect = DragDropEffects.None
+            Exit Sub
+        End If
         Dim absPoint As System.Drawing.Point = picFoto.PointToClient(New System.Drawing.Point(e.X, e.Y))
         Dim effect As System.Windows.Forms.DragDropEffects = DragDropEffects.None
 
@@ -345,6 +350,7 @@ Partial Public Class MainWindow
 #Region " Main-Window "
 
     Private Sub picFoto_MouseClick(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles picFoto.MouseClick
+        If Me.Project Is Nothing OrElse Me.Project.Scene Is Nothing Then Exit Sub
         If e.Button = Windows.Forms.MouseButtons.Left Then
             If My.Computer.Keyboard.ShiftKeyDown Then
                 ' Shift+left click takes the colour of the displayed bitmap at the click location,

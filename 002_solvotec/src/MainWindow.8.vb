@@ -350,6 +350,7 @@ Partial Public Class MainWindow
 
     Private Sub RemoveObjectCallbackThumb(ByVal objectNr As Short)
         Dim pic As UltraPictureBox = FindPicture(objectNr)
+        If pic Is Nothing Then Exit Sub
         pic.Image = Nothing
         pic.Visible = False
     End Sub

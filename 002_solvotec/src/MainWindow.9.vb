@@ -261,6 +261,7 @@ Partial Public Class MainWindow
     End Sub
 
     Private Sub IntUpdateHexValue(ByVal id As Short)
+        If Project Is Nothing Then Exit Sub
         Dim HasTexture = Project.MappedTextureInformations.ContainsKey(id)
         Dim HasColor = Project.MappedColorInformations.ContainsKey(id)
         Dim objColor = If(HasColor, Project.MappedColorInformations(id), Nothing)
@@ -296,11 +297,12 @@ Partial Public Class MainWindow
                 End If
                 Palettes.Add(strFilename, objAcoPalette)
                 AddPalette(objAcoPalette)
-                ' The index is only right if combo items are in the same order as Palettes.Values.
-                ChangeSelectedIndexAsync(Palettes.Values.ToList.IndexOf(objAcoPalette))
+                ' AddPalette appends to the combo, so the palette is its last entry.
+                ChangeSelectedIndexAsync(Me.cboPalettes.Items.Count - 1)
             Else
-                ' When loading fails, the combo entry is removed and the first palette in
-                ' dictionary order is shown instead.
+                ' When loading fails, the palette is removed from the dictionary and the combo,
+                ' and the first palette in dictionary order is shown instead.
+                Palettes.Remove(strFilename)
                 RemoveFromUIAsync(strFilename)
                 ChangeSelectedIndexAsync(0)
                 objAcoPalette = Palettes.Values(0)

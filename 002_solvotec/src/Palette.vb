@@ -110,10 +110,12 @@ Public Class Palette
         If String.IsNullOrEmpty(FileName) Then Return False
 
         If My.Computer.FileSystem.FileExists(FileName) Then
-            ' The old file is deleted first.
+            ' The old file is deleted first, and kept when it may not be overwritten.
             If OverWrite Then
                 'Remove existing file
                 My.Computer.FileSystem.DeleteFile(FileName)
+            Else
+                Return False
             End If
         End If
         Try
@@ -126,6 +128,7 @@ Public Class Palette
             End Using
         Catch ex As Exception
             MessageBox.Show(ex.ToString, My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
         End Try
         Return True
     End Function

@@ -3,8 +3,10 @@ Imports System.Xml.Serialization
 
 ''' <summary>
 ''' Swatch whose colour is held as a System.Drawing.Color. Subclasses keep another colour model
-''' and derive the RGB channels from it. Only Name and ARGB are written to XML.
+''' and derive the RGB channels from it. Only Name and ARGB are written to XML, with the
+''' subclass's type and colour value for a subclass.
 ''' </summary>
+<XmlInclude(GetType(PaletteColorCMYK)), XmlInclude(GetType(PaletteColorLab)), XmlInclude(GetType(PaletteColorHSB))>
 Public Class PaletteColor
     ''' <summary>
     ''' A new id is made for every instance, including one made by Load, because UniqueId is not
@@ -145,8 +147,9 @@ Public Class PaletteColor
                 tw.Close()
             End Using
         Catch ex As Exception
-            ' Write errors are shown to the user and not rethrown.
+            ' Write errors are shown to the user and not rethrown; the file is not saved.
             MessageBox.Show(ex.ToString(), My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Return False
         End Try
 
         Return True

@@ -27,7 +27,7 @@ Public NotInheritable Class SplashScreen
             Try
                 Me.Hide()
             Catch ex As Exception
-                Me.Invoke(New HideMeCallback(AddressOf HideMe))
+                ' A closed splash screen is left as it is.
             End Try
         End If
     End Sub
@@ -39,7 +39,7 @@ Public NotInheritable Class SplashScreen
             Try
                 Me.Show()
             Catch ex As Exception
-                Me.Invoke(New ShowMeCallback(AddressOf ShowMe))
+                ' A closed splash screen is left as it is.
             End Try
         End If
     End Sub
@@ -51,7 +51,7 @@ Public NotInheritable Class SplashScreen
             Try
                 Me.Close()
             Catch ex As Exception
-                Me.Invoke(New CloseMeCallback(AddressOf CloseMe))
+                ' A closed splash screen is left as it is.
             End Try
         End If
     End Sub

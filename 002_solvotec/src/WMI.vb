@@ -28,10 +28,10 @@ Public Class WMI
                 Next
             End Using
         Catch ex As Exception
-            ' Any failure is shown to the user and swallowed. The caller then receives whatever
-            ' was collected so far, possibly an empty list, and cannot tell failure from no
-            ' results.
+            ' Any failure is shown to the user and passed on, so the caller can tell failure from
+            ' no results.
             MessageBox.Show(ex.ToString, My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+            Throw
         End Try
 
         Return ReturnValue

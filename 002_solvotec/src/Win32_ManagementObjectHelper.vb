@@ -32,6 +32,7 @@ Public MustInherit Class Win32_ManagementObjectHelper
 
             Catch ex As Exception
                 MessageBox.Show(ex.ToString(), My.Application.Info.AssemblyName, MessageBoxButtons.OK, MessageBoxIcon.Error)
+                Throw
             End Try
         End If
     End Sub
@@ -60,7 +61,7 @@ Public MustInherit Class Win32_ManagementObjectHelper
         Select Case Win32Class
             Case Win32ClassEnum.Win32_BIOS : Return "Win32_BIOS"
             Case Win32ClassEnum.Win32_LogicalDisk : Return "Win32_LogicalDisk"
-            Case Win32ClassEnum.Win32_MatherboardDevice : Return "Win32_MatherboardDevice"
+            Case Win32ClassEnum.Win32_MatherboardDevice : Return "Win32_MotherboardDevice"
             Case Win32ClassEnum.Win32_OperatingSystem : Return "Win32_OperatingSystem"
             Case Win32ClassEnum.Win32_Processor : Return "Win32_Processor"
             Case Win32ClassEnum.Win32_Product : Return "Win32_Product"

@@ -22,9 +22,9 @@ Namespace Fenmerel
                 ' Decimal holds the scaled value exactly, so 2.675 rounds to 2.68; values beyond
                 ' Decimal's range throw.
                 Dim a As Decimal = CDec(System.Math.Pow(10, digits))
-                ' Other modes add 0.5 and floor: 2.345 at two digits gives 234.5 + 0.5 = 235, so
-                ' 2.35; -2.5 gives -2.
-                Return CDbl(Decimal.Divide(Int(CDec(value) * a + 0.5D), a))
+                ' Away from zero: half is added on the value's side and the rest cut off, so 2.345
+                ' at two digits gives 234.5 + 0.5 = 235, so 2.35; -2.5 gives -3.
+                Return CDbl(Decimal.Divide(Fix(CDec(value) * a + If(value < 0, -0.5D, 0.5D)), a))
             End If
         End Function
 

@@ -11,7 +11,9 @@ Public NotInheritable Class Strings
         Using td As New Bitmap(1, 1, System.Drawing.Imaging.PixelFormat.Format32bppArgb)
             Using g As Graphics = Graphics.FromImage(td)
                 ' The result is returned through the ByRef Size.
-                Size = g.MeasureString(Text, New Font(FontName, FontSize))
+                Using f As New Font(FontName, FontSize)
+                    Size = g.MeasureString(Text, f)
+                End Using
             End Using
         End Using
     End Sub

@@ -54,11 +54,13 @@ Public NotInheritable Class TimeAndDate
         While tDate.DayOfWeek <> System.DayOfWeek.Monday ' Montag suchen
             tDate = tDate.AddDays(i)
         End While
-        iWeekVar = GetGermanWeekOfYear(tDate)
+        ' A week's number is that of its Thursday, which lies in the week's own year even when
+        ' the Monday is in December.
+        iWeekVar = GetGermanWeekOfYear(tDate.AddDays(3))
         ' Jump whole weeks; passing into the next year throws.
         While iWeekVar <> WeekNum
             tDate = tDate.AddDays(7)
-            iWeekVar = GetGermanWeekOfYear(tDate)
+            iWeekVar = GetGermanWeekOfYear(tDate.AddDays(3))
             If tDate.Year > Year Then Throw New ArgumentOutOfRangeException
         End While
         ' Counts forward from Monday, so Sunday lands six days later.

@@ -35,14 +35,14 @@ Module CI_ImageManipulation
                     End If
 
                     newImage = New Drawing.Bitmap(CInt(image.Width / ratio), CInt(image.Height / ratio))
-                    newImage.SetResolution(destinationwidth, destinationheight)
+                    newImage.SetResolution(image.HorizontalResolution, image.VerticalResolution)
                     g = System.Drawing.Graphics.FromImage(newImage)
                     g.InterpolationMode = Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
                     g.DrawImage(image, New Drawing.Rectangle(0, 0, CInt(image.Width / ratio), CInt(image.Height / ratio)), 0, 0, image.Width, image.Height, GraphicsUnit.Pixel)
                     g.Dispose()
                 Else
                     newImage = New Drawing.Bitmap(CInt(image.Width / widthratio), CInt(image.Height / heightratio))
-                    newImage.SetResolution(destinationwidth, destinationheight)
+                    newImage.SetResolution(image.HorizontalResolution, image.VerticalResolution)
                     g = System.Drawing.Graphics.FromImage(newImage)
                     g.InterpolationMode = Drawing.Drawing2D.InterpolationMode.HighQualityBicubic
                     g.DrawImage(image, New Drawing.Rectangle(0, 0, CInt(image.Width / widthratio), CInt(image.Height / heightratio)), 0, 0, image.Width, image.Height, GraphicsUnit.Pixel)
@@ -52,6 +52,7 @@ Module CI_ImageManipulation
                 ' saving when d equals s.
                 image.Dispose()
                 newImage.Save(d.ToString, System.Drawing.Imaging.ImageFormat.Jpeg)
+                newImage.Dispose()
                 Return True
             Else
                 Return False
