@@ -63,6 +63,13 @@ Public Class ProjectTests
         Dialogs.CallPrivate(Window, "OnKeyDown", New KeyEventArgs(Keys.ControlKey Or Keys.Control))
         Dialogs.CallPrivate(Window, "OnKeyDown", New KeyEventArgs(Keys.E Or Keys.Control))
         Assert.Equal(solvotec.MainWindow.ProgramStateEnum.EditProject, solvotec.MainWindow.ProgramState)
+        ' Shift held down shows one pipette cursor over the photo, however often the key repeats.
+        Dialogs.CallPrivate(Window, "OnKeyDown", New KeyEventArgs(Keys.ShiftKey Or Keys.Shift))
+        Dim pipette = Window.picFoto.Cursor
+        Threading.Thread.Sleep(350)
+        Dialogs.CallPrivate(Window, "OnKeyDown", New KeyEventArgs(Keys.ShiftKey Or Keys.Shift))
+        Assert.NotSame(Cursors.Default, pipette)
+        Assert.Same(pipette, Window.picFoto.Cursor)
     End Sub
 
     <Fact>

@@ -54,8 +54,8 @@ Partial Public Class FotomakrProject
 				Exit Property
 			End If
 			Select Case value
-				' The test keys always drop the scene and notify, even when the same test key is
-				' set again.
+				' The test keys always release the scene and notify, even when the same test key
+				' is set again.
 				Case INT_FabricTest, INT_FabricDetailTest
 					If _Scene IsNot Nothing Then _Scene.Dispose()
 					_Scene = Nothing
@@ -69,7 +69,7 @@ Partial Public Class FotomakrProject
 					If value <> -1 And Not Fotos.ContainsKey(value) Then
 						Exit Property
 					End If
-					' Photo keys only drop the cached scene and notify when the key really
+					' Photo keys only release the cached scene and notify when the key really
 					' changes, so the photo is not re-read needlessly.
 					Dim fKeyChanged As Boolean = SelectedFotoFKey <> value
 					SelectedFotoFKey = value
