@@ -94,7 +94,26 @@ Public Class ProjectTests
         Dim broken = Path.Combine(Folder, "broken.fmp")
         File.WriteAllText(broken, "not a project")
         Assert.Throws(Of InvalidOperationException)(Function() solvotec.FotomakrProject.Load(broken, Window, Window.UltraProgressBar, Nothing))
+        ' Opened through the Open button, it is reported and the current project stays.
+        Dim current = Window.Project
+        Dialogs.WhenShown(Of Form)(Sub(dialog)
+                                       Dialogs.WhenShownOver(dialog, Sub(report) report.Close())
+                                       Dim controls = Descendants(dialog).ToList()
+                                       controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = broken
+                                       controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
+                                   End Sub)
+        Window.btnLoad.PerformClick()
+        Assert.Same(current, Window.Project)
     End Sub
+
+    Private Shared Iterator Function Descendants(parent As Control) As IEnumerable(Of Control)
+        For Each child As Control In parent.Controls
+            Yield child
+            For Each inner In Descendants(child)
+                Yield inner
+            Next
+        Next
+    End Function
 
     <Fact>
     Public Sub EditedFieldsAreSavedWhenEditingIsFinished()
