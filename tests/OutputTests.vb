@@ -27,17 +27,13 @@ Public Class OutputTests
     ''' <summary>Types the name into the program's save dialog, picks the filter and saves.</summary>
     Private Sub SaveAs(fileName As String, filterIndex As Integer)
         Dialogs.WhenShown(Of Form)(Sub(dialog)
-                                       Dim boxes = Descendants(dialog).OfType(Of ComboBox)()
+                                       Dim boxes = Dialogs.Descendants(dialog).OfType(Of ComboBox)()
                                        boxes.First(Function(b) b.DropDownStyle = ComboBoxStyle.DropDown).Text = fileName
                                        boxes.First(Function(b) b.DropDownStyle = ComboBoxStyle.DropDownList).SelectedIndex = filterIndex - 1
                                        DirectCast(dialog.AcceptButton, Button).PerformClick()
                                    End Sub)
         Dialogs.CallPrivate(Window, "btnSave_Click", Window.btnSave, EventArgs.Empty)
     End Sub
-
-    Private Shared Function Descendants(control As Control) As IEnumerable(Of Control)
-        Return control.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(Descendants(c)))
-    End Function
 
     <Fact>
     Public Sub PreviewShowsThePdfOfTheProjectAndEscapeClosesIt()

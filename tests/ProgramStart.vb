@@ -88,6 +88,11 @@ Public Module Dialogs
         Return condition()
     End Function
 
+    ''' <summary>Every control inside the given one, at any depth, such as a file dialog's boxes.</summary>
+    Public Function Descendants(control As Control) As IEnumerable(Of Control)
+        Return control.Controls.Cast(Of Control)().SelectMany(Function(c) {c}.Concat(Descendants(c)))
+    End Function
+
     ''' <summary>Calls a private member of the window, as its own handlers do.</summary>
     Public Function CallPrivate(ByVal target As Object, ByVal name As String, ParamArray args As Object()) As Object
         Return target.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, args.Select(Function(a) a.GetType()).ToArray(), Nothing).Invoke(target, args)

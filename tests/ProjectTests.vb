@@ -98,7 +98,7 @@ Public Class ProjectTests
         Dim current = Window.Project
         Dialogs.WhenShown(Of Form)(Sub(dialog)
                                        Dialogs.WhenShownOver(dialog, Sub(report) report.Close())
-                                       Dim controls = Descendants(dialog).ToList()
+                                       Dim controls = Dialogs.Descendants(dialog).ToList()
                                        controls.OfType(Of ComboBox)().First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown).Text = broken
                                        controls.OfType(Of Button)().First(Function(b) b.Text = "Open").PerformClick()
                                    End Sub)
@@ -106,14 +106,6 @@ Public Class ProjectTests
         Assert.Same(current, Window.Project)
     End Sub
 
-    Private Shared Iterator Function Descendants(parent As Control) As IEnumerable(Of Control)
-        For Each child As Control In parent.Controls
-            Yield child
-            For Each inner In Descendants(child)
-                Yield inner
-            Next
-        Next
-    End Function
 
     <Fact>
     Public Sub EditedFieldsAreSavedWhenEditingIsFinished()
