@@ -611,8 +611,9 @@ Public Structure PluginInfo
         If Not (pFPI.arFormatInfo = Nothing OrElse pFPI.nFormatCount <= 0) Then
             ReDim FACE_PLUGINFORMATINFOARRAY(pFPI.nFormatCount - 1)
             ' The native records lie one after the other; each is read in turn.
+            Dim Size As Integer = Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_PLUGINFORMATINFO))
             For I As Integer = 0 To pFPI.nFormatCount - 1
-                FACE_PLUGINFORMATINFOARRAY(I) = CType(Runtime.InteropServices.Marshal.PtrToStructure(pFPI.arFormatInfo + I * Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_PLUGINFORMATINFO)), GetType(Definitions.FACE_PLUGINFORMATINFO)), Definitions.FACE_PLUGINFORMATINFO)
+                FACE_PLUGINFORMATINFOARRAY(I) = CType(Runtime.InteropServices.Marshal.PtrToStructure(pFPI.arFormatInfo + I * Size, GetType(Definitions.FACE_PLUGINFORMATINFO)), Definitions.FACE_PLUGINFORMATINFO)
             Next
             PluginFormatInfos = New List(Of PluginFormatInfo)
             For Each FACE_PLUGINFORMATINFO In FACE_PLUGINFORMATINFOARRAY
