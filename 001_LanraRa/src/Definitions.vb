@@ -1,7 +1,7 @@
 Imports System.Runtime.InteropServices
 
 ''' <summary>
-''' Contains all functions which call the facedll.dll API functions
+''' Holds the constants and macros of the face.dll API; its functions and records are declared in Definitions.Api.vb.
 ''' </summary>
 ''' <remarks>
 ''' <para>
