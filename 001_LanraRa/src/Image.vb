@@ -64,19 +64,19 @@ Public Class Image
     ''' </summary>
     Public Sub New()
         ImageId = GetNextImageId()
-        Dim toErc As ErrorCode = FACE_CreateImageContainer(ImageId)
+        Dim erc As ErrorCode = FACE_CreateImageContainer(ImageId)
 
-        If toErc <> ErrorCode.Success Then
-            Throw New Exception(GetErrorDescription(toErc))
+        If erc <> ErrorCode.Success Then
+            Throw New Exception(GetErrorDescription(erc))
         End If
     End Sub
 
     Public Function Read(ByVal FileName As String, ByVal ObjectID As Int16) As ErrorCode
         Dim erc As ErrorCode = FACE_SelectImageContainer(ImageId)
         If erc = ErrorCode.Success Then
-            ' The object number is moved into the upper 16 bits, as in FACE_MAKE_OBJECTID, and
-            ' the low bit is set. For example, ObjectID 2 gives 131073.
-            erc = FACE_ReadImage(FileName, CInt(ObjectID) << 16 Or 1)
+            ' The object id (the number in the upper 16 bits) with the low bit set. For example,
+            ' ObjectID 2 gives 131073.
+            erc = FACE_ReadImage(FileName, FACE_MAKE_OBJECTID(ObjectID) Or 1)
         End If
         Return erc
     End Function

@@ -1,4 +1,3 @@
-Imports Microsoft.VisualBasic.FileIO
 Imports System.Runtime.InteropServices
 
 ''' <summary>
@@ -184,9 +183,7 @@ Public Class ImageFileInfo
         Dim mfiei As FACE_IMAGEEXTRAINFO
         mfiei = ImageExtraInfo.CopyData(ImageFileInfo.ImageExtraInfo)
 
-        Dim erc As ErrorCode = FACE_WriteImageFileInfo2(FileName, mftd, mftp, mfiei)
-
-        Return erc
+        Return FACE_WriteImageFileInfo2(FileName, mftd, mftp, mfiei)
     End Function
 
     Public Function Write() As ErrorCode

@@ -18,11 +18,11 @@ Public Class [Object]
             ' after selecting, so this path is skipped there.
             If Not _ObjectInfo.HasValue Then
                 _ObjectInfo = New ObjectInfo
-                Dim udt_ErrorCode As ErrorCode
+                Dim erc As ErrorCode
                 Dim udt_ObjectInfo As Definitions.FACE_OBJECTINFO = New Definitions.FACE_OBJECTINFO With {
         .dwSize = Global.System.Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_OBJECTINFO))}
-                udt_ErrorCode = CType(Definitions.FACE_GetObjectInfo(udt_ObjectInfo), ErrorCode)
-                If udt_ErrorCode = ErrorCode.Success Then
+                erc = Definitions.FACE_GetObjectInfo(udt_ObjectInfo)
+                If erc = ErrorCode.Success Then
                     _ObjectInfo = LanraRa.ObjectInfo.CopyData(udt_ObjectInfo)
                 End If
             End If
@@ -38,26 +38,25 @@ Public Class [Object]
     ''' Default highlight is red 200, green 0, blue 100 at half alpha, with shadow.
     ''' </summary>
     Public Function Highlight(ByVal Highlighted As Boolean) As ErrorCode
-        Dim mcol_Color As Color = Color.FromArgb(127, 200, 0, 100)
-        Return Highlight(Highlighted, mcol_Color, True)
+        Return Highlight(Highlighted, Color.FromArgb(127, 200, 0, 100), True)
     End Function
     Public Function Highlight(ByVal Highlighted As Boolean, ByVal [Color] As Integer, ByVal [Shadow] As Boolean) As ErrorCode
         Return Highlight(Highlighted, Drawing.Color.FromArgb([Color]), [Shadow])
     End Function
     Public Function Highlight(ByVal Highlighted As Boolean, ByVal [Color] As Color, ByVal [Shadow] As Boolean) As ErrorCode
-        Dim mubl_ErrorCode As ErrorCode
-        Dim mint_Color As Color
+        Dim erc As ErrorCode
+        Dim AbgrColor As Color
 
-        mubl_ErrorCode = CType(Definitions.FACE_SelectObject(Me.ObjectID), ErrorCode)
+        erc = Definitions.FACE_SelectObject(Me.ObjectID)
 
-        If mubl_ErrorCode = ErrorCode.Success Then
+        If erc = ErrorCode.Success Then
             ' The channels are passed in reverse and alpha is forced to 127, so ToArgb gives
             ' the engine's ABGR layout. Red (255,0,0) becomes 0x7F0000FF. The caller's alpha
             ' is ignored.
-            mint_Color = Color.FromArgb(127, [Color].B, [Color].G, [Color].R)
-            mubl_ErrorCode = CType(Definitions.FACE_HighlightObject(If(Highlighted = True, 1, 0), CUInt(mint_Color.ToArgb()), If([Shadow] = True, 1, 0)), ErrorCode)
+            AbgrColor = Color.FromArgb(127, [Color].B, [Color].G, [Color].R)
+            erc = Definitions.FACE_HighlightObject(If(Highlighted, 1, 0), CUInt(AbgrColor.ToArgb()), If([Shadow], 1, 0))
         End If
-        Return mubl_ErrorCode
+        Return erc
     End Function
     ''' <summary>
     ''' Texture is assigned only for the three known types. Any other value leaves the caller's
@@ -94,14 +93,14 @@ Public Class [Object]
     End Function
 
     Public Function DeleteTexture() As ErrorCode
-        Dim mubl_ErrorCode As ErrorCode
+        Dim erc As ErrorCode
         ' The engine deletes the texture of the selected object, so this object must be
         ' selected first.
-        mubl_ErrorCode = CType(Definitions.FACE_SelectObject(Me.ObjectID), ErrorCode)
-        If mubl_ErrorCode = ErrorCode.Success Then
-            mubl_ErrorCode = CType(Definitions.FACE_DeleteTexture(), ErrorCode)
+        erc = Definitions.FACE_SelectObject(Me.ObjectID)
+        If erc = ErrorCode.Success Then
+            erc = Definitions.FACE_DeleteTexture()
         End If
-        Return mubl_ErrorCode
+        Return erc
     End Function
 
 End Class

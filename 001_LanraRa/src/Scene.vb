@@ -31,9 +31,8 @@ Public Class Scene
     End Function
     Public Function GetObjectFromPoint(ByVal Point As Point, ByVal Size As Size) As [Object]
         Point = New Point(Point.X, Size.Height - Point.Y - 1)
-        Dim x As Integer = Point.X, y As Integer = Point.Y
         Dim mudt_Rect As Rect = Rect.CopyData(Size)
-        Dim ObjectID As Short = Definitions.FACE_GetObjectFromPoint(x, y, mudt_Rect)
+        Dim ObjectID As Short = Definitions.FACE_GetObjectFromPoint(Point.X, Point.Y, mudt_Rect)
         If ObjectID <> -1 Then
             Return Me.Objects(CInt(ObjectID))
         End If
@@ -46,7 +45,7 @@ Public Class Scene
     Public Shared Function ReadInfo(ByVal SceneFileName As String) As SceneInfo
         Dim udt_SceneInfo As New Definitions.FACE_SCENEINFO
         udt_SceneInfo.dwSize = Global.System.Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_SCENEINFO))
-        If Definitions.FACE_ReadSceneInfo(SceneFileName, udt_SceneInfo) = 0 Then
+        If Definitions.FACE_ReadSceneInfo(SceneFileName, udt_SceneInfo) = ErrorCode.Success Then
             Return SceneInfo.CopyData(udt_SceneInfo)
         End If
         Return Nothing
@@ -60,21 +59,17 @@ Public Class Scene
     Public ReadOnly Property Info() As SceneInfo
         Get
             Dim mudt_SceneInfo As Definitions.FACE_SCENEINFO
-            Try
-                mudt_SceneInfo.dwSize = Global.System.Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_SCENEINFO))
-                If Definitions.FACE_GetSceneInfo(mudt_SceneInfo) = 0 Then
-                    Return LanraRa.SceneInfo.CopyData(mudt_SceneInfo)
-                End If
-            Finally
-            End Try
+            mudt_SceneInfo.dwSize = Global.System.Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_SCENEINFO))
+            If Definitions.FACE_GetSceneInfo(mudt_SceneInfo) = ErrorCode.Success Then
+                Return LanraRa.SceneInfo.CopyData(mudt_SceneInfo)
+            End If
             Return Nothing
         End Get
     End Property
 
     Public ReadOnly Property Copyright() As String
         Get
-            Dim mstr_Copyright As String = Me.Info.Copyright
-            Return If(mstr_Copyright Is Nothing, Nothing, mstr_Copyright)
+            Return Me.Info.Copyright
         End Get
     End Property
 
@@ -175,17 +170,15 @@ Public Class Scene
             ' cached count. Objects whose select or info call fails are left out.
             If Me.ObjectCount <> _Objects.Count Then
                 Dim mudt_ObjectInfo As Definitions.FACE_OBJECTINFO
-                Dim mint_ObjectInfo As ObjectInfo
-                For mint_ObjectID As Short = 0 To Me.ObjectCount - 1
+                For ObjectID As Short = 0 To Me.ObjectCount - 1
                     ' Each object is selected in turn. After this getter runs, the engine's
                     ' selection is the last object tried.
-                    If Definitions.FACE_SelectObject(mint_ObjectID) = 0 Then
+                    If Definitions.FACE_SelectObject(ObjectID) = ErrorCode.Success Then
                         mudt_ObjectInfo = New Definitions.FACE_OBJECTINFO
                         ' The engine checks dwSize against the structure size.
                         mudt_ObjectInfo.dwSize = Global.System.Runtime.InteropServices.Marshal.SizeOf(mudt_ObjectInfo)
-                        If Definitions.FACE_GetObjectInfo(mudt_ObjectInfo) = 0 Then
-                            mint_ObjectInfo = ObjectInfo.CopyData(mudt_ObjectInfo)
-                            _Objects(mint_ObjectID) = New [Object] With {.ObjectID = mint_ObjectID, .Info = mint_ObjectInfo}
+                        If Definitions.FACE_GetObjectInfo(mudt_ObjectInfo) = ErrorCode.Success Then
+                            _Objects(ObjectID) = New [Object] With {.ObjectID = ObjectID, .Info = ObjectInfo.CopyData(mudt_ObjectInfo)}
                         End If
                     End If
                 Next
@@ -195,11 +188,11 @@ Public Class Scene
     End Property
     Public ReadOnly Property Objects(ByVal ObjectId As Integer) As [Object]
         Get
-            Dim mubl_Object As [Object] = Nothing
+            Dim FoundObject As [Object] = Nothing
             ' CShort throws OverflowException outside the Int16 range. Unknown IDs return
             ' Nothing.
-            Me.Objects.TryGetValue(CShort(ObjectId), mubl_Object)
-            Return mubl_Object
+            Me.Objects.TryGetValue(CShort(ObjectId), FoundObject)
+            Return FoundObject
         End Get
     End Property
     Public ReadOnly Property [SceneID]() As Integer
@@ -213,7 +206,7 @@ Public Class Scene
     ''' throws.
     ''' </summary>
     Private Function GetNextSceneId() As Integer
-        SyncLock Me._ReadWriteLock
+        SyncLock _ReadWriteLock
             _intLastSceneId += 1
             Return _intLastSceneId
         End SyncLock
@@ -221,10 +214,10 @@ Public Class Scene
 
     Public Sub New()
         _intSceneID = Me.GetNextSceneId()
-        Dim mubl_ErrorCode As ErrorCode = CType(Definitions.FACE_CreateSceneContainer(Me.SceneID), ErrorCode)
-        If mubl_ErrorCode <> ErrorCode.Success Then
+        Dim erc As ErrorCode = Definitions.FACE_CreateSceneContainer(Me.SceneID)
+        If erc <> ErrorCode.Success Then
             ' The message holds the numeric code followed by its text.
-            Throw New ArgumentException(String.Format("{0} {1}", CInt(mubl_ErrorCode), System.GetErrorDescription(mubl_ErrorCode)))
+            Throw New ArgumentException(String.Format("{0} {1}", CInt(erc), System.GetErrorDescription(erc)))
         End If
     End Sub
     Public ReadOnly Property FileName() As String
@@ -234,22 +227,22 @@ Public Class Scene
     End Property
 
     Public Function Read(ByVal FileName As String) As ErrorCode
-        Dim udt_ErrorCode As ErrorCode = CType(Definitions.FACE_ReadScene(FileName), ErrorCode)
+        Dim erc As ErrorCode = Definitions.FACE_ReadScene(FileName)
         ' The cache is cleared even when reading fails, so Objects rebuilds from the engine on
         ' next use.
         _Objects.Clear()
-        If udt_ErrorCode = ErrorCode.Success Then
+        If erc = ErrorCode.Success Then
             _strFileName = FileName
         End If
-        Return udt_ErrorCode
+        Return erc
     End Function
 
     Public Function SelectObject(ByVal ObjectId As Int16) As ErrorCode
-        Return CType(Definitions.FACE_SelectObject(ObjectId), ErrorCode)
+        Return Definitions.FACE_SelectObject(ObjectId)
     End Function
 
     Public Function Render() As ErrorCode
-        Return CType(Definitions.FACE_RenderScene(), ErrorCode)
+        Return Definitions.FACE_RenderScene()
     End Function
 
 
@@ -261,11 +254,11 @@ Public Class Scene
             Dim mudt_FileFormatInfo As FileFormatInfo = FileFormatInfo
             udt_FileFormat = New Definitions.FACE_FILEFORMATINFO
             udt_FileFormat.dwSize = Global.System.Runtime.InteropServices.Marshal.SizeOf(udt_FileFormat)
-            udt_FileFormat.dwFileType = CUInt(CInt(mudt_FileFormatInfo.FileType))
+            udt_FileFormat.dwFileType = CUInt(mudt_FileFormatInfo.FileType)
             udt_FileFormat.dwFlags = mudt_FileFormatInfo.Flags
             Dim udt_ViewInfo As New Definitions.FACE_VIEWINFO
             If Not mudt_FileFormatInfo.ViewInfo Is Nothing Then
-                Dim mudt_ViewInfo As ViewInfo = CType(mudt_FileFormatInfo.ViewInfo, ViewInfo)
+                Dim mudt_ViewInfo As ViewInfo = mudt_FileFormatInfo.ViewInfo.Value
                 udt_ViewInfo = New Definitions.FACE_VIEWINFO
                 udt_ViewInfo.dwSize = Global.System.Runtime.InteropServices.Marshal.SizeOf(udt_ViewInfo)
                 udt_ViewInfo.rcView.Left = mudt_ViewInfo.View.Left
@@ -282,18 +275,18 @@ Public Class Scene
         ' ignores IntPtr.Zero, which covers the case with no view.
         Dim ptr_ViewInfo As IntPtr = udt_FileFormat.pViewInfo
         Try
-            Return CType(Definitions.FACE_WriteScene(FileName, udt_FileFormat), ErrorCode)
+            Return Definitions.FACE_WriteScene(FileName, udt_FileFormat)
         Finally
             Global.System.Runtime.InteropServices.Marshal.FreeCoTaskMem(ptr_ViewInfo)
         End Try
     End Function
 
     Public Function Draw(ByVal HandleDeviceContext As IntPtr, ByVal x As Integer, ByVal y As Integer, ByVal xSize As Integer, ByVal ySize As Integer, ByVal DrawMode As DrawModeEnum, ByRef Rect As Rect) As ErrorCode
-        Dim udt_ErrorCode As ErrorCode
+        Dim erc As ErrorCode
         ' The engine draws its selected container, so this scene is selected before drawing.
-        udt_ErrorCode = CType(Definitions.FACE_SelectSceneContainer(Me.SceneID), ErrorCode)
-        If udt_ErrorCode <> ErrorCode.Success Then Return udt_ErrorCode
-        Return CType(Definitions.FACE_DrawScene(HandleDeviceContext, x, y, xSize, ySize, CInt(DrawMode), Rect), ErrorCode)
+        erc = Definitions.FACE_SelectSceneContainer(Me.SceneID)
+        If erc <> ErrorCode.Success Then Return erc
+        Return Definitions.FACE_DrawScene(HandleDeviceContext, x, y, xSize, ySize, DrawMode, Rect)
     End Function
 
 #Region "IDisposable Support"
@@ -308,9 +301,7 @@ Public Class Scene
                 ' The container is deleted only on explicit Dispose. There is no finalizer
                 ' here to release it.
                 If Me.SceneID <> -1 Then
-                    Dim mudt_ErrorCode As ErrorCode = CType(Definitions.FACE_DeleteSceneContainer(Me.SceneID), ErrorCode)
-                    If mudt_ErrorCode <> ErrorCode.Success Then
-                    End If
+                    Definitions.FACE_DeleteSceneContainer(Me.SceneID)
                     _intSceneID = -1
                 End If
             End If

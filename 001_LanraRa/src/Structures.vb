@@ -366,8 +366,6 @@ Public Structure ObjectInfo
     ''' without children or surfaces needs empty lists.
     ''' </summary>
     Friend Shared Function CopyData(ByVal ObjectInfo As ObjectInfo) As Definitions.FACE_OBJECTINFO
-        Dim Temp As Definitions.FACE_OBJECTINFO
-
         With CopyData
             .dwSize = Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_OBJECTINFO))
             .bIsColorObject = If(ObjectInfo.IsColorObject, 1, 0)
@@ -380,7 +378,6 @@ Public Structure ObjectInfo
             .rcObject = Rect.CopyData(ObjectInfo.Object)
             .szApplication = ObjectInfo.Application
             .szName = ObjectInfo.Name
-            Temp = CopyData
             ' The id lists are copied into unmanaged memory of their own, which the caller frees
             ' with FreeCoTaskMem.
             .arChild = Runtime.InteropServices.Marshal.AllocCoTaskMem(ObjectInfo.Child.Count * 2)

@@ -25,14 +25,14 @@ Public Class System
         Return Color.FromArgb((ABGR And &HFF000000) >> 24, ABGR And &HFF, (ABGR And &HFF00) >> 8, (ABGR And &HFF0000) >> 16)
     End Function
     Public Function Init(ByVal InitInfo As InitInfo?) As ErrorCode
-        Dim udt_ErrorCode As ErrorCode
+        Dim erc As ErrorCode
         Dim mudt_Info As New Definitions.FACE_INITINFO
         If Not InitInfo Is Nothing Then mudt_Info = LanraRa.InitInfo.CopyData(InitInfo)
-        udt_ErrorCode = CType(Definitions.FACE_InitSystem(mudt_Info), ErrorCode)
+        erc = Definitions.FACE_InitSystem(mudt_Info)
         ' Set only on success, so Exit and the finalizer call the engine's exit only after a
         ' successful Init.
-        _blnIsInitialized = (udt_ErrorCode = ErrorCode.Success)
-        Return udt_ErrorCode
+        _blnIsInitialized = (erc = ErrorCode.Success)
+        Return erc
     End Function
 
     Public Sub [Exit]()
@@ -43,16 +43,16 @@ Public Class System
 
 
     Public Function EnableLog(ByVal Enable As Boolean) As ErrorCode
-        Return CType(Definitions.FACE_EnableLog(If(Enable = True, 1, 0)), ErrorCode)
+        Return Definitions.FACE_EnableLog(If(Enable, 1, 0))
     End Function
 
 
     Public Function GetPluginInfo(ByRef PlugInfo As PluginInfo) As ErrorCode
         Dim mudt_Info As New Definitions.FACE_PLUGININFO
         mudt_Info.dwSize = Global.System.Runtime.InteropServices.Marshal.SizeOf(mudt_Info)
-        Dim udt_ErrorCode As ErrorCode = CType(Definitions.FACE_GetPluginInfo(mudt_Info), ErrorCode)
-        If udt_ErrorCode = ErrorCode.Success Then PlugInfo = LanraRa.PluginInfo.CopyData(mudt_Info)
-        Return udt_ErrorCode
+        Dim erc As ErrorCode = Definitions.FACE_GetPluginInfo(mudt_Info)
+        If erc = ErrorCode.Success Then PlugInfo = LanraRa.PluginInfo.CopyData(mudt_Info)
+        Return erc
     End Function
 
     ''' <summary>

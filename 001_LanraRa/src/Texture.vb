@@ -15,39 +15,39 @@ Public MustInherit Class Texture
     Public TextureData As TextureData
 
     Public Function Read(ByVal Filename As String) As ErrorCode
-        Dim udt_ErrorCode As ErrorCode
-        udt_ErrorCode = CType(Definitions.FACE_SelectObject(Me._ShortObjectID), ErrorCode)
-        If udt_ErrorCode = ErrorCode.Success Then
-            udt_ErrorCode = CType(Definitions.FACE_ReadTexture(Filename), ErrorCode)
-            If udt_ErrorCode = ErrorCode.Success Then
+        Dim erc As ErrorCode
+        erc = Definitions.FACE_SelectObject(Me._ShortObjectID)
+        If erc = ErrorCode.Success Then
+            erc = Definitions.FACE_ReadTexture(Filename)
+            If erc = ErrorCode.Success Then
                 Dim udt_TextureProp As New Definitions.FACE_TEXTUREPROP
                 udt_TextureProp.dwSize = Global.System.Runtime.InteropServices.Marshal.SizeOf(GetType(Definitions.FACE_TEXTUREPROP))
                 ' The returned code is that of the properties call, and TextureProp is
                 ' overwritten whether or not it succeeds.
-                udt_ErrorCode = CType(Definitions.FACE_GetTextureProperties(udt_TextureProp), ErrorCode)
+                erc = Definitions.FACE_GetTextureProperties(udt_TextureProp)
                 Me.TextureProp = LanraRa.TextureProp.CopyData(udt_TextureProp)
             End If
         End If
-        Return udt_ErrorCode
+        Return erc
     End Function
 
 
     Public Function Create(ByVal TextureData As TextureData, ByVal TextureProp As TextureProp) As ErrorCode
-        Dim mubl_ErrorCode As ErrorCode
-        mubl_ErrorCode = CType(Definitions.FACE_SelectObject(Me._ShortObjectID), ErrorCode)
-        If mubl_ErrorCode = ErrorCode.Success Then
+        Dim erc As ErrorCode
+        erc = Definitions.FACE_SelectObject(Me._ShortObjectID)
+        If erc = ErrorCode.Success Then
             Dim mudt_TextureData As Definitions.FACE_TEXTUREDATA = LanraRa.TextureData.CopyData(TextureData)
 
             Dim mudt_TextureProp As Definitions.FACE_TEXTUREPROP = LanraRa.TextureProp.CopyData(TextureProp)
-            mubl_ErrorCode = CType(Definitions.FACE_CreateTexture(mudt_TextureData, mudt_TextureProp), ErrorCode)
-            If mubl_ErrorCode = ErrorCode.Success Then
+            erc = Definitions.FACE_CreateTexture(mudt_TextureData, mudt_TextureProp)
+            If erc = ErrorCode.Success Then
                 ' The stored data and properties change only when the engine accepted the
                 ' texture.
                 Me.TextureProp = TextureProp
                 Me.TextureData = TextureData
             End If
         End If
-        Return mubl_ErrorCode
+        Return erc
     End Function
 
 End Class

@@ -12,20 +12,20 @@ Public Class TextureColor
     End Property
 
     Public Overloads Function Create(ByVal Color As Color, ByVal TextureProp As TextureProp) As ErrorCode
-        Dim mubl_ErrorCode As ErrorCode = CType(Definitions.FACE_SelectObject(Me._ShortObjectID), ErrorCode)
+        Dim erc As ErrorCode = Definitions.FACE_SelectObject(Me._ShortObjectID)
         ' The delete result is overwritten by the create result, so a failed delete, such as
         ' when no texture exists yet, does not stop creation.
-        If mubl_ErrorCode = ErrorCode.Success Then
+        If erc = ErrorCode.Success Then
             'Delete the current texture ptr
-            mubl_ErrorCode = CType(Definitions.FACE_DeleteTexture(), ErrorCode)
+            erc = Definitions.FACE_DeleteTexture()
             ' Create a new texture
             Dim udt_TextureData As New TextureData With {.Color = Color, .ImageFile = Color.ToString, .TextureType = Me.TextureType}
             ' Kept in fields so the Color setter can reuse the last properties.
             _pFTD = LanraRa.TextureData.CopyData(udt_TextureData)
             _pFTP = LanraRa.TextureProp.CopyData(TextureProp)
-            mubl_ErrorCode = CType(Definitions.FACE_CreateTexture(_pFTD, _pFTP), ErrorCode)
+            erc = Definitions.FACE_CreateTexture(_pFTD, _pFTP)
         End If
-        Return mubl_ErrorCode
+        Return erc
     End Function
     Dim _Color As New Color
 

@@ -35,24 +35,22 @@ Public Structure TextureData
 
         ' A Palette that is Nothing or empty goes out as Nothing rather than an empty array.
         ' File names that are Nothing go out as "".
-        Dim mftd As FACE_TEXTUREDATA = New FACE_TEXTUREDATA With {
+        Return New FACE_TEXTUREDATA With {
             .dwSize = CUInt(Marshal.SizeOf(GetType(FACE_TEXTUREDATA))),
             .dwColor = ToUIntABGR(TextureData.Color),
             .dwPalette = If(TextureData.Palette Is Nothing OrElse TextureData.Palette.Count = 0, Nothing, TextureData.Palette.ToArray()),
-            .nBitCount = CInt(TextureData.BitCount),
-            .nColorTranslation = CInt(TextureData.ColorTranslation),
+            .nBitCount = TextureData.BitCount,
+            .nColorTranslation = TextureData.ColorTranslation,
             .nHeight = TextureData.Height,
-            .nTextureScaling = CInt(TextureData.TextureScaling),
+            .nTextureScaling = TextureData.TextureScaling,
             .nTextureSize = TextureData.TextureSize,
-            .nTextureType = CInt(TextureData.TextureType),
+            .nTextureType = TextureData.TextureType,
             .nWidth = TextureData.Width,
             .pImageData = ptrImageData,
             .pMaskData = ptrMaskData,
             .szImageFile = If(TextureData.ImageFile Is Nothing, "", TextureData.ImageFile),
             .szMaskFile = If(TextureData.MaskFile Is Nothing, "", TextureData.MaskFile)
         }
-
-        Return mftd
     End Function
 
     Friend Shared Function CopyData(pFTD As FACE_TEXTUREDATA) As TextureData
@@ -61,7 +59,7 @@ Public Structure TextureData
 
         ' Enum values are cast without range checks, so an unknown native value becomes an
         ' undefined enum member.
-        Dim tdToReturn As TextureData = New TextureData With {
+        Return New TextureData With {
             .BitCount = CType(pFTD.nBitCount, BitCountEnum),
             .Color = ToColor(pFTD.dwColor),
             .ColorTranslation = CType(pFTD.nColorTranslation, ColorTranslationEnum),
@@ -76,7 +74,5 @@ Public Structure TextureData
             .TextureType = CType(pFTD.nTextureType, TextureTypeEnum),
             .Width = pFTD.nWidth
         }
-
-        Return tdToReturn
     End Function
 End Structure

@@ -10,23 +10,20 @@ Public Class TextureFile
         End Get
     End Property
     Private Overloads Function Create(ByVal TextureData As TextureData, ByVal TextureProp As TextureProp) As ErrorCode
-        Dim mubl_ErrorCode As ErrorCode = CType(Definitions.FACE_SelectObject(Me._ShortObjectID), ErrorCode)
-        If mubl_ErrorCode = ErrorCode.Success Then
-        End If
-        Return mubl_ErrorCode
+        Return Definitions.FACE_SelectObject(Me._ShortObjectID)
     End Function
     ''' <summary>
     ''' TextureInfo is left unchanged unless the engine returns Success.
     ''' </summary>
     Public Shared Function ReadInfo(ByVal FileName As String, ByRef TextureInfo As TextureInfo) As ErrorCode
         Dim mudt_Texture As New Definitions.FACE_TEXTUREINFO
-        Dim mubl_ErrorCode As ErrorCode
+        Dim erc As ErrorCode
         mudt_Texture.dwSize = Global.System.Runtime.InteropServices.Marshal.SizeOf(mudt_Texture)
-        mubl_ErrorCode = CType(Definitions.FACE_ReadTextureInfo(FileName, mudt_Texture), ErrorCode)
-        If mubl_ErrorCode = ErrorCode.Success Then
+        erc = Definitions.FACE_ReadTextureInfo(FileName, mudt_Texture)
+        If erc = ErrorCode.Success Then
             TextureInfo = LanraRa.TextureInfo.CopyData(mudt_Texture)
         End If
-        Return mubl_ErrorCode
+        Return erc
     End Function
     ''' <summary>
     ''' The error code is discarded. On failure the result is a default TextureInfo.

@@ -19,7 +19,7 @@ Public Structure TextureInfo
     ''' True is written as 1 and False as 0.
     ''' </summary>
     Friend Shared Function CopyData(TextureInfo As TextureInfo) As FACE_TEXTUREINFO
-        Dim mfti As FACE_TEXTUREINFO = New FACE_TEXTUREINFO With {
+        Return New FACE_TEXTUREINFO With {
             .dwSize = CUInt(Marshal.SizeOf(GetType(FACE_TEXTUREINFO))),
             .bDesignImage = If(TextureInfo.DesignImage, 1, 0),
             .bThumbnailImage = If(TextureInfo.ThumbnailImage, 1, 0),
@@ -32,14 +32,12 @@ Public Structure TextureInfo
             .szApplication = TextureInfo.Application,
             .szCopyright = TextureInfo.Copyright
         }
-
-        Return mfti
     End Function
 
     Friend Shared Function CopyData(pFTI As FACE_TEXTUREINFO) As TextureInfo
         ' Only the exact value 1 reads back as True, and any other nonzero value becomes
         ' False.
-        Dim tiToReturn As TextureInfo = New TextureInfo With {
+        Return New TextureInfo With {
             .Application = pFTI.szApplication,
             .Copyright = pFTI.szCopyright,
             .DesignImage = (pFTI.bDesignImage = 1),
@@ -51,8 +49,6 @@ Public Structure TextureInfo
             .ThumbnailImageWidth = pFTI.nThumbnailImageWidth,
             .Width = pFTI.nWidth
         }
-
-        Return tiToReturn
     End Function
 
     Public Shared Function Read(FileName As String, ByRef TextureInfo As TextureInfo) As ErrorCode

@@ -16,7 +16,7 @@ Public Structure TextureProp
     Public Transformation As TransformationEnum
 
     Friend Shared Function CopyData(TextureProp As TextureProp) As FACE_TEXTUREPROP
-        Dim mftp As FACE_TEXTUREPROP = New FACE_TEXTUREPROP With {
+        Return New FACE_TEXTUREPROP With {
             .dwSize = CUInt(Marshal.SizeOf(GetType(FACE_TEXTUREPROP))),
             .bRepeat = If(TextureProp.Repeat, 1, 0),
             .eContrast = TextureProp.Contrast,
@@ -27,15 +27,13 @@ Public Structure TextureProp
             .ePlacingPointX = TextureProp.PlacingPointX,
             .ePlacingPointY = TextureProp.PlacingPointY,
             .eWidth = TextureProp.Width,
-            .nTransformation = CInt(TextureProp.Transformation)
+            .nTransformation = TextureProp.Transformation
         }
-
-        Return mftp
     End Function
 
     Friend Shared Function CopyData(pFTP As FACE_TEXTUREPROP) As TextureProp
         ' Repeat is True only when bRepeat is exactly 1.
-        Dim tpToReturn As TextureProp = New TextureProp With {
+        Return New TextureProp With {
             .Contrast = pFTP.eContrast,
             .DropX = pFTP.eDropX,
             .DropY = pFTP.eDropY,
@@ -47,8 +45,6 @@ Public Structure TextureProp
             .Transformation = CType(pFTP.nTransformation, TransformationEnum),
             .Width = pFTP.eWidth
         }
-
-        Return tpToReturn
     End Function
 
     Public Shared Function Read(FileName As String, ByRef TextureProp As TextureProp) As ErrorCode
