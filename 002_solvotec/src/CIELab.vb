@@ -63,7 +63,7 @@ Public Structure CIELab
     End Function
 
     Public Overloads Overrides Function GetHashCode() As Integer
-        Return (CType((CType(CType(L, Object), System.Decimal)).GetHashCode Xor a.GetHashCode Xor b.GetHashCode, Global.System.Int32))
+        Return L.GetHashCode Xor a.GetHashCode Xor b.GetHashCode
     End Function
 
 End Structure

@@ -81,7 +81,7 @@ Public Structure CIEXYZ
     End Function
 
     Public Overloads Overrides Function GetHashCode() As Integer
-        Return (CType((CType(CType(Me.X, Object), System.Decimal)).GetHashCode Xor Me.Y.GetHashCode Xor Me.Z.GetHashCode, Global.System.Int32))
+        Return Me.X.GetHashCode Xor Me.Y.GetHashCode Xor Me.Z.GetHashCode
     End Function
 
 End Structure

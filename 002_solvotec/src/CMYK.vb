@@ -96,7 +96,7 @@ Public Structure CMYK
     End Function
 
     Public Overloads Overrides Function GetHashCode() As Integer
-        Return (CType((CType(CType(Cyan, Object), System.Decimal)).GetHashCode Xor CType(Magenta, Object).GetHashCode Xor CType(CType(Yellow, Object), Global.System.Decimal).GetHashCode Xor Black.GetHashCode, Global.System.Int32))
+        Return Cyan.GetHashCode Xor Magenta.GetHashCode Xor Yellow.GetHashCode Xor Black.GetHashCode
     End Function
 
 End Structure

@@ -91,8 +91,7 @@ Public Structure RGB
     Public Overrides Function GetHashCode() As Integer
         ' Equal colours hash equally. XOR ignores channel order, so (1,2,3) and (3,2,1) share
         ' a hash.
-        Dim a As Integer = Me.Red
-        Return a.GetHashCode() Xor Me.Green.GetHashCode() Xor Me.Blue.GetHashCode()
+        Return Me.Red.GetHashCode() Xor Me.Green.GetHashCode() Xor Me.Blue.GetHashCode()
 
     End Function
 

@@ -97,8 +97,7 @@ Public Structure YUV
     Public Overrides Function GetHashCode() As Integer
         ' Decimal.GetHashCode agrees with Decimal equality, so equal values hash equally. XOR
         ' ignores which component held which value.
-        Dim a As Decimal = Me.Y
-        Return a.GetHashCode() Xor Me.U.GetHashCode() Xor Me.V.GetHashCode()
+        Return Me.Y.GetHashCode() Xor Me.U.GetHashCode() Xor Me.V.GetHashCode()
 
 
     End Function
