@@ -162,7 +162,7 @@ Partial Public Class LicenseDialog
 
     Private Sub btnSendRegistrationEmail_Click(sender As Object, e As System.EventArgs) Handles btnSendRegistrationEmail.Click
         ' eqB8FSiBwX is Shared, so every instance of this dialog passes the same value.
-        efL3BTgtt6(eqB8FSiBwX)
+        SendRegistrationEmail(eqB8FSiBwX)
     End Sub
 #End Region
 

@@ -45,7 +45,7 @@ Partial Public Class LicenseDialog
     ''' Sends the registration: the address, the e-mail address, the hardware id and the product
     ''' id, through the mail server the settings name.
     ''' </summary>
-    Private Sub efL3BTgtt6(ByVal ProductUID As Guid)
+    Private Sub SendRegistrationEmail(ByVal ProductUID As Guid)
         MailMan = New Chilkat.MailMan With {.SmtpHost = My.Settings.SmtpHost, .SmtpPort = My.Settings.SmtpPort}
         Dim registration As New Chilkat.Email With {
             .From = txtEmail.Text,

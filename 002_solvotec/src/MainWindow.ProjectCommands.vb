@@ -205,12 +205,12 @@ Partial Public Class MainWindow
                     End
                 End If
 
-                Dim damnFolder As String = My.Settings.ActualFolder
+                Dim actualFolder As String = My.Settings.ActualFolder
                 ' An empty or deleted folder falls back to My Pictures, and the fallback is saved
                 ' so the next start finds a valid folder.
-                If String.IsNullOrEmpty(damnFolder) OrElse My.Computer.FileSystem.DirectoryExists(damnFolder) = False Then
-                    damnFolder = My.Computer.FileSystem.SpecialDirectories.MyPictures
-                    My.Settings.ActualFolder = damnFolder
+                If String.IsNullOrEmpty(actualFolder) OrElse My.Computer.FileSystem.DirectoryExists(actualFolder) = False Then
+                    actualFolder = My.Computer.FileSystem.SpecialDirectories.MyPictures
+                    My.Settings.ActualFolder = actualFolder
                     My.Settings.Save()
                 End If
 
