@@ -106,7 +106,6 @@ Public Class ProjectTests
         Assert.Same(current, Window.Project)
     End Sub
 
-
     <Fact>
     Public Sub EditedFieldsAreSavedWhenEditingIsFinished()
         solvotec.MainWindow.ProgramState = solvotec.MainWindow.ProgramStateEnum.EditProject
